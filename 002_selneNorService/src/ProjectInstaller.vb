@@ -4,6 +4,11 @@
 <System.ComponentModel.RunInstaller(True)> Class ProjectInstaller
     Inherits System.Configuration.Install.Installer
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     'Installer overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

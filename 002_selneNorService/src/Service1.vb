@@ -4,7 +4,7 @@ Public Class Service1
     ''' <summary>
     ''' Holds only the most recently started worker; each Start in OnStart overwrites it.
     ''' </summary>
-    Private objNewThread As Threading.Thread
+    Private Shared objNewThread As Threading.Thread
 
     ''' <summary>
     ''' CREATING SERVICE DIAGNOSIS FOLDER AND FILE, CHECKING DATABASE CONNECTION AND APPLICATION SETTING
@@ -30,65 +30,73 @@ Public Class Service1
                 objNewThread.Start()
 
             Else
-                'Database connection is successful
-
-                'Update Service Log
-                UpdateServiceDiagnosis("DB CONNECTION SUCESSFUL AT " & Translate_DateTime(Now.ToString), 5)
-
-                '******Retrieve application setting information*******
-                Dim ds_Equipment As DataSet = GetEquipmentDetails()
-                Dim ds_ApplicationSetUp As DataSet = GetApplicationSetUp()
-                Dim ds_IOSetup As DataSet = GetIOSetup()
-                Dim ds_DeviceAlarmLookUp As DataSet = GetDataSet("SELECT * FROM DeviceAlarmLookUp", strDeviceDBName)
-                ' Ordered so rows for each DeviceTypeId come together, in ParameterGroupNo then
-                ' ParameterSrNo order.
-                Dim ds_DeviceTypeParameter As DataSet = GetDataSet("SELECT * FROM DeviceTypeParameter Order By DeviceTypeId,ParameterGroupNo,ParameterSrNo", strDeviceDBName)
-
-                '******IF ACTIVATION KEY VALUE IS EMPTY FOR FIRST TIME AFTER INSTALL, UPDATE WITH RIGHT VALUE*******
-                Call UpdateActivationKey(ds_ApplicationSetUp)
-
-                '******Retrieve communication settings from 'CommunicationSUb' folder with 'Config.ini' file*******
-                GetCommunicationDetails()
-
-                'Auto Backup Button Enable/Disable Handling
-                Dim clsAutoBackup As New clsDabaseBackup(ds_ApplicationSetUp)
-                objNewThread = New Threading.Thread(AddressOf clsAutoBackup.AutoBackup)
-                'Name the thread
-                objNewThread.IsBackground = True
-                objNewThread.Name = "trAutoBackup"
-                'start the thread
-                objNewThread.Start()
-
-                'If Database connection is succesful, start polling equipment
-                Dim clsRealTime As New clsRealTime(ds_Equipment, ds_IOSetup, ds_DeviceAlarmLookUp, ds_ApplicationSetUp, ds_DeviceTypeParameter)
-                objNewThread = New Threading.Thread(AddressOf clsRealTime.PollEquipment)
-                'Name the thread
-                objNewThread.IsBackground = True
-                objNewThread.Name = "trRealTime"
-                'start the thread
-                objNewThread.Start()
-
-
-                ' Only the first setup row is read; an empty table throws here after the backup
-                ' and polling threads are already running. Or evaluates both sides, and the match
-                ' is case-sensitive, so "y" does not enable alerts.
-                If ds_ApplicationSetUp.Tables(0).Rows(0)("SMSOption").ToString = "Y" _
-                    Or ds_ApplicationSetUp.Tables(0).Rows(0)("EmailOption").ToString = "Y" Then
-                    'If SMS and Email Option is Enabled, start the service
-                    Dim clsEmail_SMS As New clsEmail_SMS(ds_Equipment, ds_ApplicationSetUp)
-                    objNewThread = New Threading.Thread(AddressOf clsEmail_SMS.SMS_Email)
-                    'Name the thread
-                    objNewThread.IsBackground = True
-                    objNewThread.Name = "trEmailSend"
-                    'start the thread
-                    objNewThread.Start()
-                End If
+                Call StartWorkers()
             End If
 
         Catch ex As Exception
             'FOR TROUBLESHOOT        
             WriteErrorLogFile(ex.Message & vbCrLf & strConnectionString, "GETTING DB CONNECTION INFO")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' What runs once the database answers: at start, or later from clsCheckDBConnection.
+    ''' </summary>
+    Friend Shared Sub StartWorkers()
+        'Database connection is successful
+
+        'Update Service Log
+        UpdateServiceDiagnosis("DB CONNECTION SUCESSFUL AT " & Translate_DateTime(Now.ToString), 5)
+
+        '******Retrieve application setting information*******
+        Dim ds_Equipment As DataSet = GetEquipmentDetails()
+        Dim ds_ApplicationSetUp As DataSet = GetApplicationSetUp()
+        Dim ds_IOSetup As DataSet = GetIOSetup()
+        Dim ds_DeviceAlarmLookUp As DataSet = GetDataSet("SELECT * FROM DeviceAlarmLookUp", strDeviceDBName)
+        ' Ordered so rows for each DeviceTypeId come together, in ParameterGroupNo then
+        ' ParameterSrNo order.
+        Dim ds_DeviceTypeParameter As DataSet = GetDataSet("SELECT * FROM DeviceTypeParameter Order By DeviceTypeId,ParameterGroupNo,ParameterSrNo", strDeviceDBName)
+
+        '******IF ACTIVATION KEY VALUE IS EMPTY FOR FIRST TIME AFTER INSTALL, UPDATE WITH RIGHT VALUE*******
+        Call UpdateActivationKey(ds_ApplicationSetUp)
+
+        '******Retrieve communication settings from 'CommunicationSUb' folder with 'Config.ini' file*******
+        GetCommunicationDetails()
+
+        'Auto Backup Button Enable/Disable Handling
+        Dim clsAutoBackup As New clsDabaseBackup(ds_ApplicationSetUp)
+        objNewThread = New Threading.Thread(AddressOf clsAutoBackup.AutoBackup)
+        'Name the thread
+        objNewThread.IsBackground = True
+        objNewThread.Name = "trAutoBackup"
+        'start the thread
+        objNewThread.Start()
+
+        'If Database connection is succesful, start polling equipment
+        Call CreateEquipmentDiagnosis(ds_Equipment)
+        Dim clsRealTime As New clsDataLog(ds_Equipment, ds_IOSetup, ds_DeviceAlarmLookUp, ds_ApplicationSetUp, ds_DeviceTypeParameter)
+        objNewThread = New Threading.Thread(AddressOf clsRealTime.PollEquipment)
+        'Name the thread
+        objNewThread.IsBackground = True
+        objNewThread.Name = "trRealTime"
+        'start the thread
+        objNewThread.Start()
+
+
+        ' Only the first setup row is read; an empty table throws here after the backup
+        ' and polling threads are already running. Or evaluates both sides, and the match
+        ' is case-sensitive, so "y" does not enable alerts.
+        If ds_ApplicationSetUp.Tables(0).Rows(0)("SMSOption").ToString = "Y" _
+            Or ds_ApplicationSetUp.Tables(0).Rows(0)("EmailOption").ToString = "Y" Then
+            'If SMS and Email Option is Enabled, start the service
+            Dim clsEmail_SMS As New clsEmail_SMS(ds_Equipment, ds_ApplicationSetUp)
+            objNewThread = New Threading.Thread(AddressOf clsEmail_SMS.SMS_Email)
+            'Name the thread
+            objNewThread.IsBackground = True
+            objNewThread.Name = "trEmailSend"
+            'start the thread
+            objNewThread.Start()
+        End If
     End Sub
 
     ''' <summary>
