@@ -73,7 +73,7 @@ Public Class clsEmail_SMS
 
                     If MyApplicationSetupDataTable.Rows(0).Item("EmailOption") = "Y" Then
                         If Val(MyDataTable.Rows(i).Item("EmailStatus")) <= 1 Then
-                            SendEmail(MyDataTable.Rows(i).Item("AlarmLogId"), MyDataTable.Rows(i).Item("EquipmentId"), MyDataTable.Rows(i).Item("AlarmEvent"), MyDataTable.Rows(i).Item("LogDateTime"), MyDataTable.Rows(i).Item("SMSStatus"))
+                            SendEmail(MyDataTable.Rows(i).Item("AlarmLogId"), MyDataTable.Rows(i).Item("EquipmentId"), MyDataTable.Rows(i).Item("AlarmEvent"), MyDataTable.Rows(i).Item("LogDateTime"), MyDataTable.Rows(i).Item("EmailStatus"))
                         End If
                     End If
                 Next
@@ -233,7 +233,7 @@ Public Class clsEmail_SMS
     End Sub
 
     Public Function sendMsgURL(ByVal PhoneNo As String, ByVal Message As String) As String
-        ' On any error the empty string is returned, and SendSMS does not treat that as success.
+        ' On any error its message is returned, so SendSMS records it in the audit trail.
         sendMsgURL = String.Empty
 
         Try
@@ -257,6 +257,7 @@ Public Class clsEmail_SMS
         Catch ex As Exception
             UpdateSystemDiagnosisXMLData(7, "ERROR SEIDNG SMS (sendMsgURL)" & vbCrLf & ReplaceStr(ex.Message))
             WriteLogFile(ex.Message)
+            sendMsgURL = ex.Message
         End Try
 
     End Function
