@@ -6,3 +6,4 @@ if [ -s "$out/service.lock" ]; then
   for _ in $(seq 50); do kill -0 "$pid" 2>/dev/null || break; sleep 0.2; done
   rm -f "$out/service.lock"; echo "service stopped"
 fi
+bash "$out/../stubs/alerts.sh" stop
