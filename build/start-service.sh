@@ -11,6 +11,6 @@ cp -u /usr/lib/mono/4.5/mono-service.exe "$out/"   # makes Application.StartupPa
 [ -f "$out/service.lock" ] && kill -0 "$(cat "$out/service.lock")" 2>/dev/null && { echo "service already running"; exit 0; }
 rm -f "$out/service.lock"
 cd "$out"
-MONO_IOMAP=all nohup mono "$out/mono-service.exe" --no-daemon -l:"$out/service.lock" -d:"$out" selneNorService.exe >>"$out/service.log" 2>&1 &
+MONO_IOMAP=all nohup mono "$out/mono-service.exe" -l:"$out/service.lock" -d:"$out" selneNorService.exe >>"$out/service.log" 2>&1 &
 for _ in $(seq 50); do [ -s "$out/service.lock" ] && break; sleep 0.2; done
 echo "service started (pid $(cat "$out/service.lock" 2>/dev/null)); diagnosis in $out/SYSTEM_DIAGNOSIS/ServiceDiagnosis.xml"
