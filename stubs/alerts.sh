@@ -36,6 +36,7 @@ SQL
   ;;
 start)
   bash "$0" stop >/dev/null
+  [ -f "$db/Config_DB.db" ] || exit 0                 # no databases yet: no settings to follow
   if [ "$(setting "SMSOption FROM ApplicationSetup")" = Y ]; then
     if [ "$(setting "SMSType FROM SMS_Settings")" = G ]; then
       port=$(setting "CommPort FROM SMS_Settings")
