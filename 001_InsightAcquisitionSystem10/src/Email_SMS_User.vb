@@ -82,7 +82,7 @@ Public Class Email_SMS_User
                 ' 1) for k = 1 to 5. For "111,222", i is 2 and slots 2 to 4 are set empty below.
                 ReDim Preserve strSMSNo(4)
                 For j = i To 4
-                    DisplaySMS = pnlSMS.Controls.Find("txtMobileNo" & i + 1, True)
+                    DisplaySMS = pnlSMS.Controls.Find("txtMobileNo" & j + 1, True)
                     If DisplaySMS.Length > 0 Then
                         TryCast(DisplaySMS(0), TextBox).Text = String.Empty
                     End If
@@ -103,7 +103,7 @@ Public Class Email_SMS_User
                 ' stored addresses beyond the fifth are dropped.
                 ReDim Preserve strEmailAddress(4)
                 For j = i To 4
-                    DisplayEmail = pnlEmail.Controls.Find("txtEmailAddress" & i + 1, True)
+                    DisplayEmail = pnlEmail.Controls.Find("txtEmailAddress" & j + 1, True)
                     If DisplayEmail.Length > 0 Then
                         TryCast(DisplayEmail(0), TextBox).Text = String.Empty
                     End If

@@ -129,7 +129,7 @@ Public Class UserMaster
             End If
             If txtRecordId.Text = String.Empty Then
                 Try
-                    strQuery = " INSERT INTO Users (UserName,LoginName,UserPassword,UserGroupId,PasswordFrequency,UserStatus) Values ('" & ReplaceStr(txtUserName.Text.Trim) & "','" & ReplaceStr(txtLoginName.Text.Trim) & "','" & clsCryptography.Encrypt(ReplaceStr(txtUserPassword.Text.Trim)) & "','" & cmbUserGroupId.SelectedValue & "'," & "'" & txtPwdFrequency.Text.Trim & "'," & "'" & UserStatus.ToString & "')"
+                    strQuery = " INSERT INTO Users (UserName,LoginName,UserPassword,UserGroupId,PasswordFrequency,UserStatus) Values ('" & ReplaceStr(txtUserName.Text.Trim) & "','" & ReplaceStr(txtLoginName.Text.Trim) & "','" & clsCryptography.Encrypt(txtUserPassword.Text.Trim) & "','" & cmbUserGroupId.SelectedValue & "'," & "'" & txtPwdFrequency.Text.Trim & "'," & "'" & UserStatus.ToString & "')"
                     txtRecordId.Text = InsertRecordQuery(strQuery, strConfigDBName)
                     If Val(txtRecordId.Text) > 0 Then Call UpdateUserAuditTrail("New User " & txtLoginName.Text & " Added Successfully")
                 Catch ex As Exception
@@ -138,7 +138,7 @@ Public Class UserMaster
                 End Try
             Else
                 Try
-                    strQuery = "Update Users Set UserName='" & ReplaceStr(txtUserName.Text.Trim) & "',LoginName='" & ReplaceStr(txtLoginName.Text.Trim) & "',UserPassword='" & clsCryptography.Encrypt(ReplaceStr(txtUserPassword.Text.Trim)) & "',UserGroupId='" & cmbUserGroupId.SelectedValue & "'," & "UserStatus='" & UserStatus & "'," & "PasswordFrequency='" & txtPwdFrequency.Text & "'" & " Where UserId=" & txtRecordId.Text
+                    strQuery = "Update Users Set UserName='" & ReplaceStr(txtUserName.Text.Trim) & "',LoginName='" & ReplaceStr(txtLoginName.Text.Trim) & "',UserPassword='" & clsCryptography.Encrypt(txtUserPassword.Text.Trim) & "',UserGroupId='" & cmbUserGroupId.SelectedValue & "'," & "UserStatus='" & UserStatus & "'," & "PasswordFrequency='" & txtPwdFrequency.Text & "'" & " Where UserId=" & txtRecordId.Text
                     If UpdateTabelQuery(strQuery, strConfigDBName) = 1 Then
                         If myDisplayDataSet.Tables(0).Rows(0).Item("UserName") <> txtUserName.Text.Trim Then
                             Call UpdateUserAuditTrail("User Name Changed From " & myDisplayDataSet.Tables(0).Rows(0).Item("UserName") & " To " & txtUserName.Text.Trim)
