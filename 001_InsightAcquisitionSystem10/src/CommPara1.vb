@@ -65,6 +65,37 @@ Public Class CommPara1
 
 #Region "Navigation Button & Tool Bar button Click"
 
+    Private Sub cmdRefresh_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Call cmdAdd_Click(Nothing, Nothing)
+    End Sub
+
+    Private Sub cmdAdd_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If MsgBox("ARE YOU SURE YOU WANT TO DISCARD CHANGES", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+            Exit Sub
+        End If
+        Call ClearControls(Me)
+        cmbComPort.Focus()
+    End Sub
+
+    Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If txtRecordId.Text = String.Empty Then
+            MsgBox("PLEASE SELECT RECORD FOR DELETION", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+        If MsgBox("ARE YOU SURE YOU WANT TO DELETE RECORD", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+            Exit Sub
+        End If
+        If ExecuteParameterQuery("DELETE FROM CommunicationParameter WHERE CommunicationParameterId = @p0", strConfigDBName, txtRecordId.Text) = 1 Then
+            Call UpdateUserAuditTrail("Communication Parameter " & txtRecordId.Text & " Deleted")
+            MsgBox("RECORD DELETED SUCCESSFULLY", MsgBoxStyle.Information)
+            Call ClearControls(Me)
+        End If
+    End Sub
+
+    Private Sub Navigation_Click(ByVal sender As Object, ByVal e As EventArgs)
+        txtRecordId.Text = frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex).Item(0).ToString
+    End Sub
+
     Private Sub cmdFind_Click(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
 

@@ -123,7 +123,7 @@ Public Class ITextEvents_DataLog
                 Dim font As BaseFont = BaseFont.CreateFont(BaseFont.TIMES_ROMAN, BaseFont.CP1252, BaseFont.EMBEDDED)
 
                 cb.BeginText()
-                cb.SetColorFill(iTextSharp.text.BaseColor.LIGHT_GRAY)
+                cb.SetColorFill(iTextSharp.text.BaseColor.LightGray)
                 cb.SetFontAndSize(font, intFontSize)
                 ' Landscape moves the anchor to x = 250 + 110 = 360 and y = 300 - 50 = 250.
                 If strPaperOrientation = "P" Then

@@ -88,7 +88,7 @@ Partial Public Class clsData_Log
     Dim intHours As Integer
     Dim intMins As Integer
 
-    Dim xData() As String = Nothing, xDateData() As String = Nothing
+    Dim xData() As String = Nothing
     Dim yData() As Double = Nothing
     Dim yDataString() As String = Nothing
     Dim dtFirsDateTime, dtLastDateTime As DateTime

@@ -1,0 +1,146 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Insight_Acquisition_System_1_0
+
+''' <summary>
+''' The program's start: the login rules, the menu built from a group's rights, the screens it
+''' opens and the logout after idle time. Message boxes and the login dialog are answered by a
+''' timer that closes them and notes what they said.
+''' </summary>
+<Collection("App")>
+Public Class AppStartTests
+    Implements IDisposable
+    Private ReadOnly lstMessages As New List(Of String)
+    Private intLoginDialogs As Integer
+    Private WithEvents tmrAnswer As New Timer With {.Interval = 100, .Enabled = True}
+
+    Private Sub tmrAnswer_Tick(sender As Object, e As EventArgs) Handles tmrAnswer.Tick
+        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+            If frmOpen.GetType.Name = "MessageBoxForm" Then
+                lstMessages.Add(frmOpen.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmOpen))
+                frmOpen.Close()
+            ElseIf TypeOf frmOpen Is frmLogin AndAlso frmOpen.Modal Then
+                intLoginDialogs += 1
+                frmOpen.DialogResult = DialogResult.Cancel
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        tmrAnswer.Dispose()
+        intLogOutTime = 0
+        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+            frmOpen.Dispose()
+        Next
+    End Sub
+
+    Private Sub Pump(ByVal intMilliseconds As Integer)
+        Dim dtEnd As DateTime = Now.AddMilliseconds(intMilliseconds)
+        Do While Now < dtEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Private Function AuditEvents() As List(Of String)
+        Dim MyTable As DataTable = GetDataTable("SELECT LogEvent FROM Users_AuditTrail WHERE UserId = " & intUserId & " ORDER BY UserAuditTrailId", strTransDBName)
+        Return MyTable.AsEnumerable.Select(Function(r) r.Field(Of String)("LogEvent")).ToList
+    End Function
+
+    ''' <summary>
+    ''' Group 2 may view Application Settings (add and delete not) and nothing else.
+    ''' </summary>
+    Private Sub UseGroupWithOneScreen()
+        strDBPath = TestDatabases.CreateDatabases()
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "INSERT INTO UserGroup (UserGroupId, UserGroupName) VALUES (2, 'Operator');
+            INSERT INTO Users_Access (UserGroupId, MenuCode, ViewRight, AddRight, EditRight, DeleteRight, PrintRight) VALUES (2, '000101', 1, 0, 1, 0, 1), (2, '000301', 0, 1, 1, 1, 1);")
+        intGroupId = 2
+    End Sub
+
+    <Fact>
+    Public Sub AdministratorLogsInWithTheSeededPassword()
+        strDBPath = TestDatabases.CreateDatabases()
+        Assert.True(New frmLogin().Login("admin", "Admin@123"))
+        Assert.Equal({1, 1}, {intUserId, intGroupId})
+        Assert.Equal({"Administrator", "admin"}, {strUserName, strLoginName})
+        Assert.Equal({"User Logged In Successfully"}, AuditEvents())
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordIsRefusedAndAuditedAndALockedUserIsRefused()
+        strDBPath = TestDatabases.CreateDatabases()
+        Assert.False(New frmLogin().Login("admin", "Admin@124"))
+        Assert.Equal({"INVALID LOGIN PASSWORD"}, lstMessages)
+        Assert.Equal(0, intUserId)
+        Assert.Equal({"Wrong Password Attempt By User admin"}, AuditEvents())
+
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "UPDATE Users SET UserStatus = 2 WHERE UserId = 1")
+        Assert.False(New frmLogin().Login("admin", "Admin@123"))
+        Assert.Equal("USER ACCOUNT IS LOCKED. PLEASE CONTACT APPLICATION ADMINISTRATOR", lstMessages.Last)
+        Assert.Equal(0, intUserId)
+    End Sub
+
+    <Fact>
+    Public Sub MenuShowsOnlyTheScreensTheGroupMayView()
+        UseGroupWithOneScreen()
+        Using frmMainWindow As New frmMain
+            frmMainWindow.BuildMenu()
+            Dim lstMenus = frmMainWindow.mnuMain.Items.Cast(Of ToolStripMenuItem).ToList
+            Assert.Equal({"Settings", "Session"}, lstMenus.Select(Function(m) m.Text))
+            Assert.Equal({"Application Settings"}, lstMenus(0).DropDownItems.Cast(Of ToolStripItem).Select(Function(m) m.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MenuItemOpensItsScreenWithTheRightsOfItsRowAndOnlyOnce()
+        UseGroupWithOneScreen()
+        Using frmMainWindow As New frmMain
+            frmMainWindow.Show()
+            Dim mnuItem As ToolStripMenuItem = CType(frmMainWindow.mnuMain.Items(0), ToolStripMenuItem).DropDownItems(0)
+            mnuItem.PerformClick()
+            Pump(500)
+            Assert.Equal("10101", strFormAccess)
+            Assert.IsType(Of ApplicationSettings)(Assert.Single(frmMainWindow.MdiChildren))
+            mnuItem.PerformClick()
+            Pump(200)
+            Assert.Single(frmMainWindow.MdiChildren)
+            Assert.Empty(lstMessages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryMenuItemOfTheAdministratorOpensItsScreen()
+        strDBPath = TestDatabases.CreateDatabases()
+        intGroupId = 1
+        Dim lstErrors As New List(Of String)
+        Dim objHandler As New Threading.ThreadExceptionEventHandler(Sub(s, e) lstErrors.Add(e.Exception.ToString))
+        AddHandler Application.ThreadException, objHandler
+        Using frmMainWindow As New frmMain
+            frmMainWindow.Show()
+            Dim lstItems = frmMainWindow.mnuMain.Items.Cast(Of ToolStripMenuItem).Where(Function(m) m.Text <> "Session").
+                SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripMenuItem)).ToList
+            Assert.Equal(17, lstItems.Count)
+            For Each mnuItem In lstItems
+                mnuItem.PerformClick()
+                Pump(400)
+            Next
+            Assert.Equal(17, frmMainWindow.MdiChildren.Length)
+        End Using
+        RemoveHandler Application.ThreadException, objHandler
+        Assert.Empty(lstErrors)
+        Assert.Empty(lstMessages)
+    End Sub
+
+    <Fact>
+    Public Sub IdleUserIsLoggedOutAndAudited()
+        strDBPath = TestDatabases.CreateDatabases()
+        Assert.True(New frmLogin().Login("admin", "Admin@123"))
+        intLogOutTime = 1
+        Dim frmMainWindow As New frmMain
+        frmMainWindow.Show()
+        Pump(2500)
+        Assert.Equal(1, intLoginDialogs)
+        Assert.True(frmMainWindow.IsDisposed)
+        Assert.Contains("User Auto Logged Out Successfully", AuditEvents())
+    End Sub
+End Class
