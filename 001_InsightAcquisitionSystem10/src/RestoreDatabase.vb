@@ -44,9 +44,9 @@ Public Class RestoreDatabase
             .CheckPathExists = True
             .Title = "Select Database File"
             If rdoTransaction.Checked Then
-                ' The pattern is the database name with ".db" removed, plus "*.bak". For example,
-                ' "Data.db" gives "Data*.bak". Every ".db" in the name is removed.
-                .Filter = "Database Files | " & strTransDBName.Replace(".db", String.Empty) & "*.bak"
+                ' The pattern is the name BackUpDatabase gives the transaction backup; the others
+                ' are the database name with ".db" removed, plus "*.bak".
+                .Filter = "Database Files | TansactionDB_*.bak"
             ElseIf rdoConfig.Checked Then
                 .Filter = "Database Files | " & strConfigDBName.Replace(".db", String.Empty) & "*.bak"
             ElseIf rdoMaster.Checked Then
