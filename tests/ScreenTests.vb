@@ -13,8 +13,10 @@ Public Class ScreenTests
     Private ReadOnly lstMessages As New List(Of String)
     Private strAnswer As String = "Yes"             ' the button pressed on a Yes/No message box
     Private strSignPassword As String = "Admin@123"  ' typed into the e-signature
-    Private strPick As String                        ' the file to open, or the login to pick in the search
+    Private strPick As String                        ' the login to pick in the search
+    Private ReadOnly qFiles As New Queue(Of String)   ' what to type into each file dialog in turn
     Private lstDialogFiles As List(Of String)         ' what the file dialog listed
+    Private intDialogTicks As Integer
     Private WithEvents tmrAnswer As New Timer With {.Interval = 100, .Enabled = True}
 
     Public Sub New()
@@ -49,8 +51,10 @@ Public Class ScreenTests
                 grdFound.CurrentCell = grdFound.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(2).Value = strPick).Cells(1)
                 frmTop.BeginInvoke(New Action(AddressOf CType(frmTop, Search_Form).cmdSelect.PerformClick))
             Case "DialogForm"
+                intDialogTicks += 1
+                If intDialogTicks Mod 10 <> 0 Then Exit Sub ' a second for Mono's thumbnail thread to finish
                 lstDialogFiles = frmTop.Controls.OfType(Of ListView).First.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList
-                frmTop.Controls.OfType(Of ComboBox).First(Function(c) c.Text = "").Text = strPick
+                frmTop.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = qFiles.Dequeue
                 lstButtons.First(Function(b) b.Text = "Open").PerformClick()
         End Select
     End Sub
@@ -80,7 +84,7 @@ Public Class ScreenTests
     End Function
 
     Private Shared Sub Pick(ByVal cmbList As ComboBox, ByVal strText As String)
-        cmbList.SelectedIndex = cmbList.FindStringExact(strText)
+        cmbList.SelectedIndex = cmbList.Items.Cast(Of Object).ToList.FindIndex(Function(o) cmbList.GetItemText(o) = strText)
     End Sub
 
     <Fact>
@@ -114,6 +118,215 @@ Public Class ScreenTests
         Assert.Equal("N|111,444|Y|a@x.com,b@x.org", Config("SELECT SMSOption || '|' || SMSNo || '|' || EmailOption || '|' || EmailAddress FROM ApplicationSetup"))
         Assert.Equal({"111", "444", "", "", ""}, {frmUsers.txtMobileNo1.Text, frmUsers.txtMobileNo2.Text, frmUsers.txtMobileNo3.Text, frmUsers.txtMobileNo4.Text, frmUsers.txtMobileNo5.Text})
         Assert.Equal({"SMS Option Changed From Enabled To DISABLED", "Mobile No 2 222 Removed", "Email Address 2 b@x.org Added", "Mobile No 3 333 Removed"}, Audit())
+    End Sub
+
+    <Fact>
+    Public Sub UserMasterAddsAUserWhosePasswordWithAQuoteLogsIn()
+        Dim frmUsers = Shown(Of UserMaster)(800)
+        Dim objBar As ucToolBar = frmUsers.frmtoolBar
+        Assert.Equal({"ARE YOU SURE YOU WANT TO DISCARD CHANGES"}, Click(objBar.cmdAdd))
+        frmUsers.txtUserName.Text = "Operator One" : frmUsers.txtLoginName.Text = "ADMIN" : frmUsers.txtUserPassword.Text = "weakpass1"
+        frmUsers.txtPwdFrequency.Text = "30" : frmUsers.cmbUserGroupId.SelectedIndex = 0
+        Assert.Equal({"PLEASE ENTER COMPLEX PASSWORD"}, Click(objBar.cmdSave))
+        frmUsers.txtUserPassword.Text = "O'Neil#2024"
+        Assert.Equal({"LOGIN NAME ALREADY EXIST"}, Click(objBar.cmdSave))
+        frmUsers.txtLoginName.Text = "op1"
+        Assert.Equal({"RECORDS SAVED SUCCESSFULLY"}, Click(objBar.cmdSave))
+        Assert.Equal("Operator One|1|30|0", Config("SELECT UserName || '|' || UserGroupId || '|' || PasswordFrequency || '|' || UserStatus FROM Users WHERE LoginName = 'op1'"))
+        Assert.True(CheckLoginPassword("op1", "O'Neil#2024"))
+        Assert.Equal({"New User op1 Added Successfully"}, Audit())
+    End Sub
+
+    <Fact>
+    Public Sub UserMasterFindsStepsEditsLocksAndDeletesUsers()
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "INSERT INTO Users (UserName, LoginName, UserPassword, UserGroupId, PasswordFrequency, UserStatus) VALUES ('Beta', 'beta', '" & clsCryptography.Encrypt("Beta@1234") & "', 1, 30, 0)")
+        Dim frmUsers = Shown(Of UserMaster)(800)
+        Dim objBar As ucToolBar = frmUsers.frmtoolBar
+        strPick = "beta"
+        Assert.Equal({"ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE "}, Click(objBar.cmdFind))
+        Assert.Equal({"2", "Beta", "beta", "Beta@1234"}, {frmUsers.txtRecordId.Text, frmUsers.txtUserName.Text, frmUsers.txtLoginName.Text, frmUsers.txtUserPassword.Text})
+        For Each objStep In {(objBar.cmdFirst, "1"), (objBar.cmdNext, "2"), (objBar.cmdPrevious, "1"), (objBar.cmdLast, "2")}
+            Click(objStep.Item1)
+            Assert.Equal(objStep.Item2, frmUsers.txtRecordId.Text)
+        Next
+        frmUsers.txtUserName.Text = "Beta Two" : frmUsers.txtUserPassword.Text = "Gamma#987"
+        For Each objStatus In {(frmUsers.optBlock, 2L), (frmUsers.optActive, 0L), (frmUsers.optNotActive, 1L)}
+            objStatus.Item1.Checked = True
+            Assert.Equal({"RECORDS SAVED SUCCESSFULLY"}, Click(objBar.cmdSave))
+            Assert.Equal(objStatus.Item2, Config("SELECT UserStatus FROM Users WHERE UserId = 2"))
+        Next
+        Assert.Equal("Beta Two|" & clsCryptography.Encrypt("Gamma#987") & "|", Config("SELECT UserName || '|' || UserPassword || '|' || LastPasswordChange FROM Users WHERE UserId = 2"))
+        Click(objBar.cmdFirst)
+        Assert.Equal({"CANNOT EDIT ADMINISTRATOR ACCOUNT"}, Click(objBar.cmdSave))
+        Assert.Equal({"CANNOT DELETE ADMIN USER"}, Click(objBar.cmdDelete))
+        Click(objBar.cmdLast)
+        Assert.Equal({"ARE YOU SURE YOU WANT TO DELETE RECORD", "RECORD DELETED SUCCESSFULLY"}, Click(objBar.cmdDelete))
+        Assert.Equal(0L, Config("SELECT COUNT(*) FROM Users WHERE UserId = 2"))
+        Assert.Equal({"User Name Changed From Beta To Beta Two", "Login Name beta Password Changed", "Login Name beta Status Changed From Active To Blocked",
+                      "Login Name beta Status Changed From Blocked To Active", "Login Name beta Status Changed From Active To Not Active", "User beta Deleted"}, Audit())
+    End Sub
+
+    <Fact>
+    Public Sub ApplicationSettingsSavesTheFieldsFontsFormatsAndLogo()
+        Dim strLogo As String = Path.Combine(Application.StartupPath, "Logo", "Logo_L.jpg")
+        Dim bytLogo() As Byte = If(File.Exists(strLogo), File.ReadAllBytes(strLogo), Nothing)
+        Dim frmSettings = Shown(Of ApplicationSettings)(2500)
+        Assert.Equal({"Demo Company", "dd/MM/yyyy HH:mm:ss"}, {frmSettings.txtCompanyName.Text, frmSettings.lblLogDateTimeFormat.Text})
+        frmSettings.txtDepartmentName.Text = " "
+        Assert.Equal({"PLEASE ENTER DEPARTMENT NAME."}, Click(frmSettings.cmdSave))
+        frmSettings.txtDepartmentName.Text = "QC" : frmSettings.txtCompanyName.Text = "Acme"
+        Pick(frmSettings.cmbUserLockCount, "5") : Pick(frmSettings.cmbAutoLogoutTime, "15") : Pick(frmSettings.cmbHeaderCellBgColor, "Yellow")
+        Pick(frmSettings.cmbDD, "yyyy") : Pick(frmSettings.cmbDDSP, "-") : Pick(frmSettings.cmbMM, "MM") : Pick(frmSettings.cmbYYYY, "dd") : Pick(frmSettings.cmbTime, "HH:mm")
+        frmSettings.dtpBackupTime.Value = Today.AddHours(22.5)
+        frmSettings.cmdCompanyFont.PerformClick()
+        Dim ucFont As ucFonts = frmSettings.Controls.OfType(Of ucFonts).Single
+        ucFont.nudFontSize.Value = 20 : ucFont.chkBold.Checked = False
+        ucFont.cmdOk.PerformClick()
+        Using bmpLogo As New Bitmap(400, 300)
+            bmpLogo.Save(strDBPath & "logo.png", Imaging.ImageFormat.Png)
+            qFiles.Enqueue(strDBPath & "logo.png")
+        End Using
+        frmSettings.chkDisplayLogo.Checked = True
+        Assert.Equal({"ARE YOU SURE YOU WANT TO UPDATE LOGO"}, Click(frmSettings.cmdBrowseLogo))
+        Using imgLogo As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(strLogo)))
+            Assert.Equal(New Size(67, 50), imgLogo.Size)
+        End Using
+        If bytLogo Is Nothing Then File.Delete(strLogo) Else File.WriteAllBytes(strLogo, bytLogo)
+        Assert.Equal({"APPLICATION SETUP UPDATED SUCCESSFULLY"}, Click(frmSettings.cmdSave))
+        Assert.Equal("Acme|QC|1|5|15|Yellow|yyyy-MM-dd HH:mm|Helvetica,20,Regular,Black", Config("SELECT CompanyName || '|' || DepartmentName || '|' || VisibleLogo || '|' || PasswordLockCount || '|' || SystemAutoLogoutTime || '|' || HeaderCellBgColor || '|' || LogDateTimeFormat || '|' || CompanyFont FROM ApplicationSetup"))
+        Assert.EndsWith(" 22:30:00", Config("SELECT BackupTime FROM ApplicationSetup"))
+        Assert.Equal({"Logo Changed", "Company Name Changed From Demo Company To Acme", "Department Name Changed From Quality Assurance To QC", "Logo Visibility Changed From No To Yes",
+                      "User Lock Count Changed From 3 To 5", "Auto Logout Time Changed From 60 To 15", "Auto Backup Time Changed From 23:00:00 To 22:30:00", "Header Cell Bg Color Changed From LightGray To Yellow",
+                      "Data Log Date Time Format Changed From dd/MM/yyyy HH:mm:ss To yyyy-MM-dd HH:mm", "Company Name Font Changed"}, Audit())
+    End Sub
+
+    <Fact>
+    Public Sub SmsCommConfigTestsThePortAndTheGatewayAndSavesTheSettings()
+        Dim strOut As String = AppDomain.CurrentDomain.BaseDirectory, strDirectory As String = Environment.CurrentDirectory
+        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        objListener.Start() : Dim intPort As Integer = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port : objListener.Stop()
+        Dim objGateway = Process.Start(New ProcessStartInfo("mono", strOut & "SmsGateway.exe " & intPort & " OK " & strDBPath & "gateway.txt") With {.UseShellExecute = False})
+        Dim objModem = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & strDBPath & "COM9 EXEC:""mono " & strOut & "GsmModem.exe " & strDBPath & "modem.txt""") With {.UseShellExecute = False})
+        Environment.CurrentDirectory = strDBPath ' Mono opens port COM9 as the file ./COM9
+        Try
+            Dim frmSms = Shown(Of SMS_Comm_Config)(2000)
+            Assert.True(frmSms.optSMS_URL.Checked)
+            frmSms.txtSmsResponse.Text = ""
+            Assert.Equal({"PLEASE ENTER SMS RESPONSE"}, Click(frmSms.cmdUpdate))
+            Dim strUrl As String = "http://localhost:" & intPort & "/send?to={MobileNo}&text={Message}"
+            frmSms.txtSMSURL.Text = strUrl : frmSms.txtSmsResponse.Text = "Queued" : frmSms.txtMobileNo.Text = "9990001111"
+            Assert.Equal({"ERROR SENDING SMS" & vbNewLine & "OK"}, Click(frmSms.cmdSendSMS))
+            frmSms.txtSmsResponse.Text = "OK"
+            Assert.Equal({"SMS SENT SUCCESSFULLY"}, Click(frmSms.cmdSendSMS))
+            Assert.Equal("to=9990001111" & vbTab & "text=TESTS SMS FROM " & strApplicationName, File.ReadAllLines(strDBPath & "gateway.txt").Last)
+            frmSms.optGSM_Modem.Checked = True : Pick(frmSms.cmbCommPort, "COM9")
+            Assert.Equal({"COMM PORT CONNECTED SUCCESSFULLY"}, Click(frmSms.cmdCommPort))
+            Assert.Equal({"RECORD UPDATED SUCCESSFULLY"}, Click(frmSms.cmdUpdate))
+            Assert.Equal("G|COM9|9600|" & strUrl & "|OK", Config("SELECT SMSType || '|' || CommPort || '|' || BaudRate || '|' || SMSURL || '|' || SMSResponse FROM SMS_Settings"))
+            Assert.Equal({"SMS Source Changed From URL To GSM", "Communication Port Changed From COM8 To COM9",
+                          "SMS URL Changed From http://localhost:8025/send?to={MobileNo}&text={Message} To " & strUrl}, Audit())
+        Finally
+            Environment.CurrentDirectory = strDirectory
+            objGateway.Kill() : objModem.Kill()
+        End Try
+    End Sub
+
+    Private Sub AddEquipment(Optional ByVal strMore As String = "")
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "INSERT INTO Equipments (EquipmentId, EquipmentName, DeviceTypeGroup) VALUES (1, 'ILOG-1', 'ILOG'), (2, 'ILOG-2', 'ILOG');" & strMore)
+    End Sub
+
+    <Fact>
+    Public Sub EmailSmsConfigSavesTheTickedAlarmsAfterTheSignature()
+        AddEquipment()
+        Dim frmAlarms = Shown(Of Email_SMS_Config)(2500)
+        Dim grdAlarms As DataGridView = frmAlarms.grdAlarmCode
+        Assert.Equal({"HIGH TEMPERATURE", "LOW TEMPERATURE", "SENSOR FAULT"}, grdAlarms.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value))
+        grdAlarms.Rows(0).Cells(3).Value = True : grdAlarms.Rows(1).Cells(4).Value = True
+        strSignPassword = "wrong"
+        Assert.Equal({"INVALID LOGIN PASSWORD"}, Click(frmAlarms.cmdSave))
+        Assert.Equal(0L, Config("SELECT COUNT(*) FROM Equipment_SMS_Email"))
+        strSignPassword = "Admin@123"
+        Assert.Equal({"DATA SAVE SUCCESSFULLY"}, Click(frmAlarms.cmdSave))
+        Assert.Equal("1,1,1,1,0;1,2,2,0,1", Config("SELECT group_concat(EquipmentId || ',' || AlarmLookupId || ',' || AlarmCode || ',' || SMSStatus || ',' || EmailStatus, ';') FROM Equipment_SMS_Email"))
+        Assert.Equal({"ILOG-1|HIGH TEMPERATURE||SMS Enabled|checked", "ILOG-1|LOW TEMPERATURE||Email Enabled|checked"},
+                     Audit("Equipments_AuditTrail", "EquipmentName || '|' || Parameter || '|' || OldValue || '|' || NewValue || '|' || Comments"))
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentsParameterSavesTheTickedRowsAfterTheSignature()
+        AddEquipment("INSERT INTO Equipments_Parameter (EquipmentId, ParameterName, ParameterCode, ParameterResolution, ParameterUnit, ParameterColor, ParameterAxis) VALUES (1, 'Temperature 1', 'T1', 1, 'C', 'Blue', 'P'), (1, 'Humidity 1', 'H1', 1, '%', 'Green', 'S')")
+        Dim frmParameters = Shown(Of Equipments_Parameter)(2500)
+        Dim ucRows = frmParameters.pnlParameter.Controls.OfType(Of uc_Parameter).ToList
+        Assert.Equal({"Temperature 1", "Humidity 1"}, ucRows.Select(Function(u) u.txtParameterName.Text))
+        Assert.Equal({"SELECT ATLEAST ONE RECORD"}, Click(frmParameters.cmdSave))
+        ucRows(0).chkParameter.Checked = True : ucRows(0).txtParameterName.Text = " "
+        Assert.Equal({"PLEASE ENTER PARAMETER NAME."}, Click(frmParameters.cmdSave))
+        ucRows(0).txtParameterName.Text = "Chamber" : Pick(ucRows(0).cmbParameterColor, "Red") : Pick(ucRows(0).cmbParameterAxis, "Secondary")
+        Assert.Equal({"RECORD UPDATED SUCCESSFULLY"}, Click(frmParameters.cmdSave))
+        Assert.Equal("Chamber,Red,S,1;Humidity 1,Green,S,1", Config("SELECT group_concat(ParameterName || ',' || ParameterColor || ',' || ParameterAxis || ',' || ParameterResolution, ';') FROM Equipments_Parameter"))
+        Assert.Equal({"Temperature 1 Parameter Name Change|Temperature 1|Chamber|checked", "Temperature 1 Parameter Graph Color Change|Blue|Red|checked", "Temperature 1 Parameter Axis Change|Primary|Secondary|checked"},
+                     Audit("Equipments_AuditTrail", "Parameter || '|' || OldValue || '|' || NewValue || '|' || Comments"))
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentsRtcQueuesTheSyncAndReportsWhatTheDevicesDid()
+        AddEquipment()
+        Dim frmRtc = Shown(Of Equipments_RTC)(500)
+        Assert.Equal({"PLEASE SELECT EQUIPMENTS"}, Click(frmRtc.cmdSyncRTC))
+        frmRtc.chkEquipmentName.SetItemChecked(0, True) : frmRtc.chkEquipmentName.SetItemChecked(1, True)
+        frmRtc.tmrWriteStatus.Interval = 500
+        For Each objCase In {("'F'", "FAILED TO SYNC RTC, PLEASE TRY AGAIN"), ("'D'", "RTC SYNC SUCCESSFULL")}
+            Assert.Equal({"RTC SYNC COMMAND INTIALISED"}, Click(frmRtc.cmdSyncRTC))
+            Assert.False(frmRtc.Enabled)
+            Assert.Equal("1=P,2=P", Config("SELECT group_concat(EquipmentId || '=' || WriteStatus) FROM Equipments_Write"))
+            ' What the service does once it has written the clock (D) or not reached the device (F).
+            TestDatabases.RunScript(strDBPath & strConfigDBName, "UPDATE Equipments_Write SET WriteStatus = CASE EquipmentId WHEN 1 THEN 'D' ELSE " & objCase.Item1 & " END")
+            lstMessages.Clear()
+            Pump(5000, Function() frmRtc.Enabled)
+            Pump(300)
+            Assert.Equal({objCase.Item2}, lstMessages)
+        Next
+        Assert.Equal({"ILOG-1 RTC", "ILOG-2 RTC", "ILOG-1 RTC", "ILOG-2 RTC", "ILOG-1 RTC Sync", "ILOG-2 RTC Sync"}, Audit("Equipments_AuditTrail", "EquipmentName || ' ' || Parameter"))
+    End Sub
+
+    <Fact>
+    Public Sub AboutUsShowsTheVendorAndCreatesCompanyInfoWhenMissing()
+        Dim frmAbout = Shown(Of AboutUs)(300)
+        Assert.Equal({"Sample Vendor Pvt. Ltd.", "www.vendor.example"}, {frmAbout.lblCompanyName.Text, frmAbout.lblWeb.Text})
+        Assert.EndsWith("1.0.0.1", frmAbout.lblApplicationVersion.Text)
+        Assert.Equal({"ARE YOU SURE YOU UPDATE VERSION", "APPLICATION IS ALREADY UPDATED"}, Click(frmAbout.cmdUpdateVersion))
+        frmAbout.Dispose()
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "DROP TABLE Company_Info")
+        frmAbout = Shown(Of AboutUs)(500)
+        Assert.Equal("APPLICATION REQUIRES AN UPDATE. PLEASE UPDATE VERSION", frmAbout.lblVersion.Text)
+        Assert.Equal({"ARE YOU SURE YOU UPDATE VERSION", "VERSION UPDATED SUCESSUFULLY"}, Click(frmAbout.cmdUpdateVersion))
+        Assert.Equal("Sample Vendor Pvt. Ltd.|1.0.0.1", Config("SELECT CompanyName || '|' || DB_Version FROM Company_Info"))
+        Assert.Equal(10L, Config("SELECT COUNT(*) FROM pragma_table_info('Reports_Query') WHERE name LIKE 'Where%Bracket_'"))
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseBackupWritesBothDatabasesWhichRestoreFillsTheArchiveFrom()
+        Dim strFolder As String = strDBPath & "backup", strDay As String = "_" & Today.Day & "_" & Today.Month & "_" & Today.Year & ".bak"
+        TestDatabases.RunScript(strDBPath & strTransDBName, "INSERT INTO BatchMaster (BatchNo) VALUES ('B-77')")
+        Dim frmBackup = Shown(Of DatabaseBackup)(300)
+        Assert.Equal({"PLEASE SELECT BACKUP PATH."}, Click(frmBackup.cmdBackupDB))
+        frmBackup.txtPath.Text = strFolder
+        Assert.Equal({"DATABASE HAS BEEN SUCCESSFULLY BACKED UP."}, Click(frmBackup.cmdBackupDB))
+        Assert.Equal({"Config_DB.db" & strDay, "TansactionDB" & strDay}, Directory.GetFiles(strFolder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+        For Each objCase In {("R", "/TansactionDB"), ("A", "/Config_DB.db")}  ' a transaction backup as Config, a config backup as archive
+            strAuditTrailhdnType = objCase.Item1
+            Dim frmRestore = Shown(Of RestoreDatabase)(300)
+            frmRestore.rdoConfig.Checked = objCase.Item1 = "R"
+            frmRestore.txtPath.Text = strFolder & objCase.Item2 & strDay
+            Assert.Equal({"WRONG DATABASE HAS BEEN SELECTED. PLEASE SELECT APPROPRIATE DATABASE"}, Click(frmRestore.cmdRestoreDB))
+        Next
+        Dim frmArchive As RestoreDatabase = Application.OpenForms.OfType(Of RestoreDatabase).Last
+        qFiles.Enqueue(strFolder) : qFiles.Enqueue("TansactionDB" & strDay)
+        Click(frmArchive.cmdSelectPath)
+        Assert.Equal({"TansactionDB" & strDay}, lstDialogFiles)
+        Assert.Equal({"ARCHIVE DATABASE HAS BEEN RESTORED SUCCESSFULLY."}, Click(frmArchive.cmdRestoreDB))
+        Assert.Equal("B-77", TestDatabases.Scalar(strDBPath & strTransArchiveDBName, "SELECT BatchNo FROM BatchMaster"))
+        Assert.Equal({"Database Backup Done Scuessfully", "Archive Database Has Been Restored Successfully"}, Audit())
     End Sub
 
     Private Function Config(ByVal strSql As String) As Object

@@ -70,7 +70,7 @@ Public Class ApplicationSettings
 
             With MyDisplayDataSet
                 If .Tables(0).Rows.Count > 0 Then
-                    sLogo = Application.StartupPath & "\Logo\" & "Logo_L.jpg"
+                    sLogo = Path.Combine(Application.StartupPath, "Logo", "Logo_L.jpg")
                     ' This key is the WHERE value for both the pre-read and the UPDATE in cmdSave.
                     hdnRecordKeyId.Text = .Tables(0).Rows(0).Item("ApplicationSetupId").ToString & ""
                     txtCompanyName.Text = .Tables(0).Rows(0).Item("CompanyName").ToString & ""
@@ -386,7 +386,7 @@ Public Class ApplicationSettings
         If MsgBox("ARE YOU SURE YOU WANT TO UPDATE LOGO", MsgBoxStyle.YesNo, strApplicationName) = MsgBoxResult.No Then Exit Sub
         Dim OpenFileDialog1 As New OpenFileDialog
         Dim sFilePath As String
-        sFilePath = Application.StartupPath & "\Logo\" & "Logo_L.jpg"
+        sFilePath = Path.Combine(Application.StartupPath, "Logo", "Logo_L.jpg")
         With OpenFileDialog1
             .ShowDialog()
             Try

@@ -356,7 +356,6 @@ Public NotInheritable Class Email_SMS_Config
             textboxcolm.HeaderText = ""
             textboxcolm.DataPropertyName = "AlarmLookupId"
             ' This column is hidden but still needed, because save reads the alarm id from cell 0.
-            textboxcolm.Width = 0
             textboxcolm.Visible = False
             Call grdAlarmCode.Columns.Add(textboxcolm)
 
@@ -365,7 +364,6 @@ Public NotInheritable Class Email_SMS_Config
             textboxcolm.DataPropertyName = "AlarmCode"
             ' This column is hidden but still needed, because save reads the alarm code from cell
             ' 1 for inserts.
-            textboxcolm.Width = 0
             textboxcolm.Visible = False
             Call grdAlarmCode.Columns.Add(textboxcolm)
 
