@@ -4,7 +4,7 @@ set -uo pipefail
 cd "$(dirname "$0")/.."
 dotnet build tests/Tests.vbproj -nologo -v q || exit 1
 log=$(mktemp)
-MONO_IOMAP=all xvfb-run -a mono out/xunit.console.exe out/Tests.dll -noappdomain -parallel none 2>&1 | tee "$log"
+MONO_IOMAP=all LD_PRELOAD="$PWD/out/libptyshim.so" xvfb-run -a mono out/xunit.console.exe out/Tests.dll -noappdomain -parallel none 2>&1 | tee "$log"
 rc=${PIPESTATUS[0]}
 total=$(grep -oP 'Total: \K[0-9]+' "$log" | tail -1); failed=$(grep -oP 'Failed: \K[0-9]+' "$log" | tail -1)
 errors=$(grep -oP 'Errors: \K[0-9]+' "$log" | tail -1); skipped=$(grep -oP 'Skipped: \K[0-9]+' "$log" | tail -1)

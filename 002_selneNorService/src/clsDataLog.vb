@@ -6,6 +6,7 @@ Imports System.Data.OleDb
 Imports System.Data.Odbc
 Imports System.Data.DataTableExtensions
 Imports System.Math
+Imports System.Data.SQLite
 
 ''' <summary>
 ''' Polls each configured device over Modbus, stores its log records in the transaction database and
@@ -120,6 +121,16 @@ Public Class clsDataLog
     ''' </summary>
     Public Sub PollEquipment()
         While (True)
+            PollPass()
+            Delay(1)
+        End While
+    End Sub
+
+    ''' <summary>
+    ''' One pass over the equipment list: for each equipment that answers, the pending RTC write,
+    ''' the real-time values and the stored logs.
+    ''' </summary>
+    Friend Sub PollPass()
             MyEquipmentDataSet = GetEquipmentDetails()
             Try
                 For intRow = 0 To MyEquipmentDataSet.Tables(0).Rows.Count - 1
@@ -149,6 +160,8 @@ Public Class clsDataLog
 
                     UpdateEquipmentOnlineStatus(0, MyEquipmentDataSet.Tables(0).Rows(intRow)("EquipmentId"), "", "Online", "D")
                     UpdateEquipmentWrite("Status", "ONLINE", MyEquipmentDataSet.Tables(0).Rows(intRow)("EquipmentId"), "-")
+                    WriteEquipmentRTC(MyEquipmentDataSet.Tables(0).Rows(intRow)("CommunicationId"), MyEquipmentDataSet.Tables(0).Rows(intRow)("EquipmentId").ToString)
+                    UpdateReatimeValues(MyEquipmentDataSet.Tables(0).Rows(intRow)("CommunicationId"), MyEquipmentDataSet.Tables(0).Rows(intRow)("EquipmentId").ToString, MyEquipmentDataSet.Tables(0).Rows(intRow)("DeviceTypeGroup").ToString, intRow)
                     ' Stored logs are read only for groups containing ILOG or AC. Contains also
                     ' matches longer group names that hold these letters.
                     If MyEquipmentDataSet.Tables(0).Rows(intRow)("DeviceTypeGroup").ToString.Contains("ILOG") Or
@@ -161,9 +174,6 @@ Public Class clsDataLog
             Catch ex As Exception
                 WriteErrorLogFile(ex.Message, "POLL EQUIPMENT")
             End Try
-
-            Delay(1)
-        End While
     End Sub
 
     ''' <summary>
@@ -185,10 +195,11 @@ Public Class clsDataLog
             For j = 0 To MyTempDataTable.Rows.Count - 1
 
                 Delay(0.08)
-                ReDim dblRegValue(1)
 
-                ' TRY UP TO THREE TIMES
+                ' TRY UP TO THREE TIMES; a failed read sets the array to Nothing, so each try
+                ' gets a new one.
                 For k = 1 To 3
+                    ReDim dblRegValue(1)
                     objModBus.ReadInputRegister(intDeviceId, MyTempDataTable.Rows(j)("CommunicationAddress"), 1, dblRegValue)
                     If Not dblRegValue Is Nothing Then
                         Exit For
@@ -435,6 +446,7 @@ Public Class clsDataLog
         Dim strReturnValue As String = String.Empty
 
         strQuery = String.Empty
+        strQuery1 = String.Empty
 
         Dim strHexaValue As String
 
@@ -546,7 +558,6 @@ Public Class clsDataLog
                 strQuery = String.Empty
                 strEventQuery = String.Empty
                 strEventValue = String.Empty
-                strQuery1 = String.Empty
 
                 For j = 0 To MyTempDataTable.Rows.Count - 1
 
@@ -1008,6 +1019,42 @@ Public Class clsDataLog
     Private Function ReadAlarmLogCount(ByVal strEquipmentId As String) As Integer()
 
     End Function
+
+    ''' <summary>
+    ''' First of the six holding registers of the device clock, written in RTC() order.
+    ''' </summary>
+    Public Const intRTCRegister As Integer = 100
+
+    ''' <summary>
+    ''' Writes RTC() to the clock of an equipment with pending 'RTC' rows in Equipments_Write and
+    ''' marks them 'D' (done) or 'F' (failed).
+    ''' </summary>
+    Private Sub WriteEquipmentRTC(ByVal intDeviceId As Integer, ByVal strEquipmentId As String)
+        Try
+            Using objConnection As New SQLiteConnection("data source =" & strDBPath & strConfigDBName & ";Password =" & strDBPassword)
+                objConnection.Open()
+                Dim objCommand As New SQLiteCommand("SELECT COUNT(*) FROM Equipments_Write WHERE ActionType='RTC' AND WriteStatus='P' AND EquipmentId=@EquipmentId", objConnection)
+                objCommand.Parameters.AddWithValue("@EquipmentId", strEquipmentId)
+                If objCommand.ExecuteScalar() = 0 Then Exit Sub
+
+                Dim bytClock() As Byte = RTC()
+                Dim shtClock(5) As Short
+                Dim strStatus As String = "F"
+                If Not bytClock Is Nothing Then
+                    For i As Integer = 0 To 5
+                        shtClock(i) = bytClock(2 * i) * 256 + bytClock(2 * i + 1)
+                    Next
+                    If objModBus.WriteInputRegister(intDeviceId, intRTCRegister, 6, shtClock) Then strStatus = "D"
+                End If
+                objCommand.CommandText = "UPDATE Equipments_Write SET WriteStatus=@WriteStatus WHERE ActionType='RTC' AND WriteStatus='P' AND EquipmentId=@EquipmentId"
+                objCommand.Parameters.AddWithValue("@WriteStatus", strStatus)
+                objCommand.ExecuteNonQuery()
+                UpdateServiceDiagnosis(IIf(strStatus = "D", "RTC WRITTEN", "RTC WRITE FAILED") & " FOR EQUIPMENT " & strEquipmentId & " AT " & Date.Now.ToString("dd-MM-yyyy HH:mm:ss"), 1)
+            End Using
+        Catch ex As Exception
+            WriteErrorLogFile(ex.Message, "EQUIPMENT WRITE")
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Builds six 16-bit words in big-endian order, as Modbus sends register data: seconds,
