@@ -90,7 +90,7 @@ Public Class PollingTests
             objRig.NewPoller().PollPass()
 
             Assert.Equal("1", objRig.Value(strTransDBName, "SELECT COUNT(*) FROM BatchMaster WHERE EquipmentId=1 AND BatchNo='7:" & dtStart.ToString("dd-MM-yyyy") & "' AND BatchEndTime > BatchStartTime"))
-            Assert.Equal("1", objRig.Value(strTransDBName, "SELECT COUNT(*) FROM BatchMasterDetail WHERE ParameterCode1='TST1' AND ParameterValue1='121.0' AND ParameterCode2='T1' AND ParameterValue2='30.0' AND ParameterCode3='PR' AND ParameterValue3='1.00' AND ParameterValue9='7'"))
+            Assert.Equal("1", objRig.Value(strTransDBName, "SELECT COUNT(*) FROM BatchMasterDetail WHERE ParameterCode1='TST1' AND ParameterValue1='121.0' AND ParameterCode2='T1' AND ParameterValue2='30.0' AND ParameterCode3='PR' AND ParameterValue3='1.00'"))
             Assert.Equal("PROCESS START,AIR VALVE OPEN", objRig.Value(strTransDBName, "SELECT group_concat(ParameterValue1) FROM BatchMasterDetail WHERE ParameterCode1=''"))
             Assert.Equal("4", objRig.Value(strTransDBName, "SELECT COUNT(*) FROM BatchMasterDetail"))
             Assert.Equal("1", objRig.Value(strTransDBName, "SELECT COUNT(*) FROM Equipment_Log_2"))

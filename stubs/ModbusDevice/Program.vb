@@ -57,8 +57,8 @@ Public Module Program
 
     ''' <summary>
     ''' Registers each slave of the settings in the databases of strFolder, once per slave id: the
-    ''' CommunicationParameter port; an Equipments row (DeviceTypeGroup ILOG or AC, DeviceCode
-    ''' ILOG&lt;channels&gt; or AC, CommunicationId = slave, offline); its Equipments_Parameter rows,
+    ''' CommunicationParameter port; an Equipments row (DeviceTypeGroup = kind, DeviceTypeId and
+    ''' DeviceCode from DeviceType, CommunicationId = slave, offline); its Equipments_Parameter rows,
     ''' copied from DeviceTypeParameter in ParameterGroupNo, ParameterSrNo order (the order
     ''' clsDataLog pairs them in); an Equipment_SMS_Email row for its alarm code when alerts=1; and
     ''' its Equipment_Log_&lt;EquipmentId&gt; table in the Transaction database.
@@ -73,14 +73,13 @@ Public Module Program
             Next
             For Each dicLine In lstSettings.Where(Function(d) d.ContainsKey("slave"))
                 Dim objSim As New SimulatedDevice(dicLine, Now, Sub(s) Return)
-                Dim strCode As String = If(objSim.Kind = "AC", "AC", "ILOG" & objSim.Channels)
+                Dim objType As DataRow = Query(objDevice, "SELECT DeviceTypeId, DeviceCode FROM DeviceType WHERE DeviceTypeGroup=@p0", objSim.Kind).Rows(0)
                 Dim objId = Query(objConfig, "SELECT EquipmentId FROM Equipments WHERE CommunicationId=@p0", objSim.SlaveId).Rows.Cast(Of DataRow).Select(Function(r) r(0)).FirstOrDefault
                 If objId Is Nothing Then
-                    Dim intType As Integer = If(objSim.Kind = "AC", 2, 1)
                     Execute(objConfig, "INSERT INTO Equipments (EquipmentName, EquipmentStatus, CommunicationId, DeviceTypeId, DeviceTypeGroup, DeviceCode, OnlineStatus) VALUES (@p0, 0, @p1, @p2, @p3, @p4, 1)",
-                            objSim.Name, objSim.SlaveId, intType, objSim.Kind, strCode)
+                            objSim.Name, objSim.SlaveId, objType(0), objSim.Kind, objType(1))
                     objId = objConfig.LastInsertRowId
-                    Dim tblParameters As DataTable = Query(objDevice, "SELECT * FROM DeviceTypeParameter WHERE DeviceTypeId=@p0 ORDER BY ParameterGroupNo, ParameterSrNo", intType)
+                    Dim tblParameters As DataTable = Query(objDevice, "SELECT * FROM DeviceTypeParameter WHERE DeviceTypeId=@p0 ORDER BY ParameterGroupNo, ParameterSrNo", objType(0))
                     Dim lstColumns = Query(objConfig, "SELECT * FROM Equipments_Parameter WHERE 0").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).
                         Where(Function(c) c <> "EquipmentId" AndAlso tblParameters.Columns.Contains(c)).ToList
                     For Each objRow As DataRow In tblParameters.Rows
@@ -92,7 +91,7 @@ Public Module Program
                         Dim objLookup = Query(objDevice, "SELECT * FROM DeviceAlarmLookUp WHERE AlarmCode=@p0 AND DeviceTypeGroup LIKE '%' || @p1 || '%'", strCodeNo, objSim.Kind).Rows.Cast(Of DataRow).Select(Function(r) r(0)).FirstOrDefault
                         Execute(objConfig, "INSERT INTO Equipment_SMS_Email (EquipmentId, AlarmLookupId, AlarmCode, SMSStatus, EmailStatus) VALUES (@p0, @p1, @p2, 1, 1)", objId, objLookup, strCodeNo)
                     End If
-                    Console.WriteLine("registered slave {0} as equipment {1} ({2}, {3})", objSim.SlaveId, objId, objSim.Name, strCode)
+                    Console.WriteLine("registered slave {0} as equipment {1} ({2}, {3})", objSim.SlaveId, objId, objSim.Name, objType(1))
                 End If
                 Execute(objTrans, "CREATE TABLE IF NOT EXISTS Equipment_Log_" & CLng(objId) & " (LogDateTime TEXT, " &
                         String.Join(", ", Enumerable.Range(1, 20).Select(Function(n) String.Format("SensorSetValue{0} TEXT, SensorLowerValue{0} TEXT, SensorValue{0} TEXT, SensorUpperValue{0} TEXT", n))) & ")")
