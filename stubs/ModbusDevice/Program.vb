@@ -48,6 +48,9 @@ Public Module Program
                 objPort.Write(bytReply, 0, bytReply.Length)
                 objPort.Flush()
                 If strStatusFile <> "" Then
+                    For Each objDevice In objLink.Devices.Values
+                        objDevice.Tick(Now)
+                    Next
                     File.WriteAllLines(strStatusFile, objLink.Devices.Values.Select(Function(d) String.Format("slave {0} {1} {2}: records={3} clock={4:yyyy-MM-dd HH:mm:ss}{5}",
                         d.SlaveId, d.Kind, d.Name, d.RecordCount, d.Clock(Now), If(objLink.IsStopped(d.SlaveId), " stopped", ""))))
                 End If
