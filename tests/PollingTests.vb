@@ -110,26 +110,33 @@ Public Class PollingTests
     End Sub
 
     <Fact>
-    Public Sub SilentDeviceIsSkippedAndPolledOnTheNextPassWhileAnEmptyCountReadsNothing()
+    Public Sub SilentDeviceAndDamagedRecordFrameAreTriedAgainOnTheNextPassAndAnEmptyCountReadsNothing()
         Using objRig As New DeviceRig("", ILOG, "slave=2 kind=ILOG name=ILOG-02 interval=3600")
-            Dim blnStopped As Boolean = True
-            objRig.Link.IsStopped = Function(id) id = 2 And blnStopped
+            Dim blnFaults As Boolean = True
+            Dim intReads As Integer = 0
+            objRig.Link.IsStopped = Function(id) id = 2 And blnFaults
+            objRig.Link.Fault = Function(bytRequest, bytReply)
+                                    If bytRequest(1) <> 4 Then Return bytReply
+                                    intReads += 1
+                                    Return If(blnFaults, bytReply.Take(bytReply.Length - 3).ToArray, bytReply)
+                                End Function
+            Dim strRows As String = "SELECT (SELECT COUNT(*) FROM Equipment_Log_1) || '|' || (SELECT COUNT(*) FROM Equipment_Log_2)"
             Dim objPoller As clsDataLog = objRig.NewPoller()
             objPoller.PollPass()
-            Assert.Equal("1|0", objRig.Value(strTransDBName, "SELECT (SELECT COUNT(*) FROM Equipment_Log_1) || '|' || (SELECT COUNT(*) FROM Equipment_Log_2)"))
+            Assert.Equal("0|0", objRig.Value(strTransDBName, strRows))
+            Assert.Equal(2, objRig.Link.Devices(1).RecordCount + objRig.Link.Devices(2).RecordCount)
             Assert.Equal("1", objRig.Value(strConfigDBName, "SELECT OnlineStatus FROM Equipments WHERE EquipmentId=2"))
-            Assert.Equal(1, objRig.Link.Devices(2).RecordCount)
 
-            blnStopped = False
-            Dim intReads As Integer = 0
-            objRig.Link.Fault = Function(bytRequest, bytReply)
-                                    If bytRequest(1) = 4 Then intReads += 1
-                                    Return bytReply
-                                End Function
+            blnFaults = False
             objPoller.PollPass()
-            Assert.Equal("1|1", objRig.Value(strTransDBName, "SELECT (SELECT COUNT(*) FROM Equipment_Log_1) || '|' || (SELECT COUNT(*) FROM Equipment_Log_2)"))
-            Assert.Equal(1, intReads)
+            Assert.Equal("1|1", objRig.Value(strTransDBName, strRows))
+            Assert.Equal(0, objRig.Link.Devices(1).RecordCount + objRig.Link.Devices(2).RecordCount)
             Assert.Equal("0", objRig.Value(strConfigDBName, "SELECT OnlineStatus FROM Equipments WHERE EquipmentId=2"))
+
+            intReads = 0
+            objPoller.PollPass()
+            Assert.Equal(0, intReads)
+            Assert.Equal("1|1", objRig.Value(strTransDBName, strRows))
         End Using
     End Sub
 
