@@ -3,6 +3,6 @@
 # that it starts with the equipment they register.
 set -euo pipefail
 root="$(cd "$(dirname "$0")/.." && pwd)"
-"$root/build/stop-service.sh" >/dev/null
 "$root/stubs/devices.sh" start "$@"
+"$root/build/stop-service.sh" >/dev/null
 "$root/build/start-service.sh"
