@@ -13,11 +13,12 @@ start)
   conf="$(realpath "${2:-$root/stubs/devices.conf}")"
   port=$(grep -oP '^\s*port=\K[0-9]+' "$conf")
   dotnet build "$root/stubs/ModbusDevice/ModbusDevice.vbproj" -nologo -v q >/dev/null
-  "$0" stop >/dev/null
-  socat pty,raw,echo=0,link="$out/COM$port" pty,raw,echo=0,link="$out/COM$port.dev" & echo $! >"$out/devices.socat.pid"
+  bash "$0" stop >/dev/null
+  socat pty,raw,echo=0,link="$out/COM$port" pty,raw,echo=0,link="$out/COM$port.dev" </dev/null >>"$out/devices.log" 2>&1 &
+  echo $! >"$out/devices.socat.pid"
   for _ in $(seq 50); do [ -e "$out/COM$port.dev" ] && break; sleep 0.1; done
   mono "$out/ModbusDevice.exe" setup "$conf" "$out/Data/ITH_1_0"
-  nohup mono "$out/ModbusDevice.exe" run "$conf" "$out/COM$port.dev" "$out/ModbusDevice.status" >>"$out/devices.log" 2>&1 &
+  nohup mono "$out/ModbusDevice.exe" run "$conf" "$out/COM$port.dev" "$out/ModbusDevice.status" </dev/null >>"$out/devices.log" 2>&1 &
   echo $! >"$out/devices.pid"
   echo "stand-in devices on $out/COM$port (log: $out/devices.log; stubs/devices.sh status)";;
 stop)

@@ -3,6 +3,6 @@
 # that it starts with the equipment they register.
 set -euo pipefail
 root="$(cd "$(dirname "$0")/.." && pwd)"
-"$root/stubs/devices.sh" start "$@"
-"$root/build/stop-service.sh" >/dev/null
-"$root/build/start-service.sh"
+bash "$root/stubs/devices.sh" start "$@"
+bash "$root/build/stop-service.sh" >/dev/null
+bash "$root/build/start-service.sh"
