@@ -132,6 +132,58 @@ Public Class AppStartTests
     End Sub
 
     <Fact>
+    Public Sub SignatureDialogSetsTheCommentOnlyForTheRightPassword()
+        strDBPath = TestDatabases.CreateDatabases()
+        Assert.True(New frmLogin().Login("admin", "Admin@123"))
+        Using dlgCheck As New LoginCheck
+            dlgCheck.Show()
+            dlgCheck.txtPassword.Text = "Admin@123"
+            dlgCheck.txtComment.Text = "port changed"
+            dlgCheck.cmdOk.PerformClick()
+            Assert.True(chkCheckLogin)
+            Assert.Equal("port changed", strComment)
+
+            dlgCheck.Show()
+            dlgCheck.txtPassword.Text = "wrong"
+            dlgCheck.txtComment.Text = "port changed"
+            dlgCheck.cmdOk.PerformClick()
+            Pump(300)
+            Assert.False(chkCheckLogin)
+            Assert.Equal("", strComment)
+            Assert.Equal({"INVALID LOGIN PASSWORD"}, lstMessages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FoundUsersAreShownAndSteppedThroughWithTheToolBarAsTheRightsAllow()
+        strDBPath = TestDatabases.CreateDatabases()
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "INSERT INTO Users (UserId, UserName, LoginName, UserPassword, UserGroupId, PasswordFrequency, UserStatus) VALUES (2, 'Operator', 'op', '" & clsCryptography.Encrypt("Oper@1234") & "', 1, 30, 0)")
+        strFormAccess = "11100"
+        Using frmMainWindow As New frmMain
+            frmMainWindow.Show()
+            Dim frmUsers As UserMaster = frmMainWindow.OpenForm("UserMaster")
+            Pump(200)
+            Dim objToolBar As ucToolBar = frmUsers.frmtoolBar
+            Assert.Equal({True, True, False, False}, {objToolBar.cmdAdd.Enabled, objToolBar.cmdFind.Enabled, objToolBar.cmdDelete.Enabled, objToolBar.cmdNext.Enabled})
+
+            Dim frmSearch As New Search_Form With {.strFilterParameter = {"Login Name"}, .strFilterParameterColumn = {"LoginName"}, .StrDBName = strConfigDBName,
+                .strSearchQuery = "Select UserId, LoginName From Users", .strSearchOrderBy = "UserId", .frmActiveForm = frmUsers}
+            frmSearch.Show()
+            frmSearch.Timer1.Enabled = True
+            Pump(300)
+            Assert.Equal(2, frmSearch.grdSearch.Rows.Count)
+            frmSearch.cmdSelect.PerformClick()
+            Assert.Equal("admin", frmUsers.txtLoginName.Text)
+            Assert.Equal({"E", "0"}, {objToolBar.strMode, objToolBar.lngRecordIndex.ToString})
+            Assert.Equal({True, False}, {objToolBar.cmdNext.Enabled, objToolBar.cmdDelete.Enabled})
+
+            objToolBar.cmdNext.PerformClick()
+            Assert.Equal("op", frmUsers.txtLoginName.Text)
+            Assert.Equal({False, True}, {objToolBar.cmdNext.Enabled, objToolBar.cmdPrevious.Enabled})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IdleUserIsLoggedOutAndAudited()
         strDBPath = TestDatabases.CreateDatabases()
         Assert.True(New frmLogin().Login("admin", "Admin@123"))

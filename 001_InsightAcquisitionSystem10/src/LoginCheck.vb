@@ -48,13 +48,9 @@ Public Class LoginCheck
             txtComment.Focus()
             Exit Sub
         End If
-        If CheckLoginPassword(txtLoginName.Text.Trim, txtPassword.Text) Then
-            chkCheckLogin = True
-            strComment = txtComment.Text.Trim
-            Me.DialogResult = DialogResult.OK
-        Else
-            Me.DialogResult = DialogResult.Cancel
-        End If
+        chkCheckLogin = CheckLoginPassword(txtLoginName.Text.Trim, txtPassword.Text)
+        strComment = If(chkCheckLogin, txtComment.Text.Trim, String.Empty)
+        Me.DialogResult = If(chkCheckLogin, DialogResult.OK, DialogResult.Cancel)
     End Sub
 
     Private Sub LoginCheck_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
