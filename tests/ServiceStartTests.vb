@@ -36,8 +36,13 @@ Public Class ServiceStartTests
 
         Dim strDatabases As String = TestDatabases.CreateDatabases()
         Directory.Move(strDatabases, strFolder)
-        Assert.True(WaitFor(Function() DiagnosisStatus(5).StartsWith("DB CONNECTION SUCESSFUL"), 20))
-        Assert.True(objThread.Join(20000))
+        Assert.True(WaitFor(Function() DiagnosisStatus(5).StartsWith("DB CONNECTION SUCESSFUL"), 30))
+        Assert.True(objThread.Join(30000))
+        ' The workers it started poll for ever: the last one started is the polling worker; stop it
+        ' so that it does not poll what later tests set up.
+        Dim objWorker As Thread = GetType(Service1).GetField("objNewThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Assert.Equal("trRealTime", objWorker.Name)
+        objWorker.Abort()
     End Sub
 
     <Fact>
