@@ -88,12 +88,22 @@ Module modProjectRelatedFunction
         strSrcTransFilePath = strDBPath & strTransDBName
 
         Try
+
+            ' Removing today's files first lets a second backup on the same day replace them;
+            ' File.Copy without overwrite would throw if the target already existed.
+            If File.Exists(strBackupConfigFilePath) Then
+                File.Delete(strBackupConfigFilePath)
+            End If
+
+            If File.Exists(strBackupTransFilePath) Then
+                File.Delete(strBackupTransFilePath)
+            End If
+
             ' If either source is missing, nothing is copied and False is returned, so the last
-            ' backup time stays unchanged and the check runs again on the next tick. A backup
-            ' made earlier the same day is replaced.
+            ' backup time stays unchanged and the check runs again on the next tick.
             If (File.Exists(strSrcConfigFilePath) And File.Exists(strSrcTransFilePath)) Then
-                File.Copy(strSrcConfigFilePath, strBackupConfigFilePath, True)
-                File.Copy(strSrcTransFilePath, strBackupTransFilePath, True)
+                File.Copy(strSrcConfigFilePath, strBackupConfigFilePath)
+                File.Copy(strSrcTransFilePath, strBackupTransFilePath)
                 BackUpDatabase = True
             Else
                 BackUpDatabase = False
