@@ -15,11 +15,15 @@ Public Class ServiceStartTests
 
     Private Function WaitFor(ByVal fnCondition As Func(Of Boolean), ByVal intSeconds As Integer) As Boolean
         Dim dtEnd As DateTime = Now.AddSeconds(intSeconds)
-        Do Until fnCondition()
+        Do
+            Try
+                If fnCondition() Then Return True
+            Catch ex As Xml.XmlException
+                ' The service rewrites the file while it is read; read it again.
+            End Try
             If Now > dtEnd Then Return False
             Thread.Sleep(200)
         Loop
-        Return True
     End Function
 
     <Fact>
