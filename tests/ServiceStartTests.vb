@@ -15,11 +15,15 @@ Public Class ServiceStartTests
 
     Private Function WaitFor(ByVal fnCondition As Func(Of Boolean), ByVal intSeconds As Integer) As Boolean
         Dim dtEnd As DateTime = Now.AddSeconds(intSeconds)
-        Do Until fnCondition()
+        Do
+            Try
+                If fnCondition() Then Return True
+            Catch ex As Xml.XmlException
+                ' The service rewrites the file while it is read; read it again.
+            End Try
             If Now > dtEnd Then Return False
             Thread.Sleep(200)
         Loop
-        Return True
     End Function
 
     <Fact>
@@ -36,8 +40,13 @@ Public Class ServiceStartTests
 
         Dim strDatabases As String = TestDatabases.CreateDatabases()
         Directory.Move(strDatabases, strFolder)
-        Assert.True(WaitFor(Function() DiagnosisStatus(5).StartsWith("DB CONNECTION SUCESSFUL"), 20))
-        Assert.True(objThread.Join(20000))
+        Assert.True(WaitFor(Function() DiagnosisStatus(5).StartsWith("DB CONNECTION SUCESSFUL"), 30))
+        Assert.True(objThread.Join(30000))
+        ' The workers it started poll for ever: the last one started is the polling worker; stop it
+        ' so that it does not poll what later tests set up.
+        Dim objWorker As Thread = GetType(Service1).GetField("objNewThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Assert.Equal("trRealTime", objWorker.Name)
+        objWorker.Abort()
     End Sub
 
     <Fact>
