@@ -17,6 +17,7 @@ Public Class ScreenTests
     Private ReadOnly qFiles As New Queue(Of String)   ' what to type into each file dialog in turn
     Private lstDialogFiles As List(Of String)         ' what the file dialog listed
     Private intDialogTicks As Integer
+    Private ReadOnly lstDialogs As New HashSet(Of Form)   ' the hidden dialogs, disposed at the end (not left to finalizers)
     Private WithEvents tmrAnswer As New Timer With {.Interval = 100, .Enabled = True}
 
     Public Sub New()
@@ -26,7 +27,7 @@ Public Class ScreenTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         tmrAnswer.Dispose()
-        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).Concat(lstDialogs).ToList
             frmOpen.Dispose()
         Next
     End Sub
@@ -41,11 +42,13 @@ Public Class ScreenTests
                 lstMessages.Add(frmTop.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmTop))
                 lstButtons.First(Function(b) b.Text = strAnswer OrElse b.Text = "OK").PerformClick()
             Case "LoginCheck"
+                lstDialogs.Add(frmTop)
                 Dim frmSign As LoginCheck = frmTop
                 frmSign.txtPassword.Text = strSignPassword
                 frmSign.txtComment.Text = "checked"
                 frmSign.BeginInvoke(New Action(AddressOf frmSign.cmdOk.PerformClick))
             Case "Search_Form"
+                lstDialogs.Add(frmTop)
                 Dim grdFound As DataGridView = CType(frmTop, Search_Form).grdSearch
                 If grdFound.Rows.Count = 0 Then Exit Sub
                 grdFound.CurrentCell = grdFound.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(2).Value = strPick).Cells(1)
