@@ -199,17 +199,16 @@ Public Class Data_Log
                 strBatchId = strBatchId.TrimEnd(CType(",", Char))
 
                 If hdnType.Text = "R" Then
-                    ' Both modes write the same Comments column, so approving replaces the review
-                    ' comment. Quotes are doubled so the text stays inside the SQL literal.
-                    strQuery = "UPDATE BatchMaster set ReviewBy = '" & Replace(strUserName, "'", "''") & "', ReviewDateTime = '" & TranslateDateTime(Now) & "',Comments = '" & Replace(txtComments.Text, "'", "''") & "' where BatchId in (" & strBatchId & ")"
+                    ' Quotes are doubled so the text stays inside the SQL literal.
+                    strQuery = "UPDATE BatchMaster set ReviewBy = '" & Replace(strUserName, "'", "''") & "', ReviewDateTime = '" & TranslateDateTime(Now) & "',ReviewComments = '" & Replace(txtComments.Text, "'", "''") & "' where BatchId in (" & strBatchId & ")"
                 ElseIf hdnType.Text = "A" Then
-                    strQuery = "UPDATE BatchMaster set ApproveBy = '" & Replace(strUserName, "'", "''") & "', ApproveDateTime = '" & TranslateDateTime(Now) & "',Comments = '" & Replace(txtComments.Text, "'", "''") & "' where BatchId in (" & strBatchId & ")"
+                    strQuery = "UPDATE BatchMaster set ApproveBy = '" & Replace(strUserName, "'", "''") & "', ApproveDateTime = '" & TranslateDateTime(Now) & "',ApproveComments = '" & Replace(txtComments.Text, "'", "''") & "' where BatchId in (" & strBatchId & ")"
                 End If
 
                 If UpdateTabelQuery(strQuery, strTransDBName) = 1 Then
-                    MsgBox("DATA REVIEWED SUCCESSFULLY", MsgBoxStyle.Information, strApplicationName)
+                    MsgBox("DATA " & If(hdnType.Text = "A", "APPROVED", "REVIEWED") & " SUCCESSFULLY", MsgBoxStyle.Information, strApplicationName)
                 Else
-                    MsgBox("DATA REVIEWED FAILED", MsgBoxStyle.Information, strApplicationName)
+                    MsgBox("DATA " & If(hdnType.Text = "A", "APPROVED", "REVIEWED") & " FAILED", MsgBoxStyle.Information, strApplicationName)
                 End If
             Else
                 Exit Sub

@@ -574,7 +574,7 @@ Public Class ITextEvents_DataLog
         Dim RightMargin As Single = document.RightMargin
         Dim storelly As Double = writer.GetVerticalPosition(False)
         cb.BeginText()
-        cb.SetFontAndSize(FooterFont.BaseFont, FooterFont.Size)
+        cb.SetFontAndSize(If(FooterFont.BaseFont, bf), FooterFont.Size)
         ' The page text starts RightMargin + 110 points left of the right edge and 10 points above
         ' the bottom.
         cb.SetTextMatrix(document.PageSize.GetRight(RightMargin + 110), document.PageSize.GetBottom(10))
@@ -599,7 +599,7 @@ Public Class ITextEvents_DataLog
         MyBase.OnCloseDocument(writer, document)
         ' Runs after the last page is closed.
         footerTemplate.BeginText()
-        footerTemplate.SetFontAndSize(FooterFont.BaseFont, FooterFont.Size)
+        footerTemplate.SetFontAndSize(If(FooterFont.BaseFont, bf), FooterFont.Size)
         ' At close the writer's page number is one past the last written page, so subtracting 1
         ' gives the total.
         footerTemplate.ShowText((writer.PageNumber - 1).ToString())

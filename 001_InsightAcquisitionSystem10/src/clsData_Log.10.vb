@@ -34,7 +34,7 @@ Partial Public Class clsData_Log
                 intColCount = strSensorArray(j).Count + 10
                 CreateChartSeries(j, strGraphParaType & strSensorArray(j), "SensorValue" & intColCount, "CH" & strSensorArray(j), strSensorArray(j))
             Else
-                CreateChartSeries(j, strGraphParaType & strSensorArray(j), "SensorValue" & strSensorArray(j), "CH" & strSensorArray(j), strSensorArray(j))
+                CreateChartSeries(j, strGraphParaType & strSensorArray(j), "SensorValue" & If(strGraphParaType = "P", Val(strSensorArray(j)) + 10, strSensorArray(j)), "CH" & strSensorArray(j), strSensorArray(j))
             End If
         Next
 

@@ -53,7 +53,7 @@ Partial Public Class clsData_Log
         intColSpan = 0
 
         ' This title cell spans every column of the table.
-        pdftable.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, MyDataTable.Columns.Count + 1, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 0, MyDataTable.Columns.Count + 1, Rectangle.BOX))
         pdftable.AddCell(SetCellText("Sr. No.", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, intColSpan, Rectangle.BOX))
         pdftable.AddCell(SetCellText("Start Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, intColSpan, Rectangle.BOX))
         pdftable.AddCell(SetCellText("End Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, intColSpan, Rectangle.BOX))
@@ -166,8 +166,8 @@ Partial Public Class clsData_Log
                     End If
 
                     ' A skipped channel keeps MKTArray at its default 0, so its cell prints
-                    ' -273.00.
-                    MKTArray(v) = MKTArray(v) - 273
+                    ' -273.15.
+                    MKTArray(v) = MKTArray(v) - 273.15
                     pdftable.AddCell(SetCellText(MKTArray(v).ToString("N2"), "R", HeaderCellFont, Nothing, 0, 3, Rectangle.BOX))
                 ElseIf i = 2 Then
                     ' This divides by the row count. With no rows it is 0 / 0 and prints as NaN.
@@ -283,6 +283,8 @@ Partial Public Class clsData_Log
                                 ' prints as "23.5".
                                 Dim aa As Double = CDbl(MyDataTable.Rows(i)(C).ToString())
                                 strData = aa.ToString("N1")
+                            Else
+                                strData = MyDataTable.Rows(i)(C).ToString()
                             End If
 
                         Else
@@ -342,7 +344,7 @@ Partial Public Class clsData_Log
                     End Try
 
 
-                    MKTArray(v) = MKTArray(v) - 273
+                    MKTArray(v) = MKTArray(v) - 273.15
                     pdftable.AddCell(SetCellText(MKTArray(v).ToString("N2"), "R", HeaderCellFont, Nothing, 0, 3, Rectangle.BOX))
                 ElseIf i = 2 Then
                     AverageDataArray(v) = AverageFSum(v) / MyDataTable.Rows.Count

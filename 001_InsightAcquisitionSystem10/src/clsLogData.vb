@@ -28,7 +28,7 @@ Public Class clsLogData
     Dim pCell As PdfPCell
     Dim pParagraph As Paragraph
     Dim sylfaenpath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
-    Dim sylfaen As BaseFont = BaseFont.CreateFont(sylfaenpath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED)
+    Dim sylfaen As BaseFont = If(IO.File.Exists(sylfaenpath), BaseFont.CreateFont(sylfaenpath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
     Dim Headerdeatils As Font = New Font(sylfaen, 10, Font.BOLD, BaseColor.BLACK)
     Dim TitleFont As Font
     Dim HeadertFont As Font
@@ -52,7 +52,7 @@ Public Class clsLogData
             Dim intUnitCounter As Integer = 0
             Dim pFullBatchViewTable As New PdfPTable(strColHeader.Length)
             Dim sylfaenpath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
-            Dim sylfaen As BaseFont = BaseFont.CreateFont(sylfaenpath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED)
+            Dim sylfaen As BaseFont = If(IO.File.Exists(sylfaenpath), BaseFont.CreateFont(sylfaenpath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
             TitleFont = New Font(sylfaen, 12, Font.BOLD, BaseColor.BLACK)
             FromDateTimeFont = New Font(sylfaen, 12, Font.BOLD, BaseColor.BLACK)
             HeadertFont = New Font(sylfaen, 10, Font.BOLD, BaseColor.BLACK)
@@ -162,7 +162,7 @@ Public Class clsLogData
                 Dim pChunk1 As New Chunk(strColHeader(iHeaderCounter), HeadertFont)
                 Dim combine As Phrase = New Phrase()
                 combine.Add(pChunk1)
-                combine.Add(Environment.NewLine)
+                combine.Add(New Chunk(Environment.NewLine))
                 pParagraph.Add(combine)
                 pParagraph.Alignment = Element.ALIGN_CENTER
                 pCell.AddElement(pParagraph)
