@@ -164,7 +164,7 @@ Module modDBFunctions
     ''' <param name="strActiveDB">Name of SQLite database</param>
     ''' <returns>DataTable</returns>
     ''' <remarks></remarks>
-    Public Function GetDataTable(ByVal strQuery As String, ByVal strActiveDB As String) As DataTable
+    Public Function GetDataTable(ByVal strQuery As String, ByVal strActiveDB As String, ParamArray objValues() As Object) As DataTable
         Dim SQLDa As SQLiteDataAdapter = Nothing
         Dim SQLConn As SQLiteConnection = Nothing
         Dim SQLDs As DataSet = Nothing
@@ -174,6 +174,10 @@ Module modDBFunctions
             SQLConn.Open()
             SQLDa = New SQLiteDataAdapter(strQuery, SQLConn)
             SQLDa.SelectCommand.CommandType = CommandType.Text
+            ' Values for @p0, @p1, ... in the query.
+            For intIndex As Integer = 0 To objValues.Length - 1
+                SQLDa.SelectCommand.Parameters.AddWithValue("@p" & intIndex, objValues(intIndex))
+            Next
             SQLDs = New DataSet()
             SQLDa.Fill(SQLDs)
 

@@ -164,7 +164,7 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
             SetAxis(pane.Y2Axis, area.AxisY2)
             If area.AxisY2.TextOrientation <> TextOrientation.Rotated270 Then pane.Y2Axis.Title.FontSpec.Angle = 180
 
-            Using bmp As New Bitmap(Math.Max(Width, 1), Math.Max(Height, 1))
+            Using bmp As New Bitmap(Math.Max(Width, 1), Math.Max(Height, 1), Imaging.PixelFormat.Format24bppRgb)
                 Using g = Graphics.FromImage(bmp)
                     g.Clear(Color.White)
                     pane.AxisChange(g)

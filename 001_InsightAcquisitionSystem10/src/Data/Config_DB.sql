@@ -335,21 +335,21 @@ VALUES ('Sample Vendor Pvt. Ltd.', '1 Example Road, Example Park, Example City 0
         '+00 0000000000', 'sales@vendor.example', '', 'www.vendor.example', '1.0.0.1');
 
 INSERT INTO Reports (ReportId, ReportGroup, ReportType, ReportName, PageMargin) VALUES
-    (1,  'ALU', 'ALUD',  'Alarm Audit Trail',                  '20,20,20,20'),
-    (2,  'ALU', 'ALUE',  'Alarm Audit Trail - All Equipment',  '20,20,20,20'),
-    (3,  'ALU', 'ALUBW', 'Alarm Audit Trail - Batch Wise',     '20,20,20,20'),
-    (4,  'UA',  'UAD',   'User Audit Trail',                   '20,20,20,20'),
-    (5,  'UA',  'UAU',   'User Audit Trail - All Users',       '20,20,20,20'),
-    (6,  'EQU', 'EQUD',  'Equipment Audit Trail',              '20,20,20,20'),
-    (7,  'EQU', 'EQUE',  'Equipment Audit Trail - All',        '20,20,20,20'),
-    (8,  'SA',  'SAD',   'SMS Audit Trail',                    '20,20,20,20'),
-    (9,  'SA',  'SAM',   'SMS Audit Trail - By Mobile No',     '20,20,20,20'),
-    (10, 'SA',  'SAE',   'SMS Audit Trail - By Equipment',     '20,20,20,20'),
-    (11, 'EMA', 'EMAD',  'Email Audit Trail',                  '20,20,20,20'),
-    (12, 'EMA', 'EMAE',  'Email Audit Trail - By Address',     '20,20,20,20'),
-    (13, 'EMA', 'EMAEQ', 'Email Audit Trail - By Equipment',   '20,20,20,20'),
-    (14, 'BDL', 'MBDL',  'Batch Data Log',                     '20,20,20,20'),
-    (15, 'BDL', 'IBDL',  'Batch Data Log',                     '20,20,20,20');
+    (1,  'ALU', 'ALUD',  'Alarm Audit Trail',                  '40,40,150,60'),
+    (2,  'ALU', 'ALUE',  'Alarm Audit Trail - All Equipment',  '40,40,150,60'),
+    (3,  'ALU', 'ALUBW', 'Alarm Audit Trail - Batch Wise',     '40,40,150,60'),
+    (4,  'UA',  'UAD',   'User Audit Trail',                   '40,40,150,60'),
+    (5,  'UA',  'UAU',   'User Audit Trail - All Users',       '40,40,150,60'),
+    (6,  'EQU', 'EQUD',  'Equipment Audit Trail',              '40,40,150,60'),
+    (7,  'EQU', 'EQUE',  'Equipment Audit Trail - All',        '40,40,150,60'),
+    (8,  'SA',  'SAD',   'SMS Audit Trail',                    '40,40,150,60'),
+    (9,  'SA',  'SAM',   'SMS Audit Trail - By Mobile No',     '40,40,150,60'),
+    (10, 'SA',  'SAE',   'SMS Audit Trail - By Equipment',     '40,40,150,60'),
+    (11, 'EMA', 'EMAD',  'Email Audit Trail',                  '40,40,150,60'),
+    (12, 'EMA', 'EMAE',  'Email Audit Trail - By Address',     '40,40,150,60'),
+    (13, 'EMA', 'EMAEQ', 'Email Audit Trail - By Equipment',   '40,40,150,60'),
+    (14, 'BDL', 'MBDL',  'Batch Data Log',                     '40,40,150,60'),
+    (15, 'BDL', 'IBDL',  'Batch Data Log',                     '40,40,150,60');
 
 -- BatchId (width 0 = hidden) must be present: Data_Log reads it from the grid.
 INSERT INTO ProjectSearch (ProjectSearchId, SearchCode, SearchColumns) VALUES
