@@ -78,7 +78,7 @@ Partial Public Class ReportViewer
         Try
             Process.Start(New ProcessStartInfo(strFileName) With {.UseShellExecute = True})
         Catch ex As Exception
-            MsgBox("NO PDF VIEWER COULD BE OPENED. THE REPORT IS SAVED AT " & strFileName, MsgBoxStyle.Information, strApplicationName)
+            lblProgress.Text = "NO PDF VIEWER COULD BE OPENED. THE REPORT IS SAVED AT " & strFileName
         End Try
     End Sub
 End Class
