@@ -1,45 +1,248 @@
-Imports System.Drawing
-Imports System.Windows.Forms.DataVisualization.Charting
+Imports System.Windows.Forms
+Imports System.Data.SQLite
+Imports Insight_Acquisition_System_1_0
+Imports iTextSharp.text.pdf
 
 ''' <summary>
-''' Reports: the chart image drawn through the chart stand-in.
+''' Reports: every report group of clsData_Log.LogData written through ReportViewer into a PDF,
+''' whose text is read back with the PDF library.
 ''' </summary>
+<Collection("Reports")>
 Public Class ReportTests
 
-    <Fact>
-    Public Sub ChartDrawsLinesOnBothAxesIntoAPng()
-        Dim objChart As New Chart With {.Width = 400, .Height = 300, .BorderlineDashStyle = ChartDashStyle.Solid}
-        objChart.ChartAreas.Add(New ChartArea("ChartArea_T"))
-        objChart.Titles.Add(New Title("Temperature ( º C )"))
-        Dim x = {"10:00", "10:01", "10:02", "10:03"}
-        For Each pair In {Tuple.Create("CH1", Color.Red, AxisType.Primary), Tuple.Create("SV", Color.Blue, AxisType.Secondary)}
-            objChart.Series.Add(New Series(pair.Item1))
-            With objChart.Series(objChart.Series.Count - 1)
-                .ChartType = SeriesChartType.Line
-                .BorderWidth = 3
-                .YAxisType = pair.Item3
-                .Color = pair.Item2
-                .Points.DataBindXY(x, New Double() {20, 25, 30, 28})
-            End With
-        Next
-        objChart.Legends.Add(New Legend("Legend_T"))
-        objChart.Legends(0).Docking = Docking.Top
-        objChart.ChartAreas(0).AxisX.LabelStyle.Angle = -90
-        objChart.ChartAreas(0).AxisY2.Title = "Channel Value"
+    Private ReadOnly strFolder As String
 
-        Dim ms As New MemoryStream
-        objChart.SaveImage(ms, ChartImageFormat.Png)
-        ms.Position = 0
-        Using bmp As New Bitmap(ms)
-            Assert.Equal(New Size(400, 300), bmp.Size)
-            Dim colours As New HashSet(Of Integer)
-            For px = 0 To bmp.Width - 1 Step 2
-                For py = 0 To bmp.Height - 1 Step 2
-                    colours.Add(bmp.GetPixel(px, py).ToArgb)
+    Public Sub New()
+        strFolder = TestDatabases.CreateDatabases()
+        modApplicationSetup.strDBPath = strFolder
+        strApplicationCode = strITH_1_0
+        strUserName = "admin"
+        strFilterFromDate = "01/12/2026 00:00:00" : strFilterToDate = "15/12/2026 23:59:59"
+        strRecordsFromDate = strFilterFromDate : strRecordsToDate = strFilterToDate
+    End Sub
+
+    ''' <summary>A table of String columns from "A,B,C" and rows of values.</summary>
+    Private Shared Function Table(ByVal strColumns As String, ParamArray objRows()() As Object) As DataTable
+        Dim dt As New DataTable
+        For Each strName In strColumns.Split(","c)
+            dt.Columns.Add(strName, GetType(String))
+        Next
+        For Each objRow In objRows
+            dt.Rows.Add(objRow)
+        Next
+        Return dt
+    End Function
+
+    Private Sub Config(ByVal strSql As String)
+        TestDatabases.RunScript(strFolder & "Config_DB.db", strSql)
+    End Sub
+
+    ''' <summary>
+    ''' An autoclave batch as the service logs it (an event row, then readings of TST1, T1, BRP1 and
+    ''' BRP3), reviewed, with one acknowledged and one open alarm.
+    ''' </summary>
+    Private Sub AutoclaveBatch()
+        Dim strDay As String = Today.ToString("yyyy-MM-dd")
+        Config("INSERT INTO Equipments_Parameter (EquipmentParameterId, EquipmentId, ParameterName, ParameterCode, ParameterColor, ParameterAxis) VALUES " &
+               "(1, 2, 'Set Temp', 'TST1', '#0000FF', 'P'), (2, 2, 'Chamber', 'T1', '#FF0000', 'P'), (3, 2, 'F0', 'BRP1', 'NA', 'NA'), (4, 2, 'Hold', 'BRP3', 'NA', 'NA');")
+        Dim strSql As String = "INSERT INTO BatchMaster (BatchId, EquipmentId, BatchDate, BatchNo, BatchStartTime, BatchEndTime, BatchStatus, ReviewBy, ReviewDateTime, ReviewComments) " &
+            "VALUES (1, 2, '" & strDay & " 10:00:00', '12:15-12-2026', '" & strDay & " 10:00:00', '" & strDay & " 10:03:00', 2, 'admin', '" & strDay & " 11:00:00', 'Cycle checked');" &
+            "INSERT INTO BatchMasterDetail (BatchId, LogDateTime, ParameterCode1, ParameterValue1) VALUES (1, '" & strDay & " 10:00:00', '', 'PROCESS START');" &
+            "INSERT INTO EquipmentAlarmLog (EquipmentId, EquipmentName, BatchNo, LogDateTime, AlarmEvent, AckLoginName, AckDateTime, AckComments) VALUES " &
+            "(2, 'AUTOCLAVE-01', '12:15-12-2026', '" & strDay & " 10:01:00', 'DOOR OPEN', 'admin', '" & strDay & " 10:05:00', 'Door closed'), " &
+            "(2, 'AUTOCLAVE-01', '12:15-12-2026', '" & strDay & " 10:02:00', 'LOW PRESSURE', NULL, NULL, NULL);"
+        For intMinute = 1 To 3
+            strSql &= "INSERT INTO BatchMasterDetail (BatchId, LogDateTime, ParameterCode1, ParameterValue1, ParameterCode2, ParameterValue2, ParameterCode3, ParameterValue3, ParameterCode4, ParameterValue4) " &
+                "VALUES (1, '" & strDay & " 10:0" & intMinute & ":00', 'TST1', '121.0', 'T1', '12" & intMinute & ".4', 'BRP1', '" & intMinute * 5 & "', 'BRP3', '15');"
+        Next
+        TestDatabases.RunScript(strFolder & "Transaction_DB.db", strSql)
+    End Sub
+
+    Private Function Viewer(ByVal strGroup As String, ByVal strType As String, ByVal strTitle As String, ByVal MyDataTable As DataTable) As ReportViewer
+        strReportName = strTitle
+        Return New ReportViewer With {.strReportGroup = strGroup, .strReportType = strType, .strPaperOrientation = "L",
+            .strPageMargin = "40,40,150,60".Split(","c), .MyDataTable = MyDataTable,
+            .MyApplicationSetupDataTable = GetDataTable("Select * from ApplicationSetup", strConfigDBName)}
+    End Function
+
+    ''' <summary>Writes the PDF and returns the text shown on its pages and its image widths.</summary>
+    Private Shared Function Render(ByVal objViewer As ReportViewer, Optional ByRef lstImageWidths As List(Of Integer) = Nothing) As String
+        Dim strFile As String = objViewer.BuildPdf(Nothing)
+        Assert.Equal(String.Empty, strReportError)
+        Return PdfText(strFile, lstImageWidths)
+    End Function
+
+    Private Shared Function PdfText(ByVal strFile As String, Optional ByRef lstImageWidths As List(Of Integer) = Nothing) As String
+        Dim reader As New PdfReader(strFile)
+        Dim sb As New Text.StringBuilder
+        lstImageWidths = New List(Of Integer)
+        For intPage = 1 To reader.NumberOfPages
+            Dim tokens As New PRTokeniser(reader.GetPageContent(intPage))
+            While tokens.NextToken()
+                If tokens.TokenType = PRTokeniser.TK_STRING Then sb.Append(tokens.StringValue)
+                If tokens.TokenType = PRTokeniser.TK_OTHER Then sb.Append(" ")
+            End While
+            Dim objects = reader.GetPageN(intPage).GetAsDict(PdfName.Resources).GetAsDict(PdfName.Xobject)
+            If objects IsNot Nothing Then
+                For Each objKey In objects.Keys
+                    Dim objStream = CType(PdfReader.GetPdfObject(objects.Get(objKey)), PdfDictionary)
+                    If PdfName.Image.Equals(objStream.Get(PdfName.Subtype)) Then lstImageWidths.Add(objStream.GetAsNumber(PdfName.Width).IntValue)
                 Next
-            Next
-            Assert.Contains(Color.Red.ToArgb, colours)
-            Assert.Contains(Color.Blue.ToArgb, colours)
-        End Using
+            End If
+        Next
+        reader.Close()
+        Return sb.ToString
+    End Function
+
+    <Theory>
+    <InlineData("UA", "UAD", "User Audit Trail", "LogDateTime,LoginName,LogEvent", "2026-12-15 10:00:00|admin|LOGIN SUCCESSFUL")>
+    <InlineData("EQU", "EQUD", "Equipment Audit Trail", "LogDateTime,EquipmentName,LoginName,Parameter,OldValue,NewValue,Comments", "2026-12-15 10:00:00|ILOG-01|admin|Set Temp|25|30|Process change")>
+    <InlineData("AL", "ALD", "Alarm Log", "AlarmLogId,LogDateTime,EquipmentName,AlarmEvent", "7|2026-12-15 10:00:00|ILOG-01|HIGH TEMPERATURE")>
+    <InlineData("SA", "SAD", "SMS Audit Trail", "LogDateTime,EquipmentName,MobileNo,SMSMessage,Status", "2026-12-15 10:00:00|ILOG-01|9999900000|HIGH TEMPERATURE|SENT")>
+    <InlineData("EMA", "EMAD", "Email Audit Trail", "LogDateTime,EquipmentName,EmailToAddress,EmailMessage,Status", "2026-12-15 10:00:00|ILOG-01|qa@plant.example|<b>HIGH TEMPERATURE</b>|SENT")>
+    Public Sub AuditTrailGroupsPrintTitleHeadingsAndRows(ByVal strGroup As String, ByVal strType As String, ByVal strTitle As String, ByVal strColumns As String, ByVal strRow As String)
+        Dim strText As String = Render(Viewer(strGroup, strType, strTitle, Table(strColumns, strRow.Split("|"c))))
+
+        Assert.Contains(strTitle, strText)
+        Assert.Contains("Log Date Time", strText)
+        Assert.Contains("15/12/2026 10:00:00", strText)
+        Assert.Contains(If(strGroup = "AL", "HIGH TEMPERATURE", strRow.Split("|"c)(2).Replace("<b>", "")), strText)
+        Assert.DoesNotContain("<b>", strText)
+        Assert.Contains("Printed By", strText)
+    End Sub
+
+    <Fact>
+    Public Sub DataLogPrintsSummaryReviewLogReadingsAndChart()
+        Config("INSERT INTO Equipments_Parameter (EquipmentParameterId, EquipmentId, ParameterName, ParameterCode, ParameterColor, ParameterAxis) VALUES " &
+               "(1, 1, 'Set Temp', 'TST1', '#0000FF', 'P'), (2, 1, 'Chamber', 'T1', '#FF0000', 'P');")
+        Dim objViewer = Viewer("DL", "DL", "Data Log Report", Table("LogDateTime,SensorSetValue1,SensorValue1",
+            {"2026-12-15 10:00:00", "25.0", "24.1"}, {"2026-12-15 10:01:00", "25.0", "25.9"}, {"2026-12-15 10:02:00", "25.0", "25.3"}))
+        objViewer.strEquipmentId = "1"
+        objViewer.MyTempMinMaxDataTable = Table("1Min,1Max,1Avg", {"24.1", "25.9", "25.1"})
+        objViewer.MyReviewApproveDataTable = Table("FromDateTime,ToDateTime,LogDateTime,LoginName,Comments,LogDateTime_A,LoginName_A,Comments_A",
+            {"2026-12-15 10:00:00", "2026-12-15 10:02:00", "2026-12-15 11:00:00", "admin", "Trend checked", "", "", ""})
+        IsReport = True : IsGraph = True
+        Dim lstImages As List(Of Integer) = Nothing
+        Dim strText As String = Render(objViewer, lstImages)
+
+        Assert.Contains("Channel Summary", strText)
+        Assert.Contains("Chamber", strText)
+        Assert.Contains("25.9", strText)
+        Assert.Contains("Trend checked", strText)
+        Assert.Equal(New List(Of Integer) From {CInt(iTextSharp.text.PageSize.A4.Height) - 80}, lstImages)
+    End Sub
+
+    <Fact>
+    Public Sub BatchAnalysisBatchReportPrintsSummaryLogAndReviewAndItsGraphAChart()
+        AutoclaveBatch()
+        Dim objForm As New BatchAnalysis
+        Assert.Null(objForm.BatchReport({}, True, False))
+        Dim lstImages As List(Of Integer) = Nothing
+        Dim strText As String = Render(objForm.BatchReport({1L}, True, False), lstImages)
+
+        Assert.Contains("Batch Report", strText)
+        Assert.Contains("CYCLE NUMBER", strText)
+        Assert.Contains("12:15-12-2026", strText)
+        Assert.Contains("CHAMBER", strText)
+        Assert.Contains("PROCESS START", strText)
+        Assert.Contains("123.4", strText)
+        Assert.Contains("121.4", strText)
+        Assert.Contains("Cycle checked", strText)
+        Assert.Empty(lstImages)
+
+        strText = Render(objForm.BatchReport({1L}, False, True), lstImages)
+        Assert.Contains("Cycle checked", strText)
+        Assert.DoesNotContain("PROCESS START", strText)
+        Assert.Equal(1, lstImages.Count)
+    End Sub
+
+    <Fact>
+    Public Sub BatchAnalysisAlarmReportListsTheAcknowledgedAlarmsOfTheBatches()
+        AutoclaveBatch()
+        Dim strText As String = Render(New BatchAnalysis().AlarmReport({1L}))
+
+        Assert.Contains("Alarm Audit Trail", strText)
+        Assert.Contains("Ack Date Time", strText)
+        Assert.Contains("DOOR OPEN", strText)
+        Assert.Contains(Today.ToString("dd/MM/yyyy") & " 10:05:00", strText)
+        Assert.Contains("Door closed", strText)
+        Assert.DoesNotContain("LOW PRESSURE", strText)
+    End Sub
+
+    ''' <summary>Runs the window's messages until the condition holds or 30 seconds pass.</summary>
+    Private Shared Sub PumpUntil(ByVal fnCondition As Func(Of Boolean))
+        Dim dtEnd As DateTime = Now.AddSeconds(30)
+        Do Until fnCondition() OrElse Now > dtEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub BatchAlarmReportOfTickedBatchesWritesTheAlarmAuditTrail()
+        AutoclaveBatch()
+        Config("INSERT INTO Equipments (EquipmentId, EquipmentName, DeviceTypeGroup, DeviceCode) VALUES (2, 'AUTOCLAVE-01', 'AC', 'AC');")
+        strFormAccess = "1111" : strAuditTrailhdnType = "C"
+        Dim objForm As New Batch_Alarm_Report
+        objForm.Show()
+        PumpUntil(Function() objForm.Enabled AndAlso objForm.chkBatch.Items.Count > 0)
+        objForm.chkBatch.SetItemChecked(0, True)
+        objForm.cmdReport.PerformClick()
+        Dim objViewer As ReportViewer = Application.OpenForms.OfType(Of ReportViewer).Single
+        PumpUntil(Function() objViewer.Controls.OfType(Of Label).Any(Function(l) l.Text.Contains("SAVED AT")))
+        objViewer.Close()
+        objForm.Close()
+
+        Dim strText As String = PdfText(objViewer.strFileName)
+        Assert.Contains("Alarm Audit Trail", strText)
+        Assert.Contains("DOOR OPEN", strText)
+        Assert.DoesNotContain("LOW PRESSURE", strText)
+    End Sub
+
+    <Fact>
+    Public Sub DataLogReviewThenApproveSignTheTickedBatchWithTheirComments()
+        Config("INSERT INTO Equipments (EquipmentId, EquipmentName, DeviceTypeGroup, DeviceCode) VALUES (2, 'AUTOCLAVE-01', 'AC', 'AC');")
+        TestDatabases.RunScript(strFolder & "Transaction_DB.db", "INSERT INTO BatchMaster (BatchId, EquipmentId, BatchDate, BatchNo, BatchStartTime, BatchEndTime, BatchStatus) " &
+            "VALUES (3, 2, '2026-12-15 10:00:00', '14:15-12-2026', '2026-12-15 10:00:00', '2026-12-15 10:30:00', 2);")
+        strFormAccess = "1111" : strLoginName = "admin"
+        For Each strMode In {"R", "A"}
+            strAuditTrailhdnType = strMode
+            Dim objForm As New Data_Log
+            objForm.Show()
+            objForm.cmbEquipmentName.SelectedIndex = 1
+            Assert.Equal(1, objForm.gridDataLog.Rows.Count)
+            objForm.gridDataLog.Rows(0).Cells(0).Value = True
+            objForm.txtPassword.Text = "Admin@123"
+            objForm.txtComments.Text = If(strMode = "R", "Looks right", "Released")
+            Using tmrDismiss As New Timer With {.Interval = 100}
+                AddHandler tmrDismiss.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList.ForEach(Sub(f) f.Close())
+                tmrDismiss.Start()
+                objForm.cmdRADataLog.PerformClick()
+            End Using
+            Assert.Equal(0, objForm.gridDataLog.Rows.Count)
+            objForm.Close()
+        Next
+
+        Dim strTrans As String = strFolder & "Transaction_DB.db"
+        Assert.Equal("admin|Looks right|admin|Released", TestDatabases.Scalar(strTrans, "SELECT ReviewBy || '|' || ReviewComments || '|' || ApproveBy || '|' || ApproveComments FROM BatchMaster WHERE BatchId = 3"))
+    End Sub
+
+    <Fact>
+    Public Sub MktPrintsKineticTemperaturePerChannelInBothLayouts()
+        Config("INSERT INTO Equipments_Parameter (EquipmentParameterId, EquipmentId, ParameterName, ParameterCode) VALUES (1, 1, 'Chamber', 'T1'), (2, 1, 'Store', 'T2');")
+        For Each strApplication In {strITH_1_0, strIAS_1_0}
+            strApplicationCode = strApplication
+            Dim objViewer = Viewer("MKT", "MKT", "MKT Report", Table("StartDate,EndDate,1Min,1Max,1Avg,2Min,2Max,2Avg",
+                {"2026-12-01 00:00:00", "2026-12-01 23:59:59", "24", "26", "25", "NC", "31", "20"},
+                {"2026-12-02 00:00:00", "2026-12-02 23:59:59", "24", "26", "25", "29", "31", "30"}))
+            objViewer.strEquipmentId = "1"
+            Dim strText As String = Text.RegularExpressions.Regex.Replace(Render(objViewer), "\s+", " ")
+
+            Assert.Contains(If(strApplication = strITH_1_0, "Sr. No. Start Date End Date Chamber Store", "Temperature ( º C ) Sr. No. Start Date End Date CH1 CH2"), strText)
+            Assert.Contains("NC", strText)
+            ' Constant 25 gives MKT 25.00; 20 and 30 give 1000 / -ln(mean(exp(-1000 / T))) - 273.15.
+            Assert.Contains("MKT ( º C ) 25.00 25.06", strText)
+            Assert.Contains("Deviation Temp ( º C ) 0.00 0.06", strText)
+        Next
     End Sub
 End Class
