@@ -9,12 +9,7 @@ Public Class ServiceStartTests
 
     Private Function DiagnosisStatus(ByVal intServiceId As Integer) As String
         Dim MyDataSet As New DataSet
-        ' The service rewrites the file in place, so a read can meet it empty: that counts as no status yet.
-        Try
-            MyDataSet.ReadXml(Path.Combine(System.Windows.Forms.Application.StartupPath, "SYSTEM_DIAGNOSIS", "ServiceDiagnosis.xml"))
-        Catch ex As Xml.XmlException
-            Return String.Empty
-        End Try
+        MyDataSet.ReadXml(Path.Combine(System.Windows.Forms.Application.StartupPath, "SYSTEM_DIAGNOSIS", "ServiceDiagnosis.xml"))
         Return MyDataSet.Tables(0).Select("ServiceId = '" & intServiceId & "'")(0)("Status").ToString
     End Function
 
