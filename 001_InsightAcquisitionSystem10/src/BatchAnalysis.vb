@@ -156,7 +156,7 @@ Public Class BatchAnalysis
     Friend Function BatchReport(ByVal objBatchIds() As Object, ByVal blnReport As Boolean, ByVal blnGraph As Boolean) As ReportViewer
         If objBatchIds.Length = 0 Then Return Nothing
         Dim MyBatchDataTable As DataTable = GetDataTable("SELECT * FROM BatchMaster WHERE BatchId IN " & InList(objBatchIds.Length) & " ORDER BY BatchDate", strTransDBName, objBatchIds)
-        Dim MyDetailDataTable As DataTable = GetDataTable("SELECT * FROM BatchMasterDetail WHERE BatchId IN " & InList(objBatchIds.Length) & " ORDER BY LogDateTime", strTransDBName, objBatchIds)
+        Dim MyDetailDataTable As DataTable = GetDataTable("SELECT * FROM BatchMasterDetail WHERE BatchId IN " & InList(objBatchIds.Length) & " ORDER BY LogDateTime, BatchMasterDetailId", strTransDBName, objBatchIds)
         If MyDetailDataTable.Rows.Count = 0 Then Return Nothing
         Dim lstChannels As List(Of String) = GetDataTable("SELECT ParameterCode FROM Equipments_Parameter WHERE EquipmentId=@p0 AND ParameterCode NOT LIKE 'BRP%' ORDER BY EquipmentParameterId",
             strConfigDBName, MyBatchDataTable.Rows(0).Item("EquipmentId")).AsEnumerable.Select(Function(r) r("ParameterCode").ToString).ToList

@@ -24,6 +24,7 @@ Partial Public Class ReportViewer
     Private ReadOnly lblProgress As New Label With {.Dock = DockStyle.Top, .Height = 40, .TextAlign = ContentAlignment.MiddleCenter}
 
     Private Sub ReportViewer_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ClientSize = New Size(640, 64)
         Controls.Add(pbProgress)
         Controls.Add(lblProgress)
         lblProgress.Text = "PLEASE WAIT..."

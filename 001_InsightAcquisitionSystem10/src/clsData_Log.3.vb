@@ -27,7 +27,7 @@ Partial Public Class clsData_Log
                 ' Event marker rows are dropped so only numeric readings are plotted. If every row
                 ' is a marker, CopyToDataTable throws on the empty result, the catch swallows it,
                 ' and the unfiltered table is kept.
-                MyGraphDataTable = MyGraphDataTable.Select("TST1 NOT IN ('PROCESS START','AIR VALVE OPEN','AIR VALVE CLOSE','STERILIZATION START','STERILIZATION END','F0 VALUE','CYCLE ABORTED')").CopyToDataTable
+                MyGraphDataTable = MyGraphDataTable.Select("TST1 NOT IN ('PROCESS START','AIR VALVE OPEN','AIR VALVE CLOSE','STERILISATION START','STERILISATION END','F0 VALUE','CYCLE ABORTED')").CopyToDataTable
             Catch ex As Exception
 
             End Try
@@ -276,7 +276,7 @@ Partial Public Class clsData_Log
         Dim blnEvent As Boolean = False
         If IsNumeric(strText) Then
             blnEvent = False
-        ElseIf strText = "PROCESS START" OrElse strText = "AIR VALVE OPEN" OrElse strText = "AIR VALVE CLOSE" OrElse strText = "STERILIZATION START" OrElse strText = "STERILIZATION END" _
+        ElseIf strText = "PROCESS START" OrElse strText = "AIR VALVE OPEN" OrElse strText = "AIR VALVE CLOSE" OrElse strText = "STERILISATION START" OrElse strText = "STERILISATION END" _
             OrElse strText.Contains("F0 VALUE") OrElse strText = "CYCLE ABORTED" Then
             blnEvent = True
         End If

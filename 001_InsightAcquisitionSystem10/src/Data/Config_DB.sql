@@ -146,7 +146,7 @@ CREATE TABLE Equipments_Parameter (
     ParameterCode        TEXT,                    -- TSTn, Tn, PR, MPn, BRPn, ...
     ParameterResolution  INTEGER,                 -- decimal places 0-4, 5 = NA
     ParameterUnit        TEXT,
-    ParameterColor       TEXT,                    -- colour name, '#rrggbb' or 'NA'
+    ParameterColor       TEXT DEFAULT 'NA',       -- colour name, '#rrggbb' or 'NA' (a random colour)
     ParameterAxis        TEXT,                    -- 'P' / 'S' / 'NA'
     ParameterDisplay     TEXT DEFAULT 'Y',        -- 'Y' / 'N'
     ParameterRealValue   TEXT
