@@ -57,7 +57,7 @@ Public Class Search_Form
             strQuery = strQuery & If(strQuery.ToUpper.Contains(" WHERE "), " AND ", " WHERE ") & strFilterParameterColumn(cmbFilter.SelectedIndex) & " LIKE @p0"
         End If
         If strSearchOrderBy & "" <> String.Empty Then strQuery = strQuery & " ORDER BY " & strSearchOrderBy
-        Dim MyDataTable As DataTable = GetParameterDataTable(strQuery, StrDBName, "%" & txtFilter.Text.Trim & "%")
+        Dim MyDataTable As DataTable = GetDataTable(strQuery, StrDBName, "%" & txtFilter.Text.Trim & "%")
         If MyDataTable Is Nothing Then Exit Sub
         MySearchDataSet = New DataSet
         MySearchDataSet.Tables.Add(MyDataTable)

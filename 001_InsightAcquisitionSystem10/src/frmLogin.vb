@@ -37,7 +37,7 @@ Public Class frmLogin
         strUserName = strLogin
         strLoginName = strLogin
         If Not CheckLoginPassword(strLogin, strPassword) Then Return False
-        Dim MyUserTable As DataTable = GetParameterDataTable("SELECT UserId, UserGroupId, UserName, LoginName FROM Users WHERE LoginName = @p0", strConfigDBName, strLogin)
+        Dim MyUserTable As DataTable = GetDataTable("SELECT UserId, UserGroupId, UserName, LoginName FROM Users WHERE LoginName = @p0", strConfigDBName, strLogin)
         If MyUserTable Is Nothing OrElse MyUserTable.Rows.Count = 0 Then Return False
         intUserId = MyUserTable.Rows(0).Item("UserId")
         intGroupId = MyUserTable.Rows(0).Item("UserGroupId")

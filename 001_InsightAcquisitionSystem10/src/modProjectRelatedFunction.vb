@@ -45,29 +45,6 @@ Module modProjectRelatedFunction
         End Try
     End Function
 
-    ''' <summary>
-    ''' The rows of strQuery with the values as parameters @p0, @p1, ...; Nothing after a failure,
-    ''' which is shown as GetDataTable shows it.
-    ''' </summary>
-    Public Function GetParameterDataTable(ByVal strQuery As String, ByVal strActiveDb As String, ByVal ParamArray objValues() As Object) As DataTable
-        Try
-            Using SQLiteConn As New SQLiteConnection("data source =" & strDBPath & strActiveDb & ";Password =" & strDBPassword)
-                SQLiteConn.Open()
-                Using SQLDa As New SQLiteDataAdapter(strQuery, SQLiteConn)
-                    For intIndex As Integer = 0 To objValues.Length - 1
-                        SQLDa.SelectCommand.Parameters.AddWithValue("@p" & intIndex, objValues(intIndex))
-                    Next
-                    Dim MyDataTable As New DataTable
-                    SQLDa.Fill(MyDataTable)
-                    Return MyDataTable
-                End Using
-            End Using
-        Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information)
-            Return Nothing
-        End Try
-    End Function
-
     'Databse Backup
     Public Function BackUpDatabase(ByVal FinalPath As String) As Boolean
         BackUpDatabase = False
