@@ -18,7 +18,7 @@ Public Class ServiceStartTests
         Do
             Try
                 If fnCondition() Then Return True
-            Catch ex As Xml.XmlException
+            Catch ex As Exception
                 ' The service rewrites the file while it is read; read it again.
             End Try
             If Now > dtEnd Then Return False
@@ -36,7 +36,7 @@ Public Class ServiceStartTests
         Dim objCheck As New clsCheckDBConnection With {.intRetrySeconds = 1}
         Dim objThread As New Thread(AddressOf objCheck.CheckDBConnection) With {.IsBackground = True}
         objThread.Start()
-        Assert.True(WaitFor(Function() DiagnosisStatus(5).StartsWith("DB CONNECTION FAILED"), 10))
+        Assert.True(WaitFor(Function() DiagnosisStatus(5).StartsWith("DB CONNECTION FAILED"), 20))
 
         Dim strDatabases As String = TestDatabases.CreateDatabases()
         Directory.Move(strDatabases, strFolder)

@@ -59,8 +59,7 @@ Public Class Search_Form
         If strSearchOrderBy & "" <> String.Empty Then strQuery = strQuery & " ORDER BY " & strSearchOrderBy
         Dim MyDataTable As DataTable = GetDataTable(strQuery, StrDBName, "%" & txtFilter.Text.Trim & "%")
         If MyDataTable Is Nothing Then Exit Sub
-        MySearchDataSet = New DataSet
-        MySearchDataSet.Tables.Add(MyDataTable)
+        MySearchDataSet = MyDataTable.DataSet
         grdSearch.DataSource = MyDataTable
         For intColumn As Integer = 0 To grdSearch.Columns.Count - 1
             If strColWidth IsNot Nothing AndAlso intColumn < strColWidth.Length Then
