@@ -140,13 +140,14 @@ Public Class AlertTests
         ' Nothing listens on either port. Alarms, oldest first: SMS and e-mail never tried; SMS not
         ' to be sent, e-mail failed once; SMS failed once, e-mail not to be sent.
         Dim intPort As Integer = FreePort()
-        Prepare("UPDATE ApplicationSetup SET SMSOption = 'Y', EmailOption = 'Y', SMSNo = '9990001111', EmailAddress = 'ops@localhost'; UPDATE SMS_Settings SET SMSURL = 'http://127.0.0.1:" & intPort & "/send?to={MobileNo}&text={Message}'; UPDATE SMTP_Config SET SMTPAddress = '127.0.0.1', SMTPPort = " & intPort & ";",
+        Prepare("UPDATE ApplicationSetup SET SMSOption = 'Y', EmailOption = 'Y', SMSNo = '9990001111,9990002222', EmailAddress = 'ops@localhost,qa@localhost'; UPDATE SMS_Settings SET SMSURL = 'http://127.0.0.1:" & intPort & "/send?to={MobileNo}&text={Message}'; UPDATE SMTP_Config SET SMTPAddress = '127.0.0.1', SMTPPort = " & intPort & ";",
                 Alarm(0, 0, 30) & Alarm(4, 1, 20) & Alarm(1, 4, 10))
-        RunUntil(Function() Query("SELECT COUNT(*) FROM SMS_AuditTrail") + Query("SELECT COUNT(*) FROM Email_AuditTrail") = 4)
+        RunUntil(Function() Query("SELECT COUNT(*) FROM SMS_AuditTrail") + Query("SELECT COUNT(*) FROM Email_AuditTrail") = 8)
         Assert.Equal("1,1|4,3|3,4", Query("SELECT group_concat(SMSStatus || ',' || EmailStatus, '|') FROM (SELECT * FROM EquipmentAlarmLog ORDER BY AlarmLogId)"))
-        ' The SMS audit records 3 for every failure; the e-mail audit follows the alarm's e-mail status.
-        Assert.Equal(2L, Query("SELECT COUNT(*) FROM SMS_AuditTrail WHERE SMSStatus = 3 AND ErrorDetails LIKE '%refused%'"))
-        Assert.Equal("1|3", Query("SELECT group_concat(EmailStatus, '|') FROM (SELECT * FROM Email_AuditTrail WHERE ErrorDetails <> '' ORDER BY EmailAuditTrailId)"))
+        ' Two numbers and two addresses fail, but each status moves once a pass. The SMS audit records
+        ' 3 for every failure; the e-mail audit follows the alarm's e-mail status.
+        Assert.Equal(4L, Query("SELECT COUNT(*) FROM SMS_AuditTrail WHERE SMSStatus = 3 AND ErrorDetails LIKE '%refused%'"))
+        Assert.Equal("1|1|3|3", Query("SELECT group_concat(EmailStatus, '|') FROM (SELECT * FROM Email_AuditTrail WHERE ErrorDetails <> '' ORDER BY EmailAuditTrailId)"))
     End Sub
 
     <Fact>

@@ -96,6 +96,8 @@ Public Class clsEmail_SMS
         ' the status is left unchanged so the alarm is picked up again next pass.
         If MySMSSettingsDataTable.Rows(0).Item("SMSType") = "G" Then If Not OpenPort() Then Exit Sub
         strAlarmEvent = MyTempDataTable.Rows(0).Item("EquipmentName").ToString() & vbCrLf & vbCrLf & strAlarmEvent & vbCrLf & "DT: - " & strLogDateTime
+        ' The alarm's status moves once a pass, however many numbers fail.
+        Dim blnStatusMoved As Boolean = False
         For intSMSNoLoop = 0 To strSMSNo.Length - 1
             Try
                 If MySMSSettingsDataTable.Rows(0).Item("SMSType") = "G" Then
@@ -109,13 +111,13 @@ Public Class clsEmail_SMS
                 End If
 
                 If strTempString = "OK" Then
-                    Call UpdateTabelQuery("Update EquipmentAlarmLog Set SMSStatus=2 Where AlarmLogId=" & lngAlarmLogId, strTransDBName)
+                    Call UpdateTabelQuery("Update EquipmentAlarmLog Set SMSStatus=2 Where AlarmLogId=" & lngAlarmLogId, strTransDBName) : blnStatusMoved = True
                     Call UpdateSMSAuditTrail(MyTempDataTable.Rows(0).Item("EquipmentId").ToString(), MyTempDataTable.Rows(0).Item("EquipmentName").ToString(), strSMSNo(intSMSNoLoop), strAlarmEvent, 2, "")
                 Else
                     ' Status 0 means never tried and 1 means one failed attempt, so a failure
                     ' moves 0 to 1 (retried next pass) and 1 to 3 (no longer selected by the poll
                     ' query).
-                    Call UpdateTabelQuery("Update EquipmentAlarmLog Set SMSStatus = Case SMSStatus When 1 Then 3 When 0 Then 1 End Where AlarmLogId=" & lngAlarmLogId, strTransDBName)
+                    If Not blnStatusMoved Then Call UpdateTabelQuery("Update EquipmentAlarmLog Set SMSStatus = Case SMSStatus When 1 Then 3 When 0 Then 1 End Where AlarmLogId=" & lngAlarmLogId, strTransDBName) : blnStatusMoved = True
                     Call UpdateSMSAuditTrail(MyTempDataTable.Rows(0).Item("EquipmentId").ToString(), MyTempDataTable.Rows(0).Item("EquipmentName").ToString(), strSMSNo(intSMSNoLoop), strAlarmEvent, 3, strTempString)
                 End If
 
@@ -131,6 +133,8 @@ Public Class clsEmail_SMS
     Public Sub SendEmail(ByVal lngAlarmLogId As Long, ByVal intEquipmentId As Integer, ByVal strAlarmEvent As String, ByVal strLogDateTime As String, ByVal strEmailStatus As String)
         MyTempDataTable = MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId).CopyToDataTable()
 
+        ' The alarm's status moves once a pass, however many addresses fail.
+        Dim blnStatusMoved As Boolean = False
         For intEmailLoop = 0 To strEmailAddress.Length - 1
             Try
                 ' A new message is built for each recipient and disposed in Finally.
@@ -159,12 +163,12 @@ Public Class clsEmail_SMS
                 If MySMTPConfigDataTable.Rows(0).Item("SMTPSSL").ToString() = "1" Then objSMTPClient.EnableSsl = True Else objSMTPClient.EnableSsl = False
 
                 objSMTPClient.Send(mail)
-                Call UpdateTabelQuery("Update EquipmentAlarmLog Set EmailStatus=2 Where AlarmLogId=" & lngAlarmLogId, strTransDBName)
+                Call UpdateTabelQuery("Update EquipmentAlarmLog Set EmailStatus=2 Where AlarmLogId=" & lngAlarmLogId, strTransDBName) : blnStatusMoved = True
                 Call UpdateEmailAuditTrail(MyTempDataTable.Rows(0).Item("EquipmentId").ToString(), MyTempDataTable.Rows(0).Item("EquipmentName").ToString(), MySMTPConfigDataTable.Rows(0).Item("SMTPEmail").ToString(), strEmailAddress(intEmailLoop), strSMTPSubject, HTML, "2", "")
 
             Catch ex As Exception
                 WriteErrorLogFile(ReplaceStr(ex.Message), "EMAIL SEND FOR " & lngAlarmLogId)
-                Call UpdateTabelQuery("Update EquipmentAlarmLog Set EmailStatus = Case EmailStatus When 1 Then 3 When 0 Then 1 End Where AlarmLogId=" & lngAlarmLogId, strTransDBName)
+                If Not blnStatusMoved Then Call UpdateTabelQuery("Update EquipmentAlarmLog Set EmailStatus = Case EmailStatus When 1 Then 3 When 0 Then 1 End Where AlarmLogId=" & lngAlarmLogId, strTransDBName) : blnStatusMoved = True
                 ' The audit status mirrors the log update: 3 after a second failure, otherwise 1.
                 Call UpdateEmailAuditTrail(MyTempDataTable.Rows(0).Item("EquipmentId").ToString(), MyTempDataTable.Rows(0).Item("EquipmentName").ToString(), MySMTPConfigDataTable.Rows(0).Item("SMTPEmail").ToString(), strEmailAddress(intEmailLoop), strSMTPSubject, HTML, IIf(strEmailStatus = "1", "3", "1"), ReplaceStr(ex.Message))
             Finally
