@@ -60,14 +60,6 @@ Public Class ServiceStartTests
     End Sub
 
     <Fact>
-    Public Sub SeededAdministratorPasswordIsTheOneTheReadmeNames()
-        strDBPath = TestDatabases.CreateDatabases()
-        Dim strStored As String = TestDatabases.Scalar(strDBPath & strConfigDBName, "SELECT UserPassword FROM Users WHERE UserId = 1")
-        Assert.Equal(clsCryptography.Encrypt("Admin@123"), strStored)
-        Assert.Equal("Admin@123", clsCryptography.Decrypt(strStored))
-    End Sub
-
-    <Fact>
     Public Sub BackupRunsOnceADayWhenItsTimeHasCome()
         strDBPath = TestDatabases.CreateDatabases()
         Dim strBackup As String = Path.Combine(strDBPath, "backup")

@@ -104,8 +104,7 @@ Public Class Data_Log
                         MyDgvColumnData.ReadOnly = True
                         ' Width is scaled by 10, so a width of 12 gives a 120 px column. A width
                         ' of 0 hides the column but keeps its value readable, which is how the
-                        ' click handler can read BatchId. (A column cannot be narrower than its
-                        ' MinimumWidth, so the hidden one keeps its width.)
+                        ' click handler can read BatchId.
                         If Val(arrDatatype(3)) > 0 Then
                             MyDgvColumnData.Visible = True
                             MyDgvColumnData.Width = arrDatatype(3) * 10
