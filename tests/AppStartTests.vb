@@ -12,6 +12,8 @@ Public Class AppStartTests
     Implements IDisposable
     Private ReadOnly lstMessages As New List(Of String)
     Private intLoginDialogs As Integer
+    Private intChangeDialogs As Integer
+    Private strNewPassword As String
     Private WithEvents tmrAnswer As New Timer With {.Interval = 100, .Enabled = True}
 
     Private Sub tmrAnswer_Tick(sender As Object, e As EventArgs) Handles tmrAnswer.Tick
@@ -22,6 +24,15 @@ Public Class AppStartTests
             ElseIf TypeOf frmOpen Is frmLogin AndAlso frmOpen.Modal Then
                 intLoginDialogs += 1
                 frmOpen.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf frmOpen Is frmChangePassword AndAlso frmOpen.Visible Then
+                intChangeDialogs += 1
+                If strNewPassword Is Nothing Then
+                    frmOpen.DialogResult = DialogResult.Cancel
+                Else
+                    CType(frmOpen, frmChangePassword).txtNewPassword.Text = strNewPassword
+                    CType(frmOpen, frmChangePassword).txtConfirmPassword.Text = strNewPassword
+                    CType(frmOpen, frmChangePassword).cmdOk.PerformClick()
+                End If
             End If
         Next
     End Sub
@@ -29,6 +40,7 @@ Public Class AppStartTests
     Public Sub Dispose() Implements IDisposable.Dispose
         tmrAnswer.Dispose()
         intLogOutTime = 0
+        intPasswordLockCount = 0
         For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
             frmOpen.Dispose()
         Next
@@ -67,17 +79,37 @@ Public Class AppStartTests
     End Sub
 
     <Fact>
-    Public Sub WrongPasswordIsRefusedAndAuditedAndALockedUserIsRefused()
+    Public Sub WrongPasswordsInARowLockTheUserAndANotActiveUserIsRefused()
         strDBPath = TestDatabases.CreateDatabases()
+        intPasswordLockCount = 3
+        For Each strPassword In {"Admin@124", "Admin@123", "Admin@124", "Admin@124"}
+            Call New frmLogin().Login("admin", strPassword)
+        Next
+        Assert.Equal(0L, TestDatabases.Scalar(strDBPath & strConfigDBName, "SELECT UserStatus FROM Users WHERE UserId = 1"))
         Assert.False(New frmLogin().Login("admin", "Admin@124"))
-        Assert.Equal({"INVALID LOGIN PASSWORD"}, lstMessages)
-        Assert.Equal(0, intUserId)
-        Assert.Equal({"Wrong Password Attempt By User admin"}, AuditEvents())
-
-        TestDatabases.RunScript(strDBPath & strConfigDBName, "UPDATE Users SET UserStatus = 2 WHERE UserId = 1")
+        Assert.Equal(2L, TestDatabases.Scalar(strDBPath & strConfigDBName, "SELECT UserStatus FROM Users WHERE UserId = 1"))
+        Assert.Equal({"Wrong Password Attempt By User admin", "User admin Locked"}, AuditEvents().Skip(3))
         Assert.False(New frmLogin().Login("admin", "Admin@123"))
         Assert.Equal("USER ACCOUNT IS LOCKED. PLEASE CONTACT APPLICATION ADMINISTRATOR", lstMessages.Last)
+
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "UPDATE Users SET UserStatus = 1 WHERE UserId = 1")
+        Assert.False(New frmLogin().Login("admin", "Admin@123"))
+        Assert.Equal("USER ACCOUNT IS NOT ACTIVE. PLEASE CONTACT APPLICATION ADMINISTRATOR", lstMessages.Last)
+        Assert.Equal("Not Active User admin Refused", AuditEvents().Last)
+        Assert.Equal({0, 4}, {intUserId, lstMessages.Where(Function(m) m = "INVALID LOGIN PASSWORD").Count})
+    End Sub
+
+    <Fact>
+    Public Sub PasswordSetByTheAdministratorMustBeChangedAtTheNextLogin()
+        strDBPath = TestDatabases.CreateDatabases()
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "INSERT INTO Users (UserId, UserName, LoginName, UserPassword, UserGroupId, PasswordFrequency, UserStatus, LastPasswordChange) VALUES (2, 'Operator', 'op', '" & clsCryptography.Encrypt("Oper@1234") & "', 1, 30, 0, '')")
+        Assert.False(New frmLogin().Login("op", "Oper@1234"))
         Assert.Equal(0, intUserId)
+        strNewPassword = "Newer@5678"
+        Assert.True(New frmLogin().Login("op", "Oper@1234"))
+        Assert.Equal({"Password Changed", "User Logged In Successfully"}, AuditEvents())
+        Assert.True(New frmLogin().Login("op", "Newer@5678"))
+        Assert.Equal(2, intChangeDialogs)
     End Sub
 
     <Fact>

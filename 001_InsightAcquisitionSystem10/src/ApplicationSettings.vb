@@ -259,6 +259,7 @@ Public Class ApplicationSettings
         If UpdateTabelQuery(strUpdateSQL, strConfigDBName) = 0 Then Return
         'WRITING THE MODIFICATION DETAILS IN USER TRAIL TABLE
         intLogOutTime = Val(cmbAutoLogoutTime.Text) * 60
+        intPasswordLockCount = Val(cmbUserLockCount.Text)
         ' Each audit check compares the pre-update row with the control text. Just above, the
         ' logout value is the combo value times 60, e.g. 15 gives 900.
         If datatable.Rows(0)("CompanyName").ToString <> txtCompanyName.Text.Trim Then UpdateUserAuditTrail("Company Name Changed From " & ReplaceStr1(datatable.Rows(0)("CompanyName").ToString) & " To " & ReplaceStr1(txtCompanyName.Text) & "")
