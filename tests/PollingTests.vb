@@ -110,7 +110,7 @@ Public Class PollingTests
     End Sub
 
     <Fact>
-    Public Sub SilentDeviceAndDamagedRecordFrameAreTriedAgainOnTheNextPassAndAnEmptyCountReadsNothing()
+    Public Sub SilentDeviceAndDamagedRecordFrameAreTriedAgainOnTheNextPassASilentOneReadsOfflineAndAnEmptyCountReadsNothing()
         Using objRig As New DeviceRig("", ILOG, "slave=2 kind=ILOG name=ILOG-02 interval=3600")
             Dim blnFaults As Boolean = True
             Dim intReads As Integer = 0
@@ -134,9 +134,12 @@ Public Class PollingTests
             Assert.Equal("0", objRig.Value(strConfigDBName, "SELECT OnlineStatus FROM Equipments WHERE EquipmentId=2"))
 
             intReads = 0
+            objRig.Link.IsStopped = Function(id) id = 2
             objPoller.PollPass()
             Assert.Equal(0, intReads)
             Assert.Equal("1|1", objRig.Value(strTransDBName, strRows))
+            Assert.Equal("1", objRig.Value(strConfigDBName, "SELECT OnlineStatus FROM Equipments WHERE EquipmentId=2"))
+            Assert.Equal("OFFLINE", objRig.Diagnosis("EquipmentDiagnosis.xml", "EquipmentId='2'", "Status"))
         End Using
     End Sub
 

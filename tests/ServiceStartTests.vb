@@ -2,7 +2,8 @@ Imports System.Threading
 Imports selneNorService
 
 ''' <summary>
-''' The service's start: the database check and its retry, the activation key and the daily backup.
+''' The service's start: the database check and its retry, the activation key, the daily backup and
+''' a query that fails on an empty database.
 ''' </summary>
 <Collection("Service")>
 Public Class ServiceStartTests
@@ -77,5 +78,15 @@ Public Class ServiceStartTests
         Assert.StartsWith("BACKUP DONE", DiagnosisStatus(4))
 
         Assert.False(objBackup.BackupIfDue(New DateTime(2025, 3, 5, 18, 0, 0)))
+    End Sub
+
+    <Fact>
+    Public Sub FailingQueryReturnsNothingAndIsWrittenToTheErrorLog()
+        strDBPath = Path.Combine(Path.GetTempPath(), "ith_empty_" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(strDBPath)
+        Assert.Null(modFunctions.GetDataTable("Select * from CommunicationParameter", strConfigDBName))
+        Dim objEntry = Xml.Linq.XDocument.Load(Path.Combine(System.Windows.Forms.Application.StartupPath, "CommError", "CommError_" & Now.ToString("yyyyMMdd") & ".xml")).Root.Elements.Last
+        Assert.Equal("GetDataTable", objEntry.Element("Section").Value)
+        Assert.Contains("no such table: CommunicationParameter", objEntry.Element("Error").Value)
     End Sub
 End Class

@@ -151,6 +151,9 @@ Public Class clsDataLog
                             End If
                             UpdateEquipmentWrite("Status", "ONLINE", MyEquipmentDataSet.Tables(0).Rows(intRow)("EquipmentId"), "-")
                         Else
+                            ' No answer: the equipment reads OFFLINE until it answers again.
+                            UpdateEquipmentOnlineStatus(1, MyEquipmentDataSet.Tables(0).Rows(intRow)("EquipmentId"), "", "Online", "D")
+                            UpdateEquipmentWrite("Status", "OFFLINE", MyEquipmentDataSet.Tables(0).Rows(intRow)("EquipmentId"), "-")
                             Continue For
                         End If
 

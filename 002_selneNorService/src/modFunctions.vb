@@ -583,8 +583,8 @@ Module modFunctions
     End Function
 
     ''' <summary>
-    ''' Returns only the first result table. A failure shows a message box instead of writing the
-    ''' error log, and Nothing is returned.
+    ''' Returns only the first result table. A failure is written to the error log and Nothing is
+    ''' returned.
     ''' </summary>
     Public Function GetDataTable(ByVal strQuery As String, ByVal strActiveDB As String) As DataTable
         Dim MyDataAdapter As SQLiteDataAdapter = Nothing
@@ -600,7 +600,7 @@ Module modFunctions
             MyDataAdapter.Fill(MyDataSet)
             Return MyDataSet.Tables(0)
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information)
+            WriteErrorLogFile(ex.Message, "GetDataTable")
             Return Nothing
         Finally
             If Not IsNothing(MyDataAdapter) Then
