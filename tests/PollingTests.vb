@@ -83,6 +83,21 @@ Public Class PollingTests
     End Sub
 
     <Fact>
+    Public Sub RecordThatFailsToStoreEndsThePassAndStaysOnTheDeviceSoNoneIsLost()
+        Using objRig As New DeviceRig("", ILOG)
+            objRig.Link.Devices(1).Tick(Now.AddSeconds(3600))
+            TestDatabases.RunScript(strDBPath & strTransDBName, "CREATE TRIGGER Busy BEFORE INSERT ON Equipment_Log_1 WHEN NEW.SensorValue1 = '26.0' BEGIN SELECT RAISE(ABORT, 'database is locked'); END")
+            Dim objPoller As clsDataLog = objRig.NewPoller()
+            objPoller.PollPass()
+            Assert.Equal(2, objRig.Link.Devices(1).RecordCount)
+            TestDatabases.RunScript(strDBPath & strTransDBName, "DROP TRIGGER Busy")
+            objPoller.PollPass()
+            Assert.Equal("26.0,29.0", objRig.Value(strTransDBName, "SELECT group_concat(SensorValue1) FROM Equipment_Log_1"))
+            Assert.Equal(0, objRig.Link.Devices(1).RecordCount)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AutoclaveRecordsMakeOneBatchWithDetailsAndEventsNotRepeatedByTheNextEquipment()
         Using objRig As New DeviceRig("", "slave=2 kind=AC name=AC-01 interval=60 batch=7", ILOG)
             Dim dtStart As DateTime = objRig.Link.Devices(2).Clock(Now)

@@ -360,9 +360,11 @@ Public Class clsDataLog
                     strReturnString = UpdateDataLog(lngSingleDataRow, intDeviceId, strEquipmentId, strDeviceCode, intEquipmentIndex)
 
                     ' The device record is cleared only after UpdateDataLog returns without
-                    ' "Error", so a record whose time stamp or insert fails stays on the device
-                    ' for the next poll. Any other return counts as handled, including records
-                    ' whose log type is not 65, 66 or 76.
+                    ' "Error"; a record whose time stamp or insert fails ends the pass, so it stays
+                    ' on the device for the next poll (a later clear would remove it, the oldest).
+                    ' Any other return counts as handled, including records whose log type is
+                    ' not 65, 66 or 76.
+                    If strReturnString.Contains("Error") Then Exit For
                     If Not strReturnString.Contains("Error") Then
 
                         intPLCDataLogCount = ReadDataLogCount(intDeviceId)
