@@ -5,7 +5,7 @@ set -euo pipefail
 out="$(cd "$(dirname "$0")/../out" && pwd)"
 if [ -z "${DISPLAY:-}" ]; then            # Delay() calls Application.DoEvents, which needs a display
   export DISPLAY=:77
-  pgrep -f "Xvfb :77" >/dev/null || { Xvfb :77 -nolisten tcp >/dev/null 2>&1 & sleep 1; }
+  pgrep -f "Xvfb :77" >/dev/null || { Xvfb :77 -nolisten tcp >/dev/null 2>&1 & echo $! >"$out/xvfb.pid"; sleep 1; }
 fi
 cp -u /usr/lib/mono/4.5/mono-service.exe "$out/"   # makes Application.StartupPath the output folder
 [ -f "$out/service.lock" ] && kill -0 "$(cat "$out/service.lock")" 2>/dev/null && { echo "service already running"; exit 0; }

@@ -21,7 +21,7 @@ setup)
   case "${2:-}" in modem) type=G ;; url) type=U ;; *) echo "usage: $0 setup modem|url" >&2; exit 2 ;; esac
   sqlite3 -bail "$db/Config_DB.db" <<SQL
 UPDATE ApplicationSetup SET SMSOption = 'Y', EmailOption = 'Y', SMSNo = '9990001111,9990002222',
-  EmailAddress = 'ops@localhost,qa@localhost';
+  EmailAddress = 'ops@localhost.localdomain,qa@localhost.localdomain';
 UPDATE SMS_Settings SET SMSType = '$type', CommPort = 'COM8', BaudRate = '9600', Parity = 'None', DataBits = '8',
   StopBits = '1', SMSURL = 'http://localhost:8025/send?to={MobileNo}&text={Message}', SMSResponse = 'OK';
 UPDATE SMTP_Config SET SMTPAddress = 'localhost', SMTPPort = 2525, SMTPEmail = 'das@localhost',

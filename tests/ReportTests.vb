@@ -135,14 +135,27 @@ Public Class ReportTests
     <Fact>
     Public Sub BatchAnalysisBatchReportPrintsSummaryLogAndReviewAndItsGraphAChart()
         AutoclaveBatch()
+        Config("INSERT INTO Equipments (EquipmentId, EquipmentName, DeviceTypeGroup, DeviceCode) VALUES (2, 'AUTOCLAVE-01', 'AC', 'AC');")
+        TestDatabases.RunScript(strFolder & "Transaction_DB.db", "UPDATE BatchMaster SET BatchStatus = 0;" &   ' the list shows open batches; a second one an hour later
+            "INSERT INTO BatchMaster (BatchId, EquipmentId, BatchDate, BatchNo, BatchStartTime, BatchStatus) SELECT 2, 2, BatchDate, '13:15-12-2026', datetime(BatchStartTime, '+1 hour'), 0 FROM BatchMaster;" &
+            "INSERT INTO BatchMasterDetail (BatchId, LogDateTime, ParameterCode1, ParameterValue1) SELECT 2, datetime(LogDateTime, '+1 hour'), 'T1', '119.9' FROM BatchMasterDetail WHERE BatchId = 1;")
         Dim objForm As New BatchAnalysis
         Assert.Null(objForm.BatchReport({}, True, False))
+        objForm.Show()
+        objForm.cmbEquipmentName.SelectedIndex = 1
+        objForm.lstBatchNo.SetSelected(0, True) : objForm.lstBatchNo.SetSelected(1, True)
+        objForm.BtnReport.PerformClick()
+        Dim objViewer As ReportViewer = Application.OpenForms.OfType(Of ReportViewer).Single
+        PumpUntil(Function() objViewer.Controls.OfType(Of Label).Any(Function(l) l.Text.Contains("SAVED AT")))
+        objViewer.Close()
         Dim lstImages As List(Of Integer) = Nothing
-        Dim strText As String = Render(objForm.BatchReport({1L}, True, False), lstImages)
+        Dim strText As String = PdfText(objViewer.strFileName, lstImages)
 
         Assert.Contains("Batch Report", strText)
         Assert.Contains("CYCLE NUMBER", strText)
         Assert.Contains("12:15-12-2026", strText)
+        Assert.Contains("13:15-12-2026", strText)
+        Assert.Contains("119.9", strText)
         Assert.Contains("CHAMBER", strText)
         Assert.Contains("PROCESS START", strText)
         Assert.Contains("123.4", strText)
@@ -154,6 +167,7 @@ Public Class ReportTests
         Assert.Contains("Cycle checked", strText)
         Assert.DoesNotContain("PROCESS START", strText)
         Assert.Equal(1, lstImages.Count)
+        objForm.Close()
     End Sub
 
     <Fact>

@@ -256,6 +256,24 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub EmailSmsConfigShowsTheSavedTicksAndSavesAClickedUntick()
+        AddEquipment("INSERT INTO Equipment_SMS_Email (EquipmentId, AlarmLookupId, AlarmCode, SMSStatus, EmailStatus) VALUES (1, 1, 1, 1, 1), (1, 2, 2, 0, 1);")
+        Dim frmAlarms = Shown(Of Email_SMS_Config)(2500)
+        Dim grdAlarms As DataGridView = frmAlarms.grdAlarmCode
+        Assert.Equal({True, True, False, True}, {0, 1}.SelectMany(Function(r) {grdAlarms.Rows(r).Cells(3).FormattedValue, grdAlarms.Rows(r).Cells(4).FormattedValue}))
+        Dim rctBox As Rectangle = grdAlarms.GetCellDisplayRectangle(3, 0, False)   ' a click on HIGH TEMPERATURE's SMS box
+        Dim objClick As New MouseEventArgs(MouseButtons.Left, 1, rctBox.X + rctBox.Width \ 2, rctBox.Y + rctBox.Height \ 2, 0)
+        grdAlarms.Focus()
+        For Each strHandler In {"OnMouseDown", "OnMouseClick", "OnMouseUp"}
+            GetType(DataGridView).GetMethod(strHandler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grdAlarms, {objClick})
+        Next
+        frmAlarms.cmdSave.Focus()
+        Assert.Equal({"DATA SAVE SUCCESSFULLY"}, Click(frmAlarms.cmdSave))
+        Assert.Equal("1,0,1;2,0,1", Config("SELECT group_concat(AlarmLookupId || ',' || SMSStatus || ',' || EmailStatus, ';') FROM Equipment_SMS_Email"))
+        Assert.Equal({"HIGH TEMPERATURE|SMS Enabled|SMS Disabled"}, Audit("Equipments_AuditTrail", "Parameter || '|' || OldValue || '|' || NewValue"))
+    End Sub
+
+    <Fact>
     Public Sub EquipmentsParameterSavesTheTickedRowsAfterTheSignature()
         AddEquipment("INSERT INTO Equipments_Parameter (EquipmentId, ParameterName, ParameterCode, ParameterResolution, ParameterUnit, ParameterColor, ParameterAxis) VALUES (1, 'Temperature 1', 'T1', 1, 'C', 'Blue', 'P'), (1, 'Humidity 1', 'H1', 1, '%', 'Green', 'S')")
         Dim frmParameters = Shown(Of Equipments_Parameter)(2500)

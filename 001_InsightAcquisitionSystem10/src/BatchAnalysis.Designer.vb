@@ -107,6 +107,7 @@ Partial Class BatchAnalysis
         Me.lstBatchNo.ItemHeight = 16
         Me.lstBatchNo.Location = New System.Drawing.Point(104, 93)
         Me.lstBatchNo.Name = "lstBatchNo"
+        Me.lstBatchNo.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Me.lstBatchNo.Size = New System.Drawing.Size(255, 212)
         Me.lstBatchNo.TabIndex = 4
         '

@@ -70,20 +70,20 @@ Public NotInheritable Class Email_SMS_Config
             ' AlarmCode, 2 AlarmDescription, 3 SMSStatus, 4 EmailStatus.
             For R As Integer = 0 To grdAlarmCode.RowCount - 1
                 stralarmlookupid = grdAlarmCode.Rows(R).Cells(0).Value.ToString
-                ' An empty cell counts as off, the same as "0".
+                ' An empty cell counts as off, the same as False.
                 If grdAlarmCode.Rows(R).Cells(3).Value.ToString = String.Empty Then
                     strSMSStatus = "0"
-                ElseIf grdAlarmCode.Rows(R).Cells(3).Value.ToString = "0" Then
+                ElseIf grdAlarmCode.Rows(R).Cells(3).Value.ToString = "False" Then
                     strSMSStatus = "0"
-                ElseIf grdAlarmCode.Rows(R).Cells(3).Value.ToString = "1" Then
+                ElseIf grdAlarmCode.Rows(R).Cells(3).Value.ToString = "True" Then
                     strSMSStatus = "1"
                 End If
 
                 If grdAlarmCode.Rows(R).Cells(4).Value.ToString = String.Empty Then
                     strEmailStatus = "0"
-                ElseIf grdAlarmCode.Rows(R).Cells(4).Value.ToString = "0" Then
+                ElseIf grdAlarmCode.Rows(R).Cells(4).Value.ToString = "False" Then
                     strEmailStatus = "0"
-                ElseIf grdAlarmCode.Rows(R).Cells(4).Value.ToString = "1" Then
+                ElseIf grdAlarmCode.Rows(R).Cells(4).Value.ToString = "True" Then
                     strEmailStatus = "1"
                 End If
 
@@ -101,23 +101,23 @@ Public NotInheritable Class Email_SMS_Config
                     ' Audit entries hold the alarm description as the new value. Disabling stores
                     ' "SMS Enabled" as the old value and "SMS Disabled" as the description.
                     ' Enabling leaves the old value empty.
-                    If MyDataTable.Rows(0)("SMSStatus").ToString = "1" And (grdAlarmCode.Rows(R).Cells(3).Value.ToString = "" Or grdAlarmCode.Rows(R).Cells(3).Value.ToString = "0") Then
+                    If MyDataTable.Rows(0)("SMSStatus").ToString = "1" And (grdAlarmCode.Rows(R).Cells(3).Value.ToString = "" Or grdAlarmCode.Rows(R).Cells(3).Value.ToString = "False") Then
                         straudittrailsNewValue(intAuditCount) = grdAlarmCode.Rows(R).Cells(2).Value.ToString
                         straudittrailsoldvalue(intAuditCount) = "SMS Enabled"
                         straudittrailsAlarmDescription(intAuditCount) = "SMS Disabled"
                         intAuditCount += 1
-                    ElseIf (MyDataTable.Rows(0)("SMSStatus").ToString = "0" Or MyDataTable.Rows(0)("SMSStatus").ToString = "") And grdAlarmCode.Rows(R).Cells(3).Value.ToString = "1" Then
+                    ElseIf (MyDataTable.Rows(0)("SMSStatus").ToString = "0" Or MyDataTable.Rows(0)("SMSStatus").ToString = "") And grdAlarmCode.Rows(R).Cells(3).Value.ToString = "True" Then
                         straudittrailsNewValue(intAuditCount) = grdAlarmCode.Rows(R).Cells(2).Value.ToString
                         straudittrailsoldvalue(intAuditCount) = ""
                         straudittrailsAlarmDescription(intAuditCount) = "SMS Enabled"
                         intAuditCount += 1
                     End If
-                    If MyDataTable.Rows(0)("EmailStatus").ToString = "1" And (grdAlarmCode.Rows(R).Cells(4).Value.ToString = "" Or grdAlarmCode.Rows(R).Cells(4).Value.ToString = "0") Then
+                    If MyDataTable.Rows(0)("EmailStatus").ToString = "1" And (grdAlarmCode.Rows(R).Cells(4).Value.ToString = "" Or grdAlarmCode.Rows(R).Cells(4).Value.ToString = "False") Then
                         straudittrailsNewValue(intAuditCount) = grdAlarmCode.Rows(R).Cells(2).Value.ToString
                         straudittrailsoldvalue(intAuditCount) = "Email Enabled"
                         straudittrailsAlarmDescription(intAuditCount) = "Email Disabled"
                         intAuditCount += 1
-                    ElseIf (MyDataTable.Rows(0)("EmailStatus").ToString = "0" Or MyDataTable.Rows(0)("EmailStatus").ToString = "") And grdAlarmCode.Rows(R).Cells(4).Value.ToString = "1" Then
+                    ElseIf (MyDataTable.Rows(0)("EmailStatus").ToString = "0" Or MyDataTable.Rows(0)("EmailStatus").ToString = "") And grdAlarmCode.Rows(R).Cells(4).Value.ToString = "True" Then
                         straudittrailsNewValue(intAuditCount) = grdAlarmCode.Rows(R).Cells(2).Value.ToString
                         straudittrailsoldvalue(intAuditCount) = ""
                         straudittrailsAlarmDescription(intAuditCount) = "Email Enabled"
@@ -131,7 +131,7 @@ Public NotInheritable Class Email_SMS_Config
                     ' When both channels are off, the row is deleted rather than kept with zeros.
                     ' Together with the insert rule below, the saves made here keep only rows with
                     ' at least one channel on.
-                    If (grdAlarmCode.Rows(R).Cells(3).Value.ToString = "" Or grdAlarmCode.Rows(R).Cells(3).Value.ToString = "0") And (grdAlarmCode.Rows(R).Cells(4).Value.ToString = "" Or grdAlarmCode.Rows(R).Cells(4).Value.ToString = "0") Then
+                    If (grdAlarmCode.Rows(R).Cells(3).Value.ToString = "" Or grdAlarmCode.Rows(R).Cells(3).Value.ToString = "False") And (grdAlarmCode.Rows(R).Cells(4).Value.ToString = "" Or grdAlarmCode.Rows(R).Cells(4).Value.ToString = "False") Then
                         strFinalQuery = strFinalQuery + "Delete from Equipment_SMS_Email where EquipmentId=" & cmbEquipmentName.SelectedValue & " and AlarmLookupId=" & stralarmlookupid
                     Else
                         strFinalQuery = strFinalQuery + "Update Equipment_SMS_Email set SMSStatus = " & strSMSStatus & ",EmailStatus = " & strEmailStatus & " where EquipmentId=" & cmbEquipmentName.SelectedValue & " and AlarmLookupId=" & stralarmlookupid
@@ -139,19 +139,19 @@ Public NotInheritable Class Email_SMS_Config
                 Else
                     ' With no saved record, only newly ticked channels are audited. Rows left
                     ' unticked produce neither a statement nor an audit entry.
-                    If grdAlarmCode.Rows(R).Cells(3).Value.ToString = "1" Then
+                    If grdAlarmCode.Rows(R).Cells(3).Value.ToString = "True" Then
                         straudittrailsNewValue(intAuditCount) = grdAlarmCode.Rows(R).Cells(2).Value.ToString
                         straudittrailsoldvalue(intAuditCount) = ""
                         straudittrailsAlarmDescription(intAuditCount) = "SMS Enabled"
                         intAuditCount += 1
                     End If
-                    If grdAlarmCode.Rows(R).Cells(4).Value.ToString = "1" Then
+                    If grdAlarmCode.Rows(R).Cells(4).Value.ToString = "True" Then
                         straudittrailsNewValue(intAuditCount) = grdAlarmCode.Rows(R).Cells(2).Value.ToString
                         straudittrailsoldvalue(intAuditCount) = ""
                         straudittrailsAlarmDescription(intAuditCount) = "Email Enabled"
                         intAuditCount += 1
                     End If
-                    If grdAlarmCode.Rows(R).Cells(3).Value.ToString = "1" Or grdAlarmCode.Rows(R).Cells(4).Value.ToString = "1" Then
+                    If grdAlarmCode.Rows(R).Cells(3).Value.ToString = "True" Or grdAlarmCode.Rows(R).Cells(4).Value.ToString = "True" Then
                         'New Record
                         If strFinalQuery <> String.Empty Then
                             strFinalQuery += ";"
@@ -203,10 +203,12 @@ Public NotInheritable Class Email_SMS_Config
 
                 ' Commas are added around DeviceTypeGroup so the whole list can be searched. For
                 ' example, "A,B" becomes ",A,B," and matches an equipment group of "B". Both
-                ' statuses start at 0, which shows as unticked, until the saved values are laid
-                ' over them.
-                strQuery = "SELECT AlarmLookupId,AlarmCode,AlarmDescription,0 SMSStatus,0 as EmailStatus FROM DeviceAlarmLookUp " & " WHERE ',' || DeviceTypeGroup || ',' LIKE '%" & MyEquipmentDataTable.Rows(0)("DeviceTypeGroup").ToString.Replace("'", "''") & "%' ORDER BY AlarmDescription"
+                ' statuses are Boolean columns (a check box cell shows only a Boolean as ticked),
+                ' empty and so unticked until the saved values are laid over them.
+                strQuery = "SELECT AlarmLookupId,AlarmCode,AlarmDescription FROM DeviceAlarmLookUp " & " WHERE ',' || DeviceTypeGroup || ',' LIKE '%" & MyEquipmentDataTable.Rows(0)("DeviceTypeGroup").ToString.Replace("'", "''") & "%' ORDER BY AlarmDescription"
                 MyAlarmCodeDataTable = GetDataTable(strQuery, strDeviceDBName)
+                MyAlarmCodeDataTable.Columns.Add("SMSStatus", GetType(Boolean))
+                MyAlarmCodeDataTable.Columns.Add("EmailStatus", GetType(Boolean))
 
                 strQuery = " SELECT * FROM Equipment_SMS_Email WHERE EquipmentId=" & cmbEquipmentName.SelectedValue
                 MyEquipmentSMSEmailTable = GetDataTable(strQuery, strConfigDBName)
@@ -376,8 +378,8 @@ Public NotInheritable Class Email_SMS_Config
             textboxcolm.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
             Call grdAlarmCode.Columns.Add(textboxcolm)
 
-            ' Checkbox columns are bound to 0/1 values. Save compares the cell text with "1", "0"
-            ' or "" to decide the status.
+            ' Checkbox columns are bound to Boolean values. Save compares the cell text with
+            ' "True", "False" or "" to decide the status.
             textboxcolm = New DataGridViewCheckBoxColumn
             textboxcolm.CellTemplate.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
             textboxcolm.HeaderText = "SMS Status"

@@ -174,6 +174,7 @@ Public Class SMS_Comm_Config
             If IIf(IsDBNull((myDatatable.Rows(0)("SMSResponse"))), "", myDatatable.Rows(0)("SMSResponse")) <> txtSmsResponse.Text.Trim Then _
                 UpdateUserAuditTrail("SMS Response Changed From " & myDatatable.Rows(0)("SMSResponse") & " To " & txtSmsResponse.Text.Trim)
             MsgBox("RECORD UPDATED SUCCESSFULLY", MsgBoxStyle.Information)
+            RestartService() 'Service Need To Be Restarted for updating Changes
             ' The reload makes the next save compare against what was just stored.
             DisplayOperation()
         End If

@@ -63,8 +63,9 @@ Public Module Program
     ''' CommunicationParameter port; an Equipments row (DeviceTypeGroup = kind, DeviceTypeId and
     ''' DeviceCode from DeviceType, CommunicationId = slave, offline); its Equipments_Parameter rows,
     ''' copied from DeviceTypeParameter in ParameterGroupNo, ParameterSrNo order (the order
-    ''' clsDataLog pairs them in); an Equipment_SMS_Email row for its alarm code when alerts=1; and
-    ''' its Equipment_Log_&lt;EquipmentId&gt; table in the Transaction database.
+    ''' clsDataLog pairs them in), ParameterColor from BGColor as the program's registration
+    ''' (InsertEquipmentParameter) takes it; an Equipment_SMS_Email row for its alarm code when
+    ''' alerts=1; and its Equipment_Log_&lt;EquipmentId&gt; table in the Transaction database.
     ''' </summary>
     Public Sub Setup(ByVal lstSettings As List(Of Dictionary(Of String, String)), ByVal strFolder As String)
         Using objConfig As New SQLiteConnection("data source =" & Path.Combine(strFolder, "Config_DB.db")),
@@ -82,7 +83,7 @@ Public Module Program
                     Execute(objConfig, "INSERT INTO Equipments (EquipmentName, EquipmentStatus, CommunicationId, DeviceTypeId, DeviceTypeGroup, DeviceCode, OnlineStatus) VALUES (@p0, 0, @p1, @p2, @p3, @p4, 1)",
                             objSim.Name, objSim.SlaveId, objType(0), objSim.Kind, objType(1))
                     objId = objConfig.LastInsertRowId
-                    Dim tblParameters As DataTable = Query(objDevice, "SELECT * FROM DeviceTypeParameter WHERE DeviceTypeId=@p0 ORDER BY ParameterGroupNo, ParameterSrNo", objType(0))
+                    Dim tblParameters As DataTable = Query(objDevice, "SELECT *, BGColor AS ParameterColor FROM DeviceTypeParameter WHERE DeviceTypeId=@p0 ORDER BY ParameterGroupNo, ParameterSrNo", objType(0))
                     Dim lstColumns = Query(objConfig, "SELECT * FROM Equipments_Parameter WHERE 0").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).
                         Where(Function(c) c <> "EquipmentId" AndAlso tblParameters.Columns.Contains(c)).ToList
                     For Each objRow As DataRow In tblParameters.Rows

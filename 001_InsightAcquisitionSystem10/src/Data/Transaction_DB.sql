@@ -31,7 +31,6 @@ CREATE TABLE BatchMaster (
     ApproveBy          TEXT DEFAULT NULL,
     ApproveDateTime    TEXT DEFAULT NULL,
     ApproveComments    TEXT,
-    Comments           TEXT,                -- written by both review and approve (Data_Log.vb)
     -- Autoclave cycle details shown on the MEA batch report.
     ProgramNo          TEXT,
     ProgramName        TEXT,
