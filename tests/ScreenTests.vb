@@ -21,6 +21,9 @@ Public Class ScreenTests
     Private WithEvents tmrAnswer As New Timer With {.Interval = 100, .Enabled = True}
 
     Public Sub New()
+        ' Mono's file dialog opens in the folder it last used, or else the desktop folder, and stops
+        ' on a message box when neither is there (as after an earlier run in a removed checkout).
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         strDBPath = TestDatabases.CreateDatabases()
         intUserId = 1 : strUserName = "Administrator" : strLoginName = "admin" : strFormAccess = "11111"
     End Sub
