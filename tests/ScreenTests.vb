@@ -201,6 +201,7 @@ Public Class ScreenTests
         Assert.Equal({"APPLICATION SETUP UPDATED SUCCESSFULLY"}, Click(frmSettings.cmdSave))
         Assert.Equal("Acme|QC|1|5|15|Yellow|yyyy-MM-dd HH:mm|Helvetica,20,Regular,Black", Config("SELECT CompanyName || '|' || DepartmentName || '|' || VisibleLogo || '|' || PasswordLockCount || '|' || SystemAutoLogoutTime || '|' || HeaderCellBgColor || '|' || LogDateTimeFormat || '|' || CompanyFont FROM ApplicationSetup"))
         Assert.EndsWith(" 22:30:00", Config("SELECT BackupTime FROM ApplicationSetup"))
+        Assert.Equal({900, 5}, {intLogOutTime, intPasswordLockCount})
         Assert.Equal({"Logo Changed", "Company Name Changed From Demo Company To Acme", "Department Name Changed From Quality Assurance To QC", "Logo Visibility Changed From No To Yes",
                       "User Lock Count Changed From 3 To 5", "Auto Logout Time Changed From 60 To 15", "Auto Backup Time Changed From 23:00:00 To 22:30:00", "Header Cell Bg Color Changed From LightGray To Yellow",
                       "Data Log Date Time Format Changed From dd/MM/yyyy HH:mm:ss To yyyy-MM-dd HH:mm", "Company Name Font Changed"}, Audit())
