@@ -188,7 +188,7 @@ Public Class clsLogData
                             If Convert.ToDateTime(MyDataTable.Rows(iRow)(iCol)).Year = 1900 Then
                                 pParagraph.Add(New Phrase(String.Empty, ValueFont))
                             Else
-                                pParagraph.Add(New Phrase(modGeneralFunctions.TranslateDateTimeForPrint(MyDataTable.Rows(iRow)(iCol)), ValueFont))
+                                pParagraph.Add(New Phrase(modDateFunctions.TranslateDateTimeForPrint(MyDataTable.Rows(iRow)(iCol)), ValueFont))
                             End If
                         ElseIf strColHeader(iCol).Contains("Sr NO.") Then
                             pParagraph.Add(New Phrase((iRow + 1).ToString, ValueFont))

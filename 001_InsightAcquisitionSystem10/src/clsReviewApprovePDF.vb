@@ -169,7 +169,7 @@ Public Class clsReviewApprovePDF
                             If Convert.ToDateTime(MyDataTable.Rows(i)(j)).Year = 1900 Then
                                 pParagraph.Add(New Phrase(String.Empty, ValueFont))
                             Else
-                                pParagraph.Add(New Phrase(modGeneralFunctions.TranslateDateTimeForPrint(MyDataTable.Rows(i)(j)), ValueFont))
+                                pParagraph.Add(New Phrase(modDateFunctions.TranslateDateTimeForPrint(MyDataTable.Rows(i)(j)), ValueFont))
                             End If
                         ElseIf strColHeader(j).Contains("Sr No") Then
                             pParagraph.Add(New Phrase((i + 1).ToString, ValueFont))
