@@ -9,9 +9,11 @@ Public Module TestDatabases
     Public Function CreateDatabases() As String
         Dim strFolder As String = Path.Combine(Path.GetTempPath(), "ith_" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(strFolder)
-        For Each strPair In {"Config_DB:Config_DB", "Device_DB:Device_DB", "Transaction_DB:Transaction_DB", "TansactionDB_Archive:Transaction_DB"}
+        For Each strPair In {"Config_DB:Config_DB DeviceTypes", "Device_DB:Device_DB DeviceTypes", "Transaction_DB:Transaction_DB", "TansactionDB_Archive:Transaction_DB"}
             Dim strParts() As String = strPair.Split(":"c)
-            RunScript(strFolder & strParts(0) & ".db", File.ReadAllText(Path.Combine(SchemaFolder, strParts(1) & ".sql")))
+            For Each strSchema In strParts(1).Split(" "c)
+                RunScript(strFolder & strParts(0) & ".db", File.ReadAllText(Path.Combine(SchemaFolder, strSchema & ".sql")))
+            Next
         Next
         Return strFolder
     End Function

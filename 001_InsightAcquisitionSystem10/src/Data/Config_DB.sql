@@ -1,7 +1,7 @@
 -- Config_DB.db: settings, equipment, users and menus.
--- Build: sqlite3 Config_DB.db < Config_DB.sql   (on an empty database)
+-- Build: cat Config_DB.sql DeviceTypes.sql | sqlite3 Config_DB.db   (on an empty database)
 --
--- Conventions used in all three files:
+-- Conventions used in all the .sql files here:
 --   * Date/time columns are TEXT holding 'yyyy-MM-dd HH:mm:ss'. The code reads them as strings,
 --     and System.Data.SQLite would turn a DATETIME/DATE/TIMESTAMP column into System.DateTime.
 --   * Ids that the code takes from LastInsertRowId are INTEGER PRIMARY KEY (the rowid alias).
@@ -214,38 +214,6 @@ CREATE TABLE Equipment_SMS_Email (
     EmailStatus         INTEGER DEFAULT 0    -- 1 = send
 );
 
--- Same definition as in Device_DB.sql: the program reads the parameter columns from this copy
--- (InsertEquipmentParameter), the service reads the Modbus columns from Device_DB.
-CREATE TABLE DeviceTypeParameter (
-    DeviceTypeParameterId INTEGER PRIMARY KEY,
-    DeviceTypeId          INTEGER,
-    ParameterGroupNo      INTEGER,
-    ParameterSrNo         INTEGER,
-    CommunicationAddress  INTEGER,   -- Modbus input register
-    ParameterId           INTEGER,
-    ParameterName         TEXT,
-    ParameterCode         TEXT,
-    ParameterResolution   INTEGER,
-    ParameterUnit         TEXT,
-    BGColor               TEXT,
-    ParameterLowLimit     TEXT,
-    ParameterDefaultValue TEXT,
-    ParameterAxis         TEXT,
-    DataLog               TEXT,
-    ParameterDisplay      TEXT,
-    ParameterLabelDisplay TEXT,
-    SMSAlert              TEXT,
-    EmailAlert            TEXT
-);
-
--- Same definition as in Device_DB.sql.
-CREATE TABLE IOStatus (
-    IOStatusId INTEGER PRIMARY KEY,
-    IOType     TEXT,
-    IOSrNo     INTEGER,
-    IOName     TEXT
-);
-
 -- ---------------------------------------------------------------------------------------------
 -- Users and rights
 -- ---------------------------------------------------------------------------------------------
@@ -369,29 +337,6 @@ INSERT INTO SMTP_Config
     (SMTPConfigId, SMTPAddress, SMTPPort, SMTPEmail, SMTPUserName, SMTPPassword,
      SMTPAuthentication, SMTPSSL, SMTPSignature)
 VALUES (1, 'localhost', 2525, 'das@localhost', '', '', '0', '0', 'DAS');
-
--- Device type parameters, the same rows as in Device_DB.sql.
--- DeviceTypeId 1 = ILOG (4 channels: set value TSTn then reading Tn per channel).
-INSERT INTO DeviceTypeParameter
-    (DeviceTypeParameterId, DeviceTypeId, ParameterGroupNo, ParameterSrNo, CommunicationAddress,
-     ParameterId, ParameterName, ParameterCode, ParameterResolution, ParameterUnit, BGColor,
-     ParameterLowLimit, ParameterDefaultValue, ParameterAxis, DataLog, ParameterDisplay,
-     ParameterLabelDisplay, SMSAlert, EmailAlert)
-VALUES
-    (1,  1, 1, 1,  7, 1, 'Set Temperature 1', 'TST1', 1, '°C', 'Red',    '0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
-    (2,  1, 1, 2,  6, 2, 'Temperature 1',     'T1',   1, '°C', 'Blue',   '0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
-    (3,  1, 1, 3, 11, 3, 'Set Temperature 2', 'TST2', 1, '°C', 'Orange', '0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
-    (4,  1, 1, 4, 10, 4, 'Temperature 2',     'T2',   1, '°C', 'Green',  '0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
-    (5,  1, 1, 5, 15, 5, 'Set Temperature 3', 'TST3', 1, '°C', 'Purple', '0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
-    (6,  1, 1, 6, 14, 6, 'Temperature 3',     'T3',   1, '°C', 'Brown',  '0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
-    (7,  1, 1, 7, 19, 7, 'Set Temperature 4', 'TST4', 1, '°C', 'Magenta','0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
-    (8,  1, 1, 8, 18, 8, 'Temperature 4',     'T4',   1, '°C', 'Black',  '0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
--- DeviceTypeId 2 = AC (autoclave).
-    (9,  2, 1, 1,  7, 1, 'Set Temperature',   'TST1', 1, '°C',  'Red',   '0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
-    (10, 2, 1, 2,  6, 2, 'Temperature',       'T1',   1, '°C',  'Blue',  '0', '0', 'P', 'Y', 'Y', 'Y', 'N', 'N'),
-    (11, 2, 1, 3, 10, 3, 'Pressure',          'PR',   2, 'bar', 'Green', '0', '0', 'S', 'Y', 'Y', 'Y', 'N', 'N');
-
-INSERT INTO IOStatus (IOStatusId, IOType, IOSrNo, IOName) VALUES (1, 'DI', 1, 'DOOR');
 
 INSERT INTO UserGroup (UserGroupId, UserGroupName, Description)
 VALUES (1, 'Administrator', 'All rights');
