@@ -364,7 +364,6 @@ Public Class clsDataLog
                     ' on the device for the next poll (a later clear would remove it, the oldest).
                     ' Any other return counts as handled, including records whose log type is
                     ' not 65, 66 or 76.
-                    If strReturnString.Contains("Error") Then Exit For
                     If Not strReturnString.Contains("Error") Then
 
                         intPLCDataLogCount = ReadDataLogCount(intDeviceId)
@@ -387,6 +386,8 @@ Public Class clsDataLog
 
                         End If
 
+                    Else
+                        Exit For
                     End If
 
                     UpdateEquipmentOnlineStatus(0, strEquipmentId, "", "Online", "D")
