@@ -289,7 +289,11 @@ Public Class ScreenTests
         ucRows(0).txtParameterName.Text = "Chamber" : Pick(ucRows(0).cmbParameterColor, "Red") : Pick(ucRows(0).cmbParameterAxis, "Secondary")
         Assert.Equal({"RECORD UPDATED SUCCESSFULLY"}, Click(frmParameters.cmdSave))
         Assert.Equal("Chamber,Red,S,1;Humidity 1,Green,S,1", Config("SELECT group_concat(ParameterName || ',' || ParameterColor || ',' || ParameterAxis || ',' || ParameterResolution, ';') FROM Equipments_Parameter"))
-        Assert.Equal({"Temperature 1 Parameter Name Change|Temperature 1|Chamber|checked", "Temperature 1 Parameter Graph Color Change|Blue|Red|checked", "Temperature 1 Parameter Axis Change|Primary|Secondary|checked"},
+        ucRows = frmParameters.pnlParameter.Controls.OfType(Of uc_Parameter).ToList
+        ucRows(1).chkParameter.Checked = True : ucRows(1).txtParameterName.Text = "Moisture"
+        Assert.Equal({"RECORD UPDATED SUCCESSFULLY"}, Click(frmParameters.cmdSave))
+        Assert.Equal("Chamber,Red,S,1;Moisture,Green,S,1", Config("SELECT group_concat(ParameterName || ',' || ParameterColor || ',' || ParameterAxis || ',' || ParameterResolution, ';') FROM Equipments_Parameter"))
+        Assert.Equal({"Temperature 1 Parameter Name Change|Temperature 1|Chamber|checked", "Temperature 1 Parameter Graph Color Change|Blue|Red|checked", "Temperature 1 Parameter Axis Change|Primary|Secondary|checked", "Humidity 1 Parameter Name Change|Humidity 1|Moisture|checked"},
                      Audit("Equipments_AuditTrail", "Parameter || '|' || OldValue || '|' || NewValue || '|' || Comments"))
     End Sub
 

@@ -127,7 +127,8 @@ Public NotInheritable Class Equipments_Parameter
             Next
             MsgBox("Record Updated Successfully".ToUpper, vbInformation)
             ' Reloading refreshes MyDataTable from the database, so the next save audits against
-            ' the values just written.
+            ' the values just written; the old rows are removed first, as on a change of equipment.
+            Call DisposeComponent()
             Call PopulateParameterList()
             updateSuccess = True
         Catch ex As Exception

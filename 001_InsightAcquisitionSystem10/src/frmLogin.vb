@@ -3,7 +3,7 @@
 ''' password, and audits the wrong password). Wrong passwords of an active user are counted while
 ''' the program runs and lock the user (UserStatus 2) at intPasswordLockCount; a Not Active user
 ''' (UserStatus 1) is refused; a password never set by its user or older than PasswordFrequency
-''' days must be changed first. On success the user's id, group and names come from the Users row
+''' months must be changed first. On success the user's id, group and names come from the Users row
 ''' and a login audit row is written.
 ''' </summary>
 Public Class frmLogin
@@ -65,7 +65,7 @@ Public Class frmLogin
         strLoginName = MyUserTable.Rows(0).Item("LoginName") & ""
         intPasswordFrequency = Val(MyUserTable.Rows(0).Item("PasswordFrequency") & "")
         Dim dtLastChange As DateTime
-        If Not DateTime.TryParse(MyUserTable.Rows(0).Item("LastPasswordChange") & "", dtLastChange) OrElse dtLastChange.AddDays(intPasswordFrequency) < Now Then
+        If Not DateTime.TryParse(MyUserTable.Rows(0).Item("LastPasswordChange") & "", dtLastChange) OrElse dtLastChange.AddMonths(intPasswordFrequency) < Now Then
             strPasswordChange = "Y"
             Using frmChange As New frmChangePassword
                 If frmChange.ShowDialog() <> DialogResult.OK Then
