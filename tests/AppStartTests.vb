@@ -114,7 +114,7 @@ Public Class AppStartTests
         TestDatabases.RunScript(strDBPath & strConfigDBName, "UPDATE Users SET PasswordFrequency = 3, LastPasswordChange = datetime('now', 'localtime', '-60 days') WHERE UserId = 2")
         Assert.True(New frmLogin().Login("op", "Newer@5678"))
         Assert.Equal(2, intChangeDialogs)
-        TestDatabases.RunScript(strDBPath & strConfigDBName, "UPDATE Users SET LastPasswordChange = datetime('now', 'localtime', '-3 months', '-1 day') WHERE UserId = 2")
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "UPDATE Users SET LastPasswordChange = datetime('now', 'localtime', '-4 months') WHERE UserId = 2")
         strNewPassword = Nothing
         Assert.False(New frmLogin().Login("op", "Newer@5678"))
         Assert.Equal(3, intChangeDialogs)
