@@ -127,6 +127,14 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub EmailSmsUserSavesNothingWithoutTheSetupRow()
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "DELETE FROM ApplicationSetup")
+        Dim frmUsers = Shown(Of Email_SMS_User)(2000)
+        Assert.Equal({"SAVE OPERATION FAILED"}, Click(frmUsers.cmdSave))
+        Assert.Empty(Audit())
+    End Sub
+
+    <Fact>
     Public Sub UserMasterAddsAUserWhosePasswordWithAQuoteLogsIn()
         Dim frmUsers = Shown(Of UserMaster)(800)
         Dim objBar As ucToolBar = frmUsers.frmtoolBar
@@ -173,6 +181,18 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub UserMasterSaysTheSaveFailedForAUserRemovedMeanwhile()
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "INSERT INTO Users (UserName, LoginName, UserPassword, UserGroupId, PasswordFrequency, UserStatus) VALUES ('Beta', 'beta', '" & clsCryptography.Encrypt("Beta@1234") & "', 1, 30, 0)")
+        Dim frmUsers = Shown(Of UserMaster)(800)
+        strPick = "beta"
+        Click(frmUsers.frmtoolBar.cmdFind)
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "DELETE FROM Users WHERE UserId = 2")   ' by another administrator
+        frmUsers.txtUserName.Text = "Beta Two"
+        Assert.Equal({"SAVE OPERATION FAILED"}, Click(frmUsers.frmtoolBar.cmdSave))
+        Assert.Empty(Audit())
+    End Sub
+
+    <Fact>
     Public Sub ApplicationSettingsSavesTheFieldsFontsFormatsAndLogo()
         Dim strLogo As String = Path.Combine(Application.StartupPath, "Logo", "Logo_L.jpg")
         Dim bytLogo() As Byte = If(File.Exists(strLogo), File.ReadAllBytes(strLogo), Nothing)
@@ -182,6 +202,7 @@ Public Class ScreenTests
         Assert.Equal({"PLEASE ENTER DEPARTMENT NAME."}, Click(frmSettings.cmdSave))
         frmSettings.txtDepartmentName.Text = "QC" : frmSettings.txtCompanyName.Text = "Acme"
         Pick(frmSettings.cmbUserLockCount, "5") : Pick(frmSettings.cmbAutoLogoutTime, "15") : Pick(frmSettings.cmbHeaderCellBgColor, "Yellow")
+        Pick(frmSettings.cmbRptDisplayDateTime, "NO")
         Pick(frmSettings.cmbDD, "yyyy") : Pick(frmSettings.cmbDDSP, "-") : Pick(frmSettings.cmbMM, "MM") : Pick(frmSettings.cmbYYYY, "dd") : Pick(frmSettings.cmbTime, "HH:mm")
         frmSettings.dtpBackupTime.Value = Today.AddHours(22.5)
         frmSettings.cmdCompanyFont.PerformClick()
@@ -201,6 +222,7 @@ Public Class ScreenTests
         Assert.Equal({"APPLICATION SETUP UPDATED SUCCESSFULLY"}, Click(frmSettings.cmdSave))
         Assert.Equal("Acme|QC|1|5|15|Yellow|yyyy-MM-dd HH:mm|Helvetica,20,Regular,Black", Config("SELECT CompanyName || '|' || DepartmentName || '|' || VisibleLogo || '|' || PasswordLockCount || '|' || SystemAutoLogoutTime || '|' || HeaderCellBgColor || '|' || LogDateTimeFormat || '|' || CompanyFont FROM ApplicationSetup"))
         Assert.EndsWith(" 22:30:00", Config("SELECT BackupTime FROM ApplicationSetup"))
+        Assert.Equal("NO", Config("SELECT ReportDisplayDateTime FROM ApplicationSetup"))
         Assert.Equal({900, 5}, {intLogOutTime, intPasswordLockCount})
         Assert.Equal({"Logo Changed", "Company Name Changed From Demo Company To Acme", "Department Name Changed From Quality Assurance To QC", "Logo Visibility Changed From No To Yes",
                       "User Lock Count Changed From 3 To 5", "Auto Logout Time Changed From 60 To 15", "Auto Backup Time Changed From 23:00:00 To 22:30:00", "Header Cell Bg Color Changed From LightGray To Yellow",
@@ -238,6 +260,15 @@ Public Class ScreenTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SmsCommConfigSavesOverANullType()
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "UPDATE SMS_Settings SET SMSType = NULL")
+        Dim frmSms = Shown(Of SMS_Comm_Config)(2000)
+        Assert.Equal({"RECORD UPDATED SUCCESSFULLY"}, Click(frmSms.cmdUpdate))
+        Assert.Equal("U", Config("SELECT SMSType FROM SMS_Settings"))
+        Assert.Equal({"SMS Source Changed From  To URL"}, Audit())
+    End Sub
+
     Private Sub AddEquipment(Optional ByVal strMore As String = "")
         TestDatabases.RunScript(strDBPath & strConfigDBName, "INSERT INTO Equipments (EquipmentId, EquipmentName, DeviceTypeGroup) VALUES (1, 'ILOG-1', 'ILOG'), (2, 'ILOG-2', 'ILOG');" & strMore)
     End Sub
@@ -257,6 +288,10 @@ Public Class ScreenTests
         Assert.Equal("1,1,1,1,0;1,2,2,0,1", Config("SELECT group_concat(EquipmentId || ',' || AlarmLookupId || ',' || AlarmCode || ',' || SMSStatus || ',' || EmailStatus, ';') FROM Equipment_SMS_Email"))
         Assert.Equal({"ILOG-1|HIGH TEMPERATURE||SMS Enabled|checked", "ILOG-1|LOW TEMPERATURE||Email Enabled|checked"},
                      Audit("Equipments_AuditTrail", "EquipmentName || '|' || Parameter || '|' || OldValue || '|' || NewValue || '|' || Comments"))
+        grdAlarms.Rows(0).Cells(3).Value = False   ' a second save on the open screen
+        Assert.Equal({"DATA SAVE SUCCESSFULLY"}, Click(frmAlarms.cmdSave))
+        Assert.Equal("1,2,2,0,1", Config("SELECT group_concat(EquipmentId || ',' || AlarmLookupId || ',' || AlarmCode || ',' || SMSStatus || ',' || EmailStatus, ';') FROM Equipment_SMS_Email"))
+        Assert.Equal({"HIGH TEMPERATURE|SMS Enabled|SMS Disabled"}, Audit("Equipments_AuditTrail", "Parameter || '|' || OldValue || '|' || NewValue").Skip(2))
     End Sub
 
     <Fact>
@@ -275,6 +310,18 @@ Public Class ScreenTests
         Assert.Equal({"DATA SAVE SUCCESSFULLY"}, Click(frmAlarms.cmdSave))
         Assert.Equal("1,0,1;2,0,1", Config("SELECT group_concat(AlarmLookupId || ',' || SMSStatus || ',' || EmailStatus, ';') FROM Equipment_SMS_Email"))
         Assert.Equal({"HIGH TEMPERATURE|SMS Enabled|SMS Disabled"}, Audit("Equipments_AuditTrail", "Parameter || '|' || OldValue || '|' || NewValue"))
+    End Sub
+
+    <Fact>
+    Public Sub EmailSmsConfigSavesBothTicksOnEveryAlarm()
+        AddEquipment()
+        Dim frmAlarms = Shown(Of Email_SMS_Config)(2500)
+        For Each rowAlarm As DataGridViewRow In frmAlarms.grdAlarmCode.Rows
+            rowAlarm.Cells(3).Value = True : rowAlarm.Cells(4).Value = True
+        Next
+        Assert.Equal({"DATA SAVE SUCCESSFULLY"}, Click(frmAlarms.cmdSave))
+        Assert.Equal("1,1,1;2,1,1;3,1,1", Config("SELECT group_concat(AlarmLookupId || ',' || SMSStatus || ',' || EmailStatus, ';') FROM Equipment_SMS_Email"))
+        Assert.Equal(6, Audit("Equipments_AuditTrail", "Parameter").Length)
     End Sub
 
     <Fact>
@@ -324,6 +371,10 @@ Public Class ScreenTests
         Assert.Equal({"Sample Vendor Pvt. Ltd.", "www.vendor.example"}, {frmAbout.lblCompanyName.Text, frmAbout.lblWeb.Text})
         Assert.EndsWith("1.0.0.1", frmAbout.lblApplicationVersion.Text)
         Assert.Equal({"ARE YOU SURE YOU UPDATE VERSION", "APPLICATION IS ALREADY UPDATED"}, Click(frmAbout.cmdUpdateVersion))
+        frmAbout.Dispose()
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "DELETE FROM Company_Info")
+        frmAbout = Shown(Of AboutUs)(500)
+        Assert.Equal("APPLICATION REQUIRES AN UPDATE. PLEASE UPDATE VERSION", frmAbout.lblVersion.Text)
         frmAbout.Dispose()
         TestDatabases.RunScript(strDBPath & strConfigDBName, "DROP TABLE Company_Info")
         frmAbout = Shown(Of AboutUs)(500)

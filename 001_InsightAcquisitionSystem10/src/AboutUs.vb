@@ -9,9 +9,9 @@ Public NotInheritable Class AboutUs
         Call FormSettings(Me, ToolTip)
 
         Dim dtDetails As DataTable = GetDataTable("Select * from Company_Info", strConfigDBName)
-        ' A Nothing result is taken to mean Company_Info is absent, so the details panel is hidden
-        ' and only the update prompt and button stay visible.
-        If dtDetails Is Nothing Then
+        ' A Nothing result or an empty table is taken to mean Company_Info is absent, so the details
+        ' panel is hidden and only the update prompt and button stay visible.
+        If dtDetails Is Nothing OrElse dtDetails.Rows.Count = 0 Then
             TableLayoutPanel1.Visible = False
             TableLayoutPanel1.Height = 100
             cmdUpdateVersion.Top = TableLayoutPanel1.Top + 10

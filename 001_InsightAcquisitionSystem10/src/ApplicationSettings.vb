@@ -93,7 +93,7 @@ Public Class ApplicationSettings
                         Dim ms As New System.IO.MemoryStream
                         source_image.Save(ms, System.Drawing.Imaging.ImageFormat.Gif)
                         source_image.Dispose()
-                        pictLogo.Image = Bitmap.FromStream(ms)
+                        pictLogo.Image = New Bitmap(Bitmap.FromStream(ms))
                         ms.Dispose()
                     End If
                     txtAutoDatabaseBackupPath.Text = .Tables(0).Rows(0).Item("BackupLocalPath").ToString
@@ -237,6 +237,7 @@ Public Class ApplicationSettings
         strUpdateSQL += ",FooterNote='" & ReplaceStr1(txtFooterNote.Text.Trim) & "'"
         strUpdateSQL += ",VisibleLogo='" & strLogoVisible & "'"
         strUpdateSQL += ",BackupLocalPath='" & ReplaceStr1(txtAutoDatabaseBackupPath.Text.Trim) & "'"
+        strUpdateSQL += ",ReportDisplayDateTime='" & ReplaceStr1(cmbRptDisplayDateTime.Text) & "'"
         strUpdateSQL += ",PasswordLockCount='" & ReplaceStr1(cmbUserLockCount.Text) & "'"
         strUpdateSQL += ",SystemAutoLogoutTime='" & ReplaceStr1(cmbAutoLogoutTime.Text) & "'"
         ' The date part is always the moment of saving; the audit check below compares only
@@ -414,6 +415,7 @@ Public Class ApplicationSettings
                     gallaryimagethumb.Save(sFilePath, jgpEncoder, myEncoderParameters)
                     pictLogo.Image = gallaryimagethumb
                 End If
+                szImage.Dispose()
                 Call UpdateUserAuditTrail("Logo Changed")
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information)

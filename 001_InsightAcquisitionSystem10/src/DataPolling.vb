@@ -79,8 +79,8 @@ Public Class DataPolling
 
     Private Sub bgwAutoBackup_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwAutoBackup.DoWork
         ' DateDiff with DateInterval.Day counts calendar-day boundaries crossed, not elapsed
-        ' hours, so a backup at 23:50 falls due again at 00:00.
-        If DateDiff(DateInterval.Day, Convert.ToDateTime(strLastBackUpDateTime), Now) >= 1 Then
+        ' hours, so the backup falls due on the next day once its time of day is reached.
+        If DateDiff(DateInterval.Day, Convert.ToDateTime(strLastBackUpDateTime), Now) >= 1 AndAlso Now.TimeOfDay >= Convert.ToDateTime(strBackupTime).TimeOfDay Then
             'Check if the Backup file has already been perforemd for today.
             If BackUpDatabase(strBackupPath) Then
                 ' Updating the in-memory time straight away stops the next tick, one second later,

@@ -58,11 +58,11 @@ Public NotInheritable Class Email_SMS_Config
         Dim strEmailStatus As String = String.Empty
         Dim intAuditCount As Integer = 0
         Dim stralarmlookupid As String = ""
-        ' These arrays have RowCount + 1 slots. Slots that are never filled stay Nothing, and the
-        ' audit loop below stops at the first one.
-        Dim straudittrailsAlarmDescription() As String = New String(grdAlarmCode.RowCount) {}
-        Dim straudittrailsNewValue() As String = New String(grdAlarmCode.RowCount) {}
-        Dim straudittrailsoldvalue() As String = New String(grdAlarmCode.RowCount) {}
+        ' These arrays have 2 * RowCount + 1 slots, room for an SMS and an Email entry on every row.
+        ' Slots that are never filled stay Nothing, and the audit loop below stops at the first one.
+        Dim straudittrailsAlarmDescription() As String = New String(2 * grdAlarmCode.RowCount) {}
+        Dim straudittrailsNewValue() As String = New String(2 * grdAlarmCode.RowCount) {}
+        Dim straudittrailsoldvalue() As String = New String(2 * grdAlarmCode.RowCount) {}
         Try
             intAuditCount = 0
 
@@ -177,6 +177,8 @@ Public NotInheritable Class Email_SMS_Config
                         If straudittrailsNewValue(i1) Is Nothing Then Exit For
                         Call InsertEquipmentAuditTrails(cmbEquipmentName.SelectedValue, cmbEquipmentName.Text, straudittrailsNewValue(i1), straudittrailsoldvalue(i1), straudittrailsAlarmDescription(i1), strComment)
                     Next
+                    ' Reloads the saved records, so a second save on the open screen compares with them.
+                    Call PopulateParameterList()
                     RestartService() 'Service Need To Be Restarted for updating Changes
                     MsgBox("DATA SAVE SUCCESSFULLY", vbOKOnly + vbInformation)
                 End If

@@ -141,6 +141,13 @@ Public Class Email_SMS_User
         ' that box and is skipped when writing the audit trail.
         Dim AudittrailSMSStr(5), AudittrailEmailStr(5) As String
 
+        ' Without a loaded ApplicationSetup row there are no stored values to compare with or to
+        ' update.
+        If strSMSNo Is Nothing Then
+            MsgBox("SAVE OPERATION FAILED", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+
         ' CHECK THE IF STATEMENT VALUES VALIDATION
 
         ' SMS NUMBER VALIDATION
@@ -304,7 +311,7 @@ Public Class Email_SMS_User
         ' first row.
         strUpdate = "UPDATE ApplicationSetup SET SMSOption = '" & strSMSOpt & "',SMSNo='" & strSMSNew.Replace("'", "''") & "', EmailOption='" & strEmailOpt & "',EmailAddress='" & strEmailNew.Replace("'", "''") & "'"
         ' Audit entries, the reload and the service restart happen only when UpdateTabelQuery
-        ' returns 1.
+        ' returns 1; otherwise it has shown the error and the wait control is hidden.
         If UpdateTabelQuery(strUpdate, strConfigDBName) = 1 Then
             ' These checks read MyDisplayDataSet from before the save, so they must stay ahead of
             ' DisplayOperation, which reloads it.
@@ -332,6 +339,8 @@ Public Class Email_SMS_User
             ' form compares against what was just written.
             Call DisplayOperation()
             Call RestartService()
+        Else
+            Call DisplayPleaseWaitControl(frmWait, False)
         End If
 
     End Sub

@@ -156,7 +156,7 @@ Public Class SMS_Comm_Config
         ' loaded at the last display with the new values, so they must run before DisplayOperation
         ' reloads it.
         If UpdateTabelQuery(strSQL, strConfigDBName) = 1 Then
-            If myDatatable.Rows(0)("SMSType") <> strSMSTypeNew Then UpdateUserAuditTrail("SMS Source Changed From " & strSMSTypeOld & " To " & strSMSType)
+            If IIf(IsDBNull(myDatatable.Rows(0)("SMSType")), "", myDatatable.Rows(0)("SMSType")) <> strSMSTypeNew Then UpdateUserAuditTrail("SMS Source Changed From " & strSMSTypeOld & " To " & strSMSType)
             ' A null column counts as "", so an empty box over a null column is not logged as a
             ' change.
             If IIf(IsDBNull((myDatatable.Rows(0)("CommPort"))), "", myDatatable.Rows(0)("CommPort")) <> cmbCommPort.Text.Trim Then _

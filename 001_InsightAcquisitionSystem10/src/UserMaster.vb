@@ -131,7 +131,13 @@ Public Class UserMaster
                 Try
                     strQuery = " INSERT INTO Users (UserName,LoginName,UserPassword,UserGroupId,PasswordFrequency,UserStatus) Values ('" & ReplaceStr(txtUserName.Text.Trim) & "','" & ReplaceStr(txtLoginName.Text.Trim) & "','" & clsCryptography.Encrypt(txtUserPassword.Text.Trim) & "','" & cmbUserGroupId.SelectedValue & "'," & "'" & txtPwdFrequency.Text.Trim & "'," & "'" & UserStatus.ToString & "')"
                     txtRecordId.Text = InsertRecordQuery(strQuery, strConfigDBName)
-                    If Val(txtRecordId.Text) > 0 Then Call UpdateUserAuditTrail("New User " & txtLoginName.Text & " Added Successfully")
+                    If Val(txtRecordId.Text) > 0 Then
+                        Call UpdateUserAuditTrail("New User " & txtLoginName.Text & " Added Successfully")
+                    Else
+                        txtRecordId.Text = String.Empty
+                        MsgBox("SAVE OPERATION FAILED", MsgBoxStyle.Information)
+                        Exit Sub
+                    End If
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Information, "SAVE DATA ERROR ON ADDING ALARM CONFIG")
                     Exit Sub
@@ -139,7 +145,7 @@ Public Class UserMaster
             Else
                 Try
                     strQuery = "Update Users Set UserName='" & ReplaceStr(txtUserName.Text.Trim) & "',LoginName='" & ReplaceStr(txtLoginName.Text.Trim) & "',UserPassword='" & clsCryptography.Encrypt(txtUserPassword.Text.Trim) & "',UserGroupId='" & cmbUserGroupId.SelectedValue & "'," & "UserStatus='" & UserStatus & "'," & "PasswordFrequency='" & txtPwdFrequency.Text & "'" & " Where UserId=" & txtRecordId.Text
-                    If UpdateTabelQuery(strQuery, strConfigDBName) = 1 Then
+                    If ExecuteParameterQuery(strQuery, strConfigDBName) = 1 Then
                         If myDisplayDataSet.Tables(0).Rows(0).Item("UserName") <> txtUserName.Text.Trim Then
                             Call UpdateUserAuditTrail("User Name Changed From " & myDisplayDataSet.Tables(0).Rows(0).Item("UserName") & " To " & txtUserName.Text.Trim)
                         End If
@@ -176,6 +182,9 @@ Public Class UserMaster
                             Call UpdateUserAuditTrail("Login Name " & myDisplayDataSet.Tables(0).Rows(0).Item("LoginName") & " Status Changed From " & OldStatus & " To " & NewStatus)
                         End If
                         Call DisplayOperation(frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex).Item(0), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)
+                    Else
+                        MsgBox("SAVE OPERATION FAILED", MsgBoxStyle.Information)
+                        Exit Sub
                     End If
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Information, "SAVE DATA ERROR ON UPDATING ALARM CONFIG")
