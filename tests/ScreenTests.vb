@@ -295,6 +295,24 @@ Public Class ScreenTests
         Assert.Equal("Chamber,Red,S,1;Moisture,Green,S,1", Config("SELECT group_concat(ParameterName || ',' || ParameterColor || ',' || ParameterAxis || ',' || ParameterResolution, ';') FROM Equipments_Parameter"))
         Assert.Equal({"Temperature 1 Parameter Name Change|Temperature 1|Chamber|checked", "Temperature 1 Parameter Graph Color Change|Blue|Red|checked", "Temperature 1 Parameter Axis Change|Primary|Secondary|checked", "Humidity 1 Parameter Name Change|Humidity 1|Moisture|checked"},
                      Audit("Equipments_AuditTrail", "Parameter || '|' || OldValue || '|' || NewValue || '|' || Comments"))
+        ' An equipment without parameters has no rows to save, not the ticked rows of the one before.
+        frmParameters.pnlParameter.Controls.OfType(Of uc_Parameter).First.chkParameter.Checked = True
+        Pick(frmParameters.cmbEquipmentName, "ILOG-2")
+        Assert.Equal({"SELECT ATLEAST ONE RECORD"}, Click(frmParameters.cmdSave))
+    End Sub
+
+    <Fact>
+    Public Sub ParameterSettingValueTakesBackspaceAfterThreeDecimalsAndAMinusFirstOnly()
+        Using ucSetting As New uc_ParameterSetting
+            Dim txtValue As TextBox = ucSetting.txtParameterValue
+            txtValue.Tag = "TN"
+            For Each objCase In {("12.345", ChrW(8), False), ("12.345", "6"c, True), ("5", "-"c, True), ("", "-"c, False)}
+                txtValue.Text = objCase.Item1 : txtValue.SelectionStart = txtValue.Text.Length
+                Dim objKey As New KeyPressEventArgs(objCase.Item2)
+                GetType(TextBox).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txtValue, {objKey})
+                Assert.Equal(objCase.Item3, objKey.Handled)
+            Next
+        End Using
     End Sub
 
     <Fact>
@@ -316,6 +334,13 @@ Public Class ScreenTests
             Assert.Equal({objCase.Item2}, lstMessages)
         Next
         Assert.Equal({"ILOG-1 RTC", "ILOG-2 RTC", "ILOG-1 RTC", "ILOG-2 RTC", "ILOG-1 RTC Sync", "ILOG-2 RTC Sync"}, Audit("Equipments_AuditTrail", "EquipmentName || ' ' || Parameter"))
+        ' With no rows left to report on (another sync by the same user clears them) the form comes back.
+        Assert.Equal({"RTC SYNC COMMAND INTIALISED"}, Click(frmRtc.cmdSyncRTC))
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "DELETE FROM Equipments_Write")
+        lstMessages.Clear()
+        Pump(12000, Function() frmRtc.Enabled)
+        Pump(300)
+        Assert.Equal({"FAILED TO SYNC RTC, PLEASE TRY AGAIN"}, lstMessages)
     End Sub
 
     <Fact>

@@ -61,7 +61,7 @@ Public Class CommPara
                 End If
             End With
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information, strApplicationName)
         Finally
             ' Runs even when loading fails, so the form is never left disabled.
             Me.Enabled = True
@@ -100,7 +100,7 @@ Public Class CommPara
             MsgBox("DATA SAVED SUCCESSFULLY", MsgBoxStyle.Information, strApplicationName)
             RestartService()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information, strApplicationName)
         Finally
             DisplayPleaseWaitControl(frmWait, False)
         End Try

@@ -116,6 +116,9 @@ Public Class CommPara1
             If txtRecordId.Text = String.Empty Then
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, strApplicationName)
+        Finally
+            DisplayPleaseWaitControl(frmWait, False)
         End Try
     End Sub
 

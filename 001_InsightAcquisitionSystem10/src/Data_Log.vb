@@ -217,7 +217,7 @@ Public Class Data_Log
             ClearControl()
             cmbEquipmentName_SelectedIndexChanged(sender, Nothing)
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information, strApplicationName)
         End Try
 
     End Sub

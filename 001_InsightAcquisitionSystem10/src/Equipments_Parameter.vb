@@ -80,7 +80,8 @@ Public NotInheritable Class Equipments_Parameter
         Return True
     End Function
     ''' <summary>
-    ''' Returns True once the loop finishes, even if some rows were skipped by the inner Catch.
+    ''' Returns True once every checked row is saved and audited; a row that throws stops the save
+    ''' at that row, as a failed update does.
     ''' </summary>
     Function SaveOperation() As Boolean
         Dim updateSuccess As Boolean = False 'Boolean
@@ -122,6 +123,8 @@ Public NotInheritable Class Equipments_Parameter
 
 
                     Catch ex As Exception
+                        MsgBox(ex.Message, vbInformation)
+                        Return False
                     End Try
                 End If
             Next
@@ -230,6 +233,9 @@ Public NotInheritable Class Equipments_Parameter
                     AddHandler ucParameter(i).chkParameter.CheckedChanged, AddressOf chkParameter_CheckedChanged
                     intY = intY + 40
                 Next
+            Else
+                ' No rows: an empty list, so a save reads none of the previous equipment's rows.
+                ReDim ucParameter(0)
             End If
             MyDataTable.Dispose()
         Catch ex As Exception

@@ -68,6 +68,11 @@ Public NotInheritable Class Equipments_RTC
                 End If
             End If
         Next
+        ' With no row queued (each failed insert has shown its error) there is nothing to wait for.
+        If strEquipmentIds = String.Empty Then
+            MsgBox("UNABLE TO SYNC RTC, PLEASE TRY AGAIN", MsgBoxStyle.Information)
+            Exit Sub
+        End If
         'RTC Intiated Successfully
         MsgBox("RTC SYNC COMMAND INTIALISED", MsgBoxStyle.Information)
         'Allow User to Wait
@@ -94,10 +99,15 @@ Public NotInheritable Class Equipments_RTC
                 tmrWriteStatus.Interval = 10000
                 tmrWriteStatus.Enabled = True
                 intReattempt = intReattempt + 1
+            Else
+                Me.Enabled = True
+                DisplayPleaseWaitControl(frmWait, False)
+                MsgBox("UNABLE TO SYNC RTC, PLEASE TRY AGAIN", MsgBoxStyle.Information)
             End If
             Exit Sub
         End If
-        ' No unit has reached D yet; after the retry, any F or P row is reported as a failure.
+        ' No unit has reached D yet; after the retry, F or P rows, or none at all, are reported as a
+        ' failure.
         If MyDataTable.Rows.Count = 0 Then
             If intReattempt = 1 Then
                 'Retry
@@ -109,12 +119,15 @@ Public NotInheritable Class Equipments_RTC
                 strQuery = "SELECT * FROM Equipments_Write Where UserId=" & intUserId.ToString & " And EquipmentId in (" & strEquipmentIds & ") And WriteStatus in ('F','P') And ActionType='RTC' "
                 MyDataTable = GetDataTable(strQuery, strConfigDBName)
                 'Check if any of them have Failed Status
-                If MyDataTable.Rows.Count > 0 Then
+                If MyDataTable IsNot Nothing AndAlso MyDataTable.Rows.Count > 0 Then
                     Me.Enabled = True
                     DisplayPleaseWaitControl(frmWait, False)
                     MsgBox("UNABLE TO SYNC RTC, PLEASE TRY AGAIN", MsgBoxStyle.Information)
                 Else
                     'UNEXPECTED PROBLEM
+                    Me.Enabled = True
+                    DisplayPleaseWaitControl(frmWait, False)
+                    MsgBox("FAILED TO SYNC RTC, PLEASE TRY AGAIN", MsgBoxStyle.Information)
                 End If
             End If
             Exit Sub

@@ -151,6 +151,10 @@ Public Class RestoreDatabase
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Restore Database")
+            cmdSelectPath.Enabled = True
+            cmdClose.Enabled = True
+            cmdRestoreDB.Enabled = True
         Finally
         End Try
     End Sub

@@ -405,7 +405,8 @@ Module modDBFunctions
 
     ''' <summary>
     ''' Uses strConnectionString, not strDBPath, and returns strField from the last row read. It
-    ''' returns an empty string when there are no rows or the value is DBNull. Errors are swallowed.
+    ''' returns an empty string when there are no rows or the value is DBNull, and Nothing after an
+    ''' error is shown.
     ''' </summary>
     Public Function RecordFind(ByVal strQuery As String, ByVal strField As String) As String
         Dim cn As SQLiteConnection = Nothing
@@ -426,7 +427,8 @@ Module modDBFunctions
             cmd.Dispose()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information)
+            RecordFind = Nothing
         Finally
             cn.Close()
         End Try

@@ -101,13 +101,13 @@ Public Class uc_ParameterSetting
             End If
 
             ' With three digits already after the point and the caret on the last character or at
-            ' the end, every key is rejected, e.g. "12.345" (point at 2, 2 + 4 = 6 = length).
-            If (textbox.SelectionStart > textbox.Text.Length - 2) And Not (textbox.Text.IndexOf(".") < 0) And Not (textbox.Text.IndexOf(".") + 4 <> textbox.Text.Length) Then
+            ' the end, every key but a control key such as Backspace is rejected, e.g. "12.345"
+            ' (point at 2, 2 + 4 = 6 = length).
+            If (textbox.SelectionStart > textbox.Text.Length - 2) And Not (textbox.Text.IndexOf(".") < 0) And Not (textbox.Text.IndexOf(".") + 4 <> textbox.Text.Length) And Not Char.IsControl(e.KeyChar) Then
                 e.Handled = True
             End If
-            ' Once a minus sign sits anywhere but the first position, every further key is
-            ' rejected.
-            If textbox.Text.IndexOf("-") > 0 Then
+            ' A minus sign is taken at the first position only.
+            If e.KeyChar = "-" And textbox.SelectionStart > 0 Then
                 e.Handled = True
             End If
 
