@@ -94,6 +94,25 @@ Public Class ReportTests
         Return sb.ToString
     End Function
 
+    ''' <summary>
+    ''' Runs the viewer's report through a clsData_Log of its own, as BuildPdf does, and returns the
+    ''' points of each series of the last chart it drew.
+    ''' </summary>
+    Private Shared Function ChartValues(ByVal objViewer As ReportViewer) As List(Of List(Of Double))
+        Dim pdfDoc As New iTextSharp.text.Document(iTextSharp.text.PageSize.A4.Rotate(), 40, 40, 150, 60)
+        PdfWriter.GetInstance(pdfDoc, New IO.MemoryStream)
+        pdfDoc.Open()
+        Dim objDataLog As New clsData_Log With {.pdfDoc = pdfDoc, .MyApplicationSetupDataTable = objViewer.MyApplicationSetupDataTable, .MyDataTable = objViewer.MyDataTable,
+            .strReportType = objViewer.strReportType, .strReportGroup = objViewer.strReportGroup, .strEquipmentId = objViewer.strEquipmentId,
+            .MyTempMinMaxDataTable = objViewer.MyTempMinMaxDataTable, .MyHumMinMaxDataTable = objViewer.MyHumMinMaxDataTable,
+            .MyReviewApproveDataTable = objViewer.MyReviewApproveDataTable, .MyBatchDataTable = objViewer.MyBatchDataTable}
+        objDataLog.LogData()
+        Dim objFlags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim objChart = CType(GetType(clsData_Log).GetField("objChart", objFlags).GetValue(objDataLog), DataVisualization.Charting.Chart)
+        Dim fldValues = GetType(DataVisualization.Charting.DataPointCollection).GetField("Values", objFlags)
+        Return objChart.Series.Select(Function(s) CType(fldValues.GetValue(s.Points), List(Of Double))).ToList
+    End Function
+
     <Theory>
     <InlineData("UA", "UAD", "User Audit Trail", "LogDateTime,LoginName,LogEvent", "2026-12-15 10:00:00|admin|LOGIN SUCCESSFUL")>
     <InlineData("EQU", "EQUD", "Equipment Audit Trail", "LogDateTime,EquipmentName,LoginName,Parameter,OldValue,NewValue,Comments", "2026-12-15 10:00:00|ILOG-01|admin|Set Temp|25|30|Process change")>
@@ -109,6 +128,20 @@ Public Class ReportTests
         Assert.Contains(If(strGroup = "AL", "HIGH TEMPERATURE", strRow.Split("|"c)(2).Replace("<b>", "")), strText)
         Assert.DoesNotContain("<b>", strText)
         Assert.Contains("Printed By", strText)
+    End Sub
+
+    <Theory>
+    <InlineData("ITH_1_0", "UA", "UAD", "LogDateTime,LoginName,LogEvent", "2026-12-15 10:00:00||LOGIN SUCCESSFUL")>
+    <InlineData("ITH_1_0", "EQU", "EQUD", "LogDateTime,EquipmentName,LoginName,Parameter,OldValue,NewValue,Comments", "2026-12-15 10:00:00|ILOG-01|admin|Set Temp||30|")>
+    <InlineData("ITH_1_0", "AL", "ALD", "AlarmLogId,LogDateTime,EquipmentName,AlarmEvent", "7|2026-12-15 10:00:00||HIGH TEMPERATURE")>
+    <InlineData("MEA_1_0", "AL", "ALD", "AlarmLogId,LogDateTime,BatchNo,EquipmentName,AlarmEvent", "7|2026-12-15 10:00:00||ILOG-01|HIGH TEMPERATURE")>
+    Public Sub AuditTrailGroupsPrintAnEmptyValueAsABlankCellInItsColumn(ByVal strApplication As String, ByVal strGroup As String, ByVal strType As String, ByVal strColumns As String, ByVal strRow As String)
+        strApplicationCode = strApplication
+        Dim objValues() As Object = strRow.Split("|"c).Select(Function(v) If(v = "", Nothing, CObj(v))).ToArray
+        Dim strText As String = Render(Viewer(strGroup, strType, "Audit Trail", Table(strColumns, objValues)))
+
+        Assert.Contains("15/12/2026 10:00:00", strText)
+        Assert.Contains(objValues.Last(Function(v) v IsNot Nothing).ToString, strText)
     End Sub
 
     <Fact>
@@ -130,6 +163,55 @@ Public Class ReportTests
         Assert.Contains("25.9", strText)
         Assert.Contains("Trend checked", strText)
         Assert.Equal(New List(Of Integer) From {CInt(iTextSharp.text.PageSize.A4.Height) - 80}, lstImages)
+    End Sub
+
+    <Fact>
+    Public Sub DataLogPrintsASensorWithoutSetValueParameterAndAnEmptyReading()
+        Config("INSERT INTO Equipments_Parameter (EquipmentParameterId, EquipmentId, ParameterName, ParameterCode) VALUES (1, 1, 'Chamber', 'T1');")
+        Dim objViewer = Viewer("DL", "DL", "Data Log Report", Table("LogDateTime,SensorSetValue1,SensorValue1",
+            {"2026-12-15 10:00:00", Nothing, Nothing}, {"2026-12-15 10:01:00", "25.0", "25.9"}))
+        objViewer.strEquipmentId = "1"
+        objViewer.MyTempMinMaxDataTable = Table("1Min,1Max,1Avg", {"25.9", "25.9", "25.9"})
+        IsReport = True : IsGraph = False
+        Dim strText As String = Render(objViewer)
+
+        Assert.Contains("CH1", strText)
+        Assert.Contains("15/12/2026 10:01:00", strText)
+    End Sub
+
+    ''' <summary>The data log of an application other than ITH: its table, or with PS in the device code its photostability table.</summary>
+    <Theory>
+    <InlineData("LG")>
+    <InlineData("PS")>
+    Public Sub DataLogOfOtherApplicationsPrintsAnEmptyReadingAndReadingsWithoutLimits(ByVal strDevice As String)
+        Config("INSERT INTO Equipments_Parameter (EquipmentParameterId, EquipmentId, ParameterName, ParameterCode, ParameterColor, ParameterAxis) VALUES " &
+               "(1, 1, 'Chamber', 'T1', '#FF0000', 'P'), (2, 1, 'Set', 'TSV', '#0000FF', 'P'), (3, 1, 'Low', 'TLL', '#00FF00', 'P'), (4, 1, 'High', 'TUL', '#00FF00', 'P');")
+        strApplicationCode = strIAS_1_0 : strDeviceCode = strDevice : strEquipmentDevice_Code = String.Empty
+        Dim objViewer = Viewer("DL", "DL", "Data Log Report", Table("LogDateTime,SensorSetValue1,SensorValue1",
+            {"2026-12-15 10:00:00", Nothing, Nothing}, {"2026-12-15 10:01:00", "25.0", "25.9"}))
+        objViewer.strEquipmentId = "1"
+        objViewer.MyTempMinMaxDataTable = Table("1Min,1Max,1Avg", {"25.9", "25.9", "25.9"})
+        Dim strText As String = Render(objViewer)
+        strDeviceCode = Nothing
+
+        Assert.Contains("15/12/2026 10:01:00", strText)
+        Assert.Contains("25.9", strText.Substring(strText.IndexOf("15/12/2026 10:01:00")))
+    End Sub
+
+    <Fact>
+    Public Sub DataLogHumidityChartPlotsEachSensorFromItsOwnColumn()
+        Config("INSERT INTO Equipments_Parameter (EquipmentParameterId, EquipmentId, ParameterName, ParameterCode, ParameterColor, ParameterAxis) VALUES " &
+               "(1, 1, 'RH 1', 'H1', '#FF0000', 'P'), (2, 1, 'RH 2', 'H2', '#0000FF', 'P'), (3, 1, 'Set', 'HSV', '#00FF00', 'P'), (4, 1, 'Low', 'HLL', '#00FF00', 'P'), (5, 1, 'High', 'HUL', '#00FF00', 'P');")
+        strApplicationCode = strIAS_1_0 : strDeviceCode = "HC" : strEquipmentDevice_Code = "HC"
+        Dim objViewer = Viewer("DL", "DL", "Data Log Report", Table("LogDateTime,SensorSetValue11,SensorValue11,SensorSetValue12,SensorValue12",
+            {"2026-12-15 10:00:00", "50", "41.5", "50", "52.5"}, {"2026-12-15 10:01:00", "50", "42.5", "50", "53.5"}))
+        objViewer.strEquipmentId = "1"
+        objViewer.MyHumMinMaxDataTable = Table("11Min,11Max,11Avg,12Min,12Max,12Avg", {"41.5", "42.5", "42", "52.5", "53.5", "53"})
+        Dim lstValues As List(Of List(Of Double)) = ChartValues(objViewer)
+        strDeviceCode = Nothing : strEquipmentDevice_Code = String.Empty
+
+        Assert.Equal({41.5, 42.5}, lstValues(0))
+        Assert.Equal({52.5, 53.5}, lstValues(1))
     End Sub
 
     <Fact>
@@ -168,6 +250,43 @@ Public Class ReportTests
         Assert.DoesNotContain("PROCESS START", strText)
         Assert.Equal(1, lstImages.Count)
         objForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BatchReportSummaryPrintsEachChannelWithItsOwnValues()
+        AutoclaveBatch()
+        Dim objViewer As ReportViewer = New BatchAnalysis().BatchReport({1L}, True, False)
+        With objViewer.MyTempMinMaxDataTable     ' an empty Set Temp maximum, and a channel past the parameter rows
+            .Rows(0)("TST1Max") = DBNull.Value : .Rows(0)("T1Max") = "130.5"
+            .Columns.AddRange({New DataColumn("T2Min"), New DataColumn("T2Max"), New DataColumn("T2Avg")})
+            .Rows(0)("T2Min") = "31.5" : .Rows(0)("T2Max") = "32.5" : .Rows(0)("T2Avg") = "32"
+        End With
+        Dim strText As String = Render(objViewer)
+
+        Assert.Contains("130.5", strText)
+        Assert.Contains("CH T2", strText)
+        Assert.Contains("32.5", strText)
+    End Sub
+
+    <Fact>
+    Public Sub BatchReportOfABatchWithoutRowsTellsItsSummaryIsMissing()
+        AutoclaveBatch()
+        TestDatabases.RunScript(strFolder & "Transaction_DB.db", "INSERT INTO BatchMaster (BatchId, EquipmentId, BatchDate, BatchNo, BatchStartTime, BatchStatus) " &
+            "SELECT 3, 2, datetime(BatchDate, '+1 hour'), '14:15-12-2026', datetime(BatchStartTime, '+1 hour'), 0 FROM BatchMaster WHERE BatchId = 1;")
+        Dim objViewer As ReportViewer = New BatchAnalysis().BatchReport({1L, 3L}, True, False)
+        Dim strText As String = PdfText(objViewer.BuildPdf(Nothing))
+
+        Assert.Contains("12:15-12-2026", strText)
+        Assert.Contains("MIN MAX", strReportError)
+    End Sub
+
+    <Fact>
+    Public Sub BatchGraphLeavesOutTheF0EventWithItsValue()
+        AutoclaveBatch()
+        TestDatabases.RunScript(strFolder & "Transaction_DB.db", "INSERT INTO BatchMasterDetail (BatchId, LogDateTime, ParameterCode1, ParameterValue1) VALUES (1, '" & Today.ToString("yyyy-MM-dd") & " 10:02:30', '', 'F0 VALUE 15');")
+        Dim lstValues As List(Of List(Of Double)) = ChartValues(New BatchAnalysis().BatchReport({1L}, False, True))
+
+        Assert.Equal({121.0, 121.0, 121.0}, lstValues(0))
     End Sub
 
     <Fact>
@@ -246,17 +365,26 @@ Public Class ReportTests
         Config("INSERT INTO Equipments_Parameter (EquipmentParameterId, EquipmentId, ParameterName, ParameterCode) VALUES (1, 1, 'Chamber', 'T1'), (2, 1, 'Store', 'T2');")
         For Each strApplication In {strITH_1_0, strIAS_1_0}
             strApplicationCode = strApplication
-            Dim objViewer = Viewer("MKT", "MKT", "MKT Report", Table("StartDate,EndDate,1Min,1Max,1Avg,2Min,2Max,2Avg",
-                {"2026-12-01 00:00:00", "2026-12-01 23:59:59", "24", "26", "25", "NC", "31", "20"},
-                {"2026-12-02 00:00:00", "2026-12-02 23:59:59", "24", "26", "25", "29", "31", "30"}))
+            Dim objViewer = Viewer("MKT", "MKT", "MKT Report", Table("StartDate,EndDate,1Min,1Max,1Avg,2Min,2Max,2Avg,3Min,3Max,3Avg",
+                {"2026-12-01 00:00:00", "2026-12-01 23:59:59", "24", "26", "25", "NC", "31", "20", "-21", "-19", "-20"},
+                {"2026-12-02 00:00:00", "2026-12-02 23:59:59", "24", "26", "25", "29", "31", "30", "-19", "-17", "-18"}))
             objViewer.strEquipmentId = "1"
             Dim strText As String = Text.RegularExpressions.Regex.Replace(Render(objViewer), "\s+", " ")
 
             Assert.Contains(If(strApplication = strITH_1_0, "Sr. No. Start Date End Date Chamber Store", "Temperature ( º C ) Sr. No. Start Date End Date CH1 CH2"), strText)
             Assert.Contains("NC", strText)
-            ' Constant 25 gives MKT 25.00; 20 and 30 give 1000 / -ln(mean(exp(-1000 / T))) - 273.15.
-            Assert.Contains("MKT ( º C ) 25.00 25.06", strText)
-            Assert.Contains("Deviation Temp ( º C ) 0.00 0.06", strText)
+            ' Constant 25 gives MKT 25.00; 20 and 30 give 10000 / -ln(mean(exp(-10000 / T))) - 273.15, and
+            ' so do the freezer's -20 and -18.
+            Assert.Contains("MKT ( º C ) 25.00 26.26 -18.93", strText)
+            Assert.Contains("Deviation Temp ( º C ) 0.00 1.26 0.07", strText)
+
+            ' A day without an average keeps the next channel's sums in place.
+            objViewer.MyDataTable = Table("StartDate,EndDate,1Min,1Max,1Avg,2Min,2Max,2Avg",
+                {"2026-12-01 00:00:00", "2026-12-01 23:59:59", "", "", "", "29", "31", "30"},
+                {"2026-12-02 00:00:00", "2026-12-02 23:59:59", "24", "26", "25", "29", "31", "30"})
+            strText = Text.RegularExpressions.Regex.Replace(Render(objViewer), "\s+", " ")
+            Assert.Matches("MKT \( º C \) \S+ 30\.00 ", strText)
+            Assert.Matches("Avg Temp \( º C \) \S+ 30\.00 ", strText)
         Next
     End Sub
 End Class

@@ -581,9 +581,9 @@ Public Class ITextEvents_DataLog
         cb.SetRGBColorFill(FooterFont.Color.R, FooterFont.Color.G, FooterFont.Color.B)
         cb.ShowText(strApplicationName & " Page " & writer.PageNumber & " of ")
         cb.EndText()
-        ' The width is measured with bf at the footer size. It decides where the total-count
-        ' template lands after "of ".
-        Dim linewidth As Single = bf.GetWidthPoint(strApplicationName & " Page " & writer.PageNumber & " of ", FooterFont.Size)
+        ' The width is measured with the font the text was shown in. It decides where the
+        ' total-count template lands after "of ".
+        Dim linewidth As Single = If(FooterFont.BaseFont, bf).GetWidthPoint(strApplicationName & " Page " & writer.PageNumber & " of ", FooterFont.Size)
 
         ' Placed 10 points after the measured text. Its content is drawn only at close, so every
         ' page shows the final total.

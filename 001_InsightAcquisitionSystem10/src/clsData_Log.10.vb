@@ -28,10 +28,9 @@ Partial Public Class clsData_Log
         ' add all CH series based on available sensor nos
         For j = 0 To strSensorArray.Length - 1
             If strGraphParaType = "H" Then
-                ' Count here is the number of characters in the sensor number, so humidity columns
-                ' are named by length: a one-character sensor "3" gives intColCount 11 and column
-                ' "SensorValue11".
-                intColCount = strSensorArray(j).Count + 10
+                ' Humidity columns are numbered from 11, so sensor "3" gives intColCount 13 and
+                ' column "SensorValue13".
+                intColCount = Val(strSensorArray(j)) + 10
                 CreateChartSeries(j, strGraphParaType & strSensorArray(j), "SensorValue" & intColCount, "CH" & strSensorArray(j), strSensorArray(j))
             Else
                 CreateChartSeries(j, strGraphParaType & strSensorArray(j), "SensorValue" & If(strGraphParaType = "P", Val(strSensorArray(j)) + 10, strSensorArray(j)), "CH" & strSensorArray(j), strSensorArray(j))
@@ -192,19 +191,20 @@ Partial Public Class clsData_Log
         ' CopyToDataTable throws if nothing matches.
         MyTempDataTable = MyGraphParameterDataTable.Select("ParameterCode Like '%" & strParameterCode & "%'").CopyToDataTable
 
-        Dim strSensorValue As String
+        Dim strSensorValue, strSuffix As String
         For intParam = 0 To MyTempDataTable.Rows.Count - 1
             If MyTempDataTable.Rows(intParam)("ParameterCode").ToString.Contains("TST") Then
-                strSeriesName += " SV"
+                strSuffix = " SV"
                 strSensorValue = "SensorSetValue" & strSensorColName
             Else
+                strSuffix = String.Empty
                 strSensorValue = "SensorValue" & strSensorColName
             End If
-            objChart.Series.Add(New Series(strSeriesName))
+            objChart.Series.Add(New Series(strSeriesName & strSuffix))
             objChart.Series(objChart.Series.Count - 1).ChartType = SeriesChartType.Line
             objChart.Series(objChart.Series.Count - 1).BorderWidth = 1
             objChart.Series(objChart.Series.Count - 1).IsVisibleInLegend = True
-            objChart.Series(objChart.Series.Count - 1).LegendText = strSeriesName
+            objChart.Series(objChart.Series.Count - 1).LegendText = strSeriesName & strSuffix
             If MyTempDataTable.Rows(intParam)("ParameterAxis") = "P" Then
                 objChart.Series(objChart.Series.Count - 1).YAxisType = AxisType.Primary
             Else
@@ -217,7 +217,7 @@ Partial Public Class clsData_Log
                 xData = ColumnToNumberArray(MyDataTable, 0)
                 yDataString = ColumnToNumberArray(MyDataTable, MyDataTable.Columns.IndexOf(strSensorValue))
                 yData = Array.ConvertAll(yDataString, New Converter(Of String, Double)(AddressOf DoubleConverter))
-                objChart.Series(intIndex).Points.DataBindXY(xData, yData)
+                objChart.Series(objChart.Series.Count - 1).Points.DataBindXY(xData, yData)
                 If intIndex = 0 Then
                     dtFirsDateTime = CDate(xData(0))
                     dtLastDateTime = CDate(xData(xData.Length - 1))

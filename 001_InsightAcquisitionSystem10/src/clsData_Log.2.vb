@@ -6,8 +6,8 @@ Imports System.Data.SQLite
 Partial Public Class clsData_Log
 
     ''' <summary>
-    ''' Adds the cycle header and a Min/Max/Avg row per channel to pdfDoc. Errors inside the loop go
-    ''' to strReportError; an error outside it is swallowed without a message.
+    ''' Adds the cycle header and a Min/Max/Avg row per channel to pdfDoc. Errors go to
+    ''' strReportError.
     ''' </summary>
     Private Sub Selnenor_BatchMinMax(ByVal TempParaData As System.Data.DataTable, ByVal MyTempDetails As DataTable, ByVal strBatchNo As String, ByVal intBatchIndex As Integer)
         Try
@@ -71,7 +71,7 @@ Partial Public Class clsData_Log
                 pHeaderText.Add(pPhrase)
                 pdftable.AddCell(New PdfPCell(pHeaderText) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4, .Padding = 5})
                 ' Only the first row of MyTempDetails is read. An empty table throws here, and the
-                ' outer Catch then drops the whole summary table without a message.
+                ' outer Catch then drops the whole summary table and sets strReportError.
                 pdftable.AddCell(New PdfPCell(New Phrase("STERILIZATION TEMPERATURE   : " & MyTempDetails.Rows(0)("TST1") & " ºC", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4, .Padding = 5})
                 pdftable.AddCell(New PdfPCell(New Phrase("STERILIZATION HOLD TIME           : " & MyTempDetails.Rows(0)("BRP3") & " Mins", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4, .Padding = 5})
                 pdftable.AddCell(New PdfPCell(New Phrase("", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4})
@@ -98,10 +98,10 @@ Partial Public Class clsData_Log
                             ' Column j is the channel's Min column, so stripping "Min" from its
                             ' name leaves the sensor number stored for later use.
                             strTemperatureSensorNo(i) = MyTempMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
-                            If Not IsNothing(TempParaData) AndAlso TempParaData.Rows.Count > 0 Then
+                            If Not IsNothing(TempParaData) AndAlso TempParaData.Rows.Count > i Then
                                 ' Row i of the parameter table names channel i, so parameters
                                 ' sorted by EquipmentParameterId must follow the same order as the
-                                ' column triples.
+                                ' column triples. Channels beyond the parameter rows are named CH.
                                 strTempString = TempParaData.Rows(i)("ParameterName").ToString
                             Else
                                 strTempString = "CH " & MyTempMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
@@ -110,11 +110,11 @@ Partial Public Class clsData_Log
                             pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
                             ' intBatchIndex picks the row of this cycle; Item(j), j + 1 and j + 2
                             ' are its Min, Max and Avg.
-                            strTempString = MyTempMinMaxDataTable.Rows(intBatchIndex).Item(j)
+                            strTempString = MyTempMinMaxDataTable.Rows(intBatchIndex).Item(j).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = MyTempMinMaxDataTable.Rows(intBatchIndex).Item(j + 1)
+                            strTempString = MyTempMinMaxDataTable.Rows(intBatchIndex).Item(j + 1).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = MyTempMinMaxDataTable.Rows(intBatchIndex).Item(j + 2)
+                            strTempString = MyTempMinMaxDataTable.Rows(intBatchIndex).Item(j + 2).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
                             j = j + 3
                         Catch ex As Exception
@@ -137,7 +137,7 @@ Partial Public Class clsData_Log
             UpdateProgressBar(100, 100, objBackgroundWorker)
 
         Catch ex As Exception
-
+            strReportError = "CREATING TEMPERATURE MIN MAX AVG TABLE" & vbCrLf & vbCrLf & ex.Message
         End Try
     End Sub
 
@@ -308,7 +308,7 @@ Partial Public Class clsData_Log
             UpdateProgressBar(100, 100, objBackgroundWorker)
 
         Catch ex As Exception
-
+            strReportError = "CREATING LOG TABLE" & vbCrLf & vbCrLf & ex.Message
         End Try
     End Sub
 

@@ -27,7 +27,7 @@ Partial Public Class clsData_Log
                 ' Event marker rows are dropped so only numeric readings are plotted. If every row
                 ' is a marker, CopyToDataTable throws on the empty result, the catch swallows it,
                 ' and the unfiltered table is kept.
-                MyGraphDataTable = MyGraphDataTable.Select("TST1 NOT IN ('PROCESS START','AIR VALVE OPEN','AIR VALVE CLOSE','STERILISATION START','STERILISATION END','F0 VALUE','CYCLE ABORTED')").CopyToDataTable
+                MyGraphDataTable = MyGraphDataTable.Select("TST1 NOT IN ('PROCESS START','AIR VALVE OPEN','AIR VALVE CLOSE','STERILISATION START','STERILISATION END','F0 VALUE','CYCLE ABORTED') AND TST1 NOT LIKE '%F0 VALUE%'").CopyToDataTable
             Catch ex As Exception
 
             End Try
@@ -84,7 +84,7 @@ Partial Public Class clsData_Log
                         objChart.Series(objChart.Series.Count - 1).Color = System.Drawing.ColorTranslator.FromHtml(TempParaData.Rows(i).Item("ParameterColor"))
                     Else
 
-                        Dim rnd As New Random
+                        Static rnd As New Random
 
                         objChart.Series(objChart.Series.Count - 1).Color = Color.FromArgb(rnd.Next(0, 256), rnd.Next(0, 256), rnd.Next(0, 256))
 

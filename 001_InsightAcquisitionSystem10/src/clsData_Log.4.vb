@@ -87,11 +87,11 @@ Partial Public Class clsData_Log
                             pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
                             ' Only row 0 is read; each min/max table carries one summary row, and
                             ' further rows are ignored.
-                            strTempString = CStr(MyTempMinMaxDataTable.Rows(0)(j))
+                            strTempString = MyTempMinMaxDataTable.Rows(0)(j).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyTempMinMaxDataTable.Rows(0)(j + 1))
+                            strTempString = MyTempMinMaxDataTable.Rows(0)(j + 1).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyTempMinMaxDataTable.Rows(0)(j + 2))
+                            strTempString = MyTempMinMaxDataTable.Rows(0)(j + 2).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
                             ' j moves on only after all four cells of a channel are added. If a
                             ' channel fails part-way, the next channel reads the same triplet.
@@ -156,11 +156,11 @@ Partial Public Class clsData_Log
                             ' reads only the leading digits.
                             strTempString = "CH " & (Val(MyHumMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)) - 10).ToString
                             pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyHumMinMaxDataTable.Rows(0)(j))
+                            strTempString = MyHumMinMaxDataTable.Rows(0)(j).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyHumMinMaxDataTable.Rows(0)(j + 1))
+                            strTempString = MyHumMinMaxDataTable.Rows(0)(j + 1).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyHumMinMaxDataTable.Rows(0)(j + 2))
+                            strTempString = MyHumMinMaxDataTable.Rows(0)(j + 2).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
                             j = j + 3
                         Catch ex As Exception
@@ -258,11 +258,11 @@ Partial Public Class clsData_Log
                                 strTempString = "CH " & MyTempMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
                             End If
                             pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyTempMinMaxDataTable.Rows(0)(j))
+                            strTempString = MyTempMinMaxDataTable.Rows(0)(j).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyTempMinMaxDataTable.Rows(0)(j + 1))
+                            strTempString = MyTempMinMaxDataTable.Rows(0)(j + 1).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyTempMinMaxDataTable.Rows(0)(j + 2))
+                            strTempString = MyTempMinMaxDataTable.Rows(0)(j + 2).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
                             j = j + 3
                         Catch ex As Exception
@@ -313,11 +313,11 @@ Partial Public Class clsData_Log
                             End If
                             strTempString = "CH " & (Val(MyHumMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)) - 10).ToString
                             pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyHumMinMaxDataTable.Rows(0)(j))
+                            strTempString = MyHumMinMaxDataTable.Rows(0)(j).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyHumMinMaxDataTable.Rows(0)(j + 1))
+                            strTempString = MyHumMinMaxDataTable.Rows(0)(j + 1).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
-                            strTempString = CStr(MyHumMinMaxDataTable.Rows(0)(j + 2))
+                            strTempString = MyHumMinMaxDataTable.Rows(0)(j + 2).ToString
                             pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
                             j = j + 3
                         Catch ex As Exception

@@ -139,21 +139,20 @@ Partial Public Class clsData_Log
                             ' MyDataTable lists every group-one column before any group-two
                             ' column.
                             If Val(strTempString) <= 10 And Not TempCheck Then
-                                strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString)
+                                strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString).ToString
                                 ' strAlign still holds whatever the LogDateTime branch last set,
                                 ' so this depends on LogDateTime coming before the sensor columns.
                                 pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
                                 TempCheck = True
                             ElseIf Val(strTempString) > 10 And Not HumCheck Then
-                                strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString)
+                                strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString).ToString
                                 pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
                                 HumCheck = True
                             End If
                             ' Only columns named SensorValueN become reading cells.
                             ' SensorSetValueN, SensorLowerValueN and SensorUpperValueN are read by
-                            ' name and never printed on their own. A null reading cannot convert
-                            ' to String, so it throws and its cell is skipped.
-                            strData = MyDataTable.Rows(i)(j)
+                            ' name and never printed on their own. A null reading prints blank.
+                            strData = MyDataTable.Rows(i)(j).ToString
                             ' Sensors 9, 10, 19 and 20 are always printed in normal weight,
                             ' whatever their limits.
                             If MyDataTable.Columns(j).ColumnName = "SensorValue9" Or MyDataTable.Columns(j).ColumnName = "SensorValue10" Or MyDataTable.Columns(j).ColumnName = "SensorValue19" Or MyDataTable.Columns(j).ColumnName = "SensorValue20" Then
@@ -161,10 +160,9 @@ Partial Public Class clsData_Log
                             Else
                                 ' Val turns blank or non-numeric text into 0, and the limits are
                                 ' strict. With lower 20 and upper 30, a reading of 30 stays normal
-                                ' and 30.1 is bolded. Every reading column needs matching
-                                ' SensorLowerValueN and SensorUpperValueN columns, or the lookup
-                                ' throws and the cell is skipped.
-                                If Val(strData) < Val(MyDataTable.Rows(i)("SensorLowerValue" & strTempString)) Or Val(strData) > Val(MyDataTable.Rows(i)("SensorUpperValue" & strTempString)) Then
+                                ' and 30.1 is bolded. A sensor without a SensorLowerValueN or
+                                ' SensorUpperValueN column has no such limit.
+                                If (MyDataTable.Columns.Contains("SensorLowerValue" & strTempString) AndAlso Val(strData) < Val(MyDataTable.Rows(i)("SensorLowerValue" & strTempString))) Or (MyDataTable.Columns.Contains("SensorUpperValue" & strTempString) AndAlso Val(strData) > Val(MyDataTable.Rows(i)("SensorUpperValue" & strTempString))) Then
                                     TempFont = New iTextSharp.text.Font(ContentFont.BaseFont, ContentFont.Size, iTextSharp.text.Font.BOLD)
                                 Else
                                     TempFont = ContentFont
@@ -291,16 +289,16 @@ Partial Public Class clsData_Log
                         ElseIf MyDataTable.Columns(j).ColumnName.Contains("SensorValue") Then
                             strTempString = MyDataTable.Columns(j).ColumnName.Replace("SensorValue", String.Empty)
                             If Val(strTempString) <= 10 And Not TempCheck Then
-                                strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString)
+                                strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString).ToString
                                 pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
                                 TempCheck = True
                             ElseIf Val(strTempString) > 10 And Not HumCheck Then
-                                strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString)
+                                strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString).ToString
                                 pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
                                 HumCheck = True
                             End If
-                            strData = MyDataTable.Rows(i)(j)
-                            If Val(strData) < Val(MyDataTable.Rows(i)("SensorLowerValue" & strTempString)) Or Val(strData) > Val(MyDataTable.Rows(i)("SensorUpperValue" & strTempString)) Then
+                            strData = MyDataTable.Rows(i)(j).ToString
+                            If (MyDataTable.Columns.Contains("SensorLowerValue" & strTempString) AndAlso Val(strData) < Val(MyDataTable.Rows(i)("SensorLowerValue" & strTempString))) Or (MyDataTable.Columns.Contains("SensorUpperValue" & strTempString) AndAlso Val(strData) > Val(MyDataTable.Rows(i)("SensorUpperValue" & strTempString))) Then
                                 TempFont = New iTextSharp.text.Font(ContentFont.BaseFont, ContentFont.Size, iTextSharp.text.Font.BOLD)
                             Else
                                 TempFont = ContentFont
@@ -377,7 +375,8 @@ Partial Public Class clsData_Log
         For i As Integer = 0 To strSensorArray.Length - 1
             Try
                 ' Picks the parameters coded T<n> and TST<n>, sorted by ParameterId. When nothing
-                ' matches, CopyToDataTable throws, and both header cells fall back to CH<n>.
+                ' matches, CopyToDataTable throws, and when only one matches, both header cells
+                ' fall back to CH<n>.
                 MyTempTable = MyGraphParameterDataTable.Select("ParameterCode in ('T" + strSensorArray(i) + "','TST" + strSensorArray(i) + "')", "ParameterId").CopyToDataTable
             Catch ex As Exception
                 MyTempTable = Nothing
@@ -385,7 +384,7 @@ Partial Public Class clsData_Log
             ' Each sensor gets two header cells, in ParameterId order. That order has to match the
             ' order of its SensorSetValue and SensorValue columns in MyDataTable.
             For K As Integer = 0 To 1
-                If Not IsNothing(MyTempTable) Then
+                If Not IsNothing(MyTempTable) AndAlso MyTempTable.Rows.Count > 1 Then
                     strTempString = MyTempTable.Rows(K)("ParameterName").ToString
                 Else
                     strTempString = "CH" + strSensorArray(i)
@@ -416,7 +415,7 @@ Partial Public Class clsData_Log
                             strTempString = MyDataTable.Columns(j).ColumnName.Replace("SensorSetValue", String.Empty)
                             ' isErrMsg is a class field that is read straight after GetErrorMsg.
                             ' No other GetErrorMsg call may come between the two.
-                            strData = GetErrorMsg(MyDataTable.Rows(i)("SensorSetValue" & strTempString))
+                            strData = GetErrorMsg(MyDataTable.Rows(i)("SensorSetValue" & strTempString).ToString)
                             If isErrMsg Then
                                 ' strAlign here comes from the LogDateTime branch, as in the other
                                 ' builders.
@@ -426,7 +425,7 @@ Partial Public Class clsData_Log
                             End If
                         ElseIf MyDataTable.Columns(j).ColumnName.Contains("SensorValue") Then
                             strTempString = MyDataTable.Columns(j).ColumnName.Replace("SensorValue", String.Empty)
-                            strData = GetErrorMsg(MyDataTable.Rows(i)("SensorValue" & strTempString))
+                            strData = GetErrorMsg(MyDataTable.Rows(i)("SensorValue" & strTempString).ToString)
                             If isErrMsg Then
                                 pdftable.AddCell(SetCellText(strData, strAlign, ErrMsgFont, Nothing, 0, 0, 15))
                             Else

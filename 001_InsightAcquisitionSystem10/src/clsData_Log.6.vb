@@ -78,9 +78,9 @@ Partial Public Class clsData_Log
                             strData = FormatDateTime(MyTempDataTable.Rows(i).Item("LogDateTime"), MyApplicationSetupDataTable.Rows(0).Item("AuditDateTimeFormat"), "DTT", 0)
                             strAlign = "C"
                         Else
-                            ' strData is a String, so a DBNull value fails to convert here. The
-                            ' inner Catch records the error and no cell is added for that value.
-                            strData = MyTempDataTable.Rows(i).Item(CellCount)
+                            ' ToString turns DBNull into an empty string, so a NULL value gives a
+                            ' blank cell.
+                            strData = MyTempDataTable.Rows(i).Item(CellCount).ToString
                             strAlign = "L"
                         End If
                         pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
@@ -178,9 +178,9 @@ Partial Public Class clsData_Log
                             strData = FormatDateTime(MyTempDataTable.Rows(i).Item("LogDateTime"), MyApplicationSetupDataTable.Rows(0).Item("AuditDateTimeFormat"), "DTT", 0)
                             strAlign = "C"
                         Else
-                            ' A DBNull value fails the conversion to String here. The inner Catch
-                            ' records the error and no cell is added for that value.
-                            strData = MyTempDataTable.Rows(i).Item(CellCount)
+                            ' ToString turns DBNull into an empty string, so a NULL value gives a
+                            ' blank cell.
+                            strData = MyTempDataTable.Rows(i).Item(CellCount).ToString
                             strAlign = "L"
                         End If
                         pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))

@@ -80,7 +80,7 @@ Partial Public Class clsData_Log
                                 End If
                                 strAlign = "C"
                             Else
-                                strData = MyTempDataTable.Rows(i)(j)
+                                strData = MyTempDataTable.Rows(i)(j).ToString
                                 strAlign = "L"
                             End If
                             pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
@@ -157,7 +157,7 @@ Partial Public Class clsData_Log
                             strData = FormatDateTime(MyTempDataTable.Rows(i)("LogDateTime"), MyApplicationSetupDataTable.Rows(0)("AuditDateTimeFormat"), "DTT", 0)
                             strAlign = "C"
                         Else
-                            strData = MyTempDataTable.Rows(i)(j)
+                            strData = MyTempDataTable.Rows(i)(j).ToString
                             strAlign = "L"
                         End If
                         pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))

@@ -113,13 +113,14 @@ Partial Public Class clsData_Log
                         pdftable.AddCell(SetCellText(strData, strAlign, TempFont, Nothing, 0, 0, Rectangle.BOX))
 
                         ' j is the channel index in order of appearance and starts again at 0 on
-                        ' each row. The sum collects exp(-1000 / T), with T in kelvin. At 25 °C, T
-                        ' = 298.15 and the term is exp(-3.354), about 0.0349.
+                        ' each row. The sum collects exp(-10000 / T), with T in kelvin. At 25 °C, T
+                        ' = 298.15 and the term is exp(-33.54), about 2.7E-15. An empty Avg cell
+                        ' counts as 0 in both sums.
                         If MyDataTable.Columns(C).ColumnName.Contains("Avg") Then
-                            Dim AT As Double = Val(MyDataTable.Rows(i)(C)) + 273.15
-                            AT = -1000 / AT
+                            Dim AT As Double = Val(MyDataTable.Rows(i)(C).ToString) + 273.15
+                            AT = -10000 / AT
                             MKTSum(j) = MKTSum(j) + Math.Exp(AT)
-                            AverageFSum(j) = AverageFSum(j) + Convert.ToDouble(MyDataTable.Rows(i)(C))
+                            AverageFSum(j) = AverageFSum(j) + Val(MyDataTable.Rows(i)(C).ToString)
                             j = j + 1
                         End If
                     Catch ex As Exception
@@ -153,14 +154,14 @@ Partial Public Class clsData_Log
             For v = 0 To ((MyDataTable.Columns.Count - 2) / 3) - 1
                 Dim AverageDeviation As Double
                 If i = 1 Then
-                    ' Only channels whose summed Avg readings are positive get an MKT. A channel
-                    ' averaging at or below 0 °C is skipped.
-                    If AverageFSum(v) > 0 Then
-                        ' This inverts the sum. The -ln of the mean term gives 1000 / T, so 1000
+                    ' Only channels with summed terms get an MKT. A channel without rows is
+                    ' skipped.
+                    If MKTSum(v) > 0 Then
+                        ' This inverts the sum. The -ln of the mean term gives 10000 / T, so 10000
                         ' divided by it is back in kelvin. Readings fixed at 25 °C give a mean
-                        ' term of 0.0349, a -ln of 3.354 and 298.15 K.
+                        ' term of 2.7E-15, a -ln of 33.54 and 298.15 K.
                         MKTSum(v) = -Math.Log(MKTSum(v) / MyDataTable.Rows.Count)
-                        MKTArray(v) = 1000 / MKTSum(v)
+                        MKTArray(v) = 10000 / MKTSum(v)
                     Else
                         MKTSum(v) = 0
                     End If
@@ -302,10 +303,10 @@ Partial Public Class clsData_Log
                         pdftable.AddCell(SetCellText(strData, strAlign, TempFont, Nothing, 0, 0, Rectangle.BOX))
 
                         If MyDataTable.Columns(C).ColumnName.Contains("Avg") Then
-                            Dim AT As Double = Val(MyDataTable.Rows(i)(C)) + 273.15
-                            AT = -1000 / AT
+                            Dim AT As Double = Val(MyDataTable.Rows(i)(C).ToString) + 273.15
+                            AT = -10000 / AT
                             MKTSum(j) = MKTSum(j) + Math.Exp(AT)
-                            AverageFSum(j) = AverageFSum(j) + Convert.ToDouble(MyDataTable.Rows(i)(C))
+                            AverageFSum(j) = AverageFSum(j) + Val(MyDataTable.Rows(i)(C).ToString)
                             j = j + 1
                         End If
                     Catch ex As Exception
@@ -335,7 +336,7 @@ Partial Public Class clsData_Log
                     Try
                         If IsNumeric(AverageFSum(v)) = True Then
                             MKTSum(v) = -Math.Log(MKTSum(v) / MyDataTable.Rows.Count)
-                            MKTArray(v) = 1000 / MKTSum(v)
+                            MKTArray(v) = 10000 / MKTSum(v)
                         Else
                             MKTSum(v) = 0
                         End If

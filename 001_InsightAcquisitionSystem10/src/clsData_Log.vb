@@ -454,7 +454,7 @@ Partial Public Class clsData_Log
                         End If
 
                     Catch ex As Exception
-
+                        strReportError = "CREATING BATCH REPORT" & vbCrLf & vbCrLf & ex.Message
                     End Try
 
                 Next

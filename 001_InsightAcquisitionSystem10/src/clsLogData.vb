@@ -122,7 +122,7 @@ Public Class clsLogData
                 pParagraph.Alignment = Element.ALIGN_CENTER
                 pCell.AddElement(pParagraph)
                 pCell.HorizontalAlignment = Element.ALIGN_CENTER
-                pCell.VerticalAlignment = Element.ALIGN_CENTER
+                pCell.VerticalAlignment = Element.ALIGN_MIDDLE
                 pCell.Border = 15
                 ' The group spans plus the two leading columns must equal strColHeader.Length, or
                 ' every later cell shifts.
@@ -136,7 +136,7 @@ Public Class clsLogData
                 pParagraph.Alignment = Element.ALIGN_CENTER
                 pCell.AddElement(pParagraph)
                 pCell.HorizontalAlignment = Element.ALIGN_CENTER
-                pCell.VerticalAlignment = Element.ALIGN_CENTER
+                pCell.VerticalAlignment = Element.ALIGN_MIDDLE
                 pCell.Border = 15
                 pCell.Colspan = strHumColHeader.Length
                 pCell.BackgroundColor = New BaseColor(221, 221, 221)
@@ -149,7 +149,7 @@ Public Class clsLogData
                 pParagraph.Alignment = Element.ALIGN_CENTER
                 pCell.AddElement(pParagraph)
                 pCell.HorizontalAlignment = Element.ALIGN_CENTER
-                pCell.VerticalAlignment = Element.ALIGN_CENTER
+                pCell.VerticalAlignment = Element.ALIGN_MIDDLE
                 pCell.Border = 15
                 pCell.Colspan = intUpperHeaderColSpan
                 pCell.BackgroundColor = New BaseColor(221, 221, 221)

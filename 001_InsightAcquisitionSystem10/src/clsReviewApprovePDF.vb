@@ -64,7 +64,7 @@ Public Class clsReviewApprovePDF
             pParagraph.Alignment = Element.ALIGN_CENTER
             pCell.AddElement(pParagraph)
             pCell.HorizontalAlignment = Element.ALIGN_CENTER
-            pCell.VerticalAlignment = Element.ALIGN_CENTER
+            pCell.VerticalAlignment = Element.ALIGN_MIDDLE
             pCell.Colspan = strColHeader.Length
             pCell.Border = Rectangle.BOTTOM_BORDER
             pFullBatchViewTable.AddCell(pCell)
@@ -79,7 +79,7 @@ Public Class clsReviewApprovePDF
             pParagraph.Alignment = Element.ALIGN_CENTER
             pCell.AddElement(pParagraph)
             pCell.HorizontalAlignment = Element.ALIGN_CENTER
-            pCell.VerticalAlignment = Element.ALIGN_CENTER
+            pCell.VerticalAlignment = Element.ALIGN_MIDDLE
             pCell.BackgroundColor = New BaseColor(221, 221, 221)
             pCell.Rowspan = 2
             ' Only the left edge is drawn.
@@ -92,7 +92,7 @@ Public Class clsReviewApprovePDF
             pParagraph.Alignment = Element.ALIGN_CENTER
             pCell.AddElement(pParagraph)
             pCell.HorizontalAlignment = Element.ALIGN_CENTER
-            pCell.VerticalAlignment = Element.ALIGN_CENTER
+            pCell.VerticalAlignment = Element.ALIGN_MIDDLE
             pCell.Border = 15
             pCell.Colspan = 2
             pCell.BackgroundColor = New BaseColor(221, 221, 221)
@@ -104,7 +104,7 @@ Public Class clsReviewApprovePDF
             pParagraph.Alignment = Element.ALIGN_CENTER
             pCell.AddElement(pParagraph)
             pCell.HorizontalAlignment = Element.ALIGN_CENTER
-            pCell.VerticalAlignment = Element.ALIGN_CENTER
+            pCell.VerticalAlignment = Element.ALIGN_MIDDLE
             pCell.Border = 15
             pCell.Colspan = 2
             pCell.BackgroundColor = New BaseColor(221, 221, 221)
@@ -116,7 +116,7 @@ Public Class clsReviewApprovePDF
             pParagraph.Alignment = Element.ALIGN_CENTER
             pCell.AddElement(pParagraph)
             pCell.HorizontalAlignment = Element.ALIGN_CENTER
-            pCell.VerticalAlignment = Element.ALIGN_CENTER
+            pCell.VerticalAlignment = Element.ALIGN_MIDDLE
             pCell.Border = 15
             pCell.Colspan = 2
             pCell.BackgroundColor = New BaseColor(221, 221, 221)
@@ -151,7 +151,7 @@ Public Class clsReviewApprovePDF
                 pParagraph.Alignment = Element.ALIGN_CENTER
                 pCell.AddElement(pParagraph)
                 pCell.HorizontalAlignment = Element.ALIGN_CENTER
-                pCell.VerticalAlignment = Element.ALIGN_CENTER
+                pCell.VerticalAlignment = Element.ALIGN_MIDDLE
                 pCell.Colspan = strColHeader.Length
                 pCell.Border = 1
                 pFullBatchViewTable.AddCell(pCell)
