@@ -95,6 +95,21 @@ Public Class AlertTests
     End Sub
 
     <Fact>
+    Public Sub SilentModemLeavesTheAlarmToBeTriedAgain()
+        Prepare("UPDATE ApplicationSetup SET SMSOption = 'Y', SMSNo = '9990001111';", Alarm(0, 4))
+        Dim strPort As String = strDBPath & "COM8"
+        TestDatabases.RunScript(strDBPath & strConfigDBName, "UPDATE SMS_Settings SET SMSType = 'G', CommPort = '" & strPort & "'")
+        Dim objModem As Process = StartProcess("socat", "pty,raw,echo=0,link=" & strPort & " pty,raw,echo=0,link=" & strPort & ".off", Function() File.Exists(strPort))
+        Try
+            RunUntil(Function() Query("SELECT COUNT(*) FROM SMS_AuditTrail") = 1)
+        Finally
+            objModem.Kill()
+        End Try
+        Assert.Equal(1L, Query("SELECT SMSStatus FROM EquipmentAlarmLog"))
+        Assert.Equal(3L, Query("SELECT SMSStatus FROM SMS_AuditTrail"))
+    End Sub
+
+    <Fact>
     Public Sub GatewayGetsEachNumberWithTheAlarmText()
         Dim intPort As Integer = FreePort()
         Prepare("UPDATE ApplicationSetup SET SMSOption = 'Y', SMSNo = '9990001111,9990002222'; UPDATE SMS_Settings SET SMSURL = 'http://localhost:" & intPort & "/send?to={MobileNo}&text={Message}';", Alarm(0, 4))
@@ -148,6 +163,22 @@ Public Class AlertTests
         ' 3 for every failure; the e-mail audit follows the alarm's e-mail status.
         Assert.Equal(4L, Query("SELECT COUNT(*) FROM SMS_AuditTrail WHERE SMSStatus = 3 AND ErrorDetails LIKE '%refused%'"))
         Assert.Equal("1|1|3|3", Query("SELECT group_concat(EmailStatus, '|') FROM (SELECT * FROM Email_AuditTrail WHERE ErrorDetails <> '' ORDER BY EmailAuditTrailId)"))
+    End Sub
+
+    <Fact>
+    Public Sub AlarmOfEquipmentNoLongerActiveIsLeftPendingAndTheNextIsSent()
+        Dim intPort As Integer = FreePort()
+        Prepare("UPDATE ApplicationSetup SET SMSOption = 'Y', SMSNo = '9990001111'; UPDATE SMS_Settings SET SMSURL = 'http://127.0.0.1:" & intPort & "/send?to={MobileNo}&text={Message}';" &
+                "INSERT INTO Equipments (EquipmentId, EquipmentName, DeviceTypeGroup, EquipmentStatus) VALUES (2, 'ILOG-2', 'ILOG', 1);",
+                Alarm(0, 4, 30).Replace("(1, 'ILOG-1'", "(2, 'ILOG-2'") & Alarm(0, 4))
+        Dim objGateway As Process = StartProcess("mono", strOut & "SmsGateway.exe " & intPort & " OK " & strDBPath & "gateway.txt", Listening(intPort))
+        Try
+            RunUntil(Function() Query("SELECT COUNT(*) FROM SMS_AuditTrail") = 1)
+        Finally
+            objGateway.Kill()
+        End Try
+        Assert.StartsWith("to=9990001111" & vbTab & "text=DEMO APP ILOG-1", File.ReadAllLines(strDBPath & "gateway.txt").Single)
+        Assert.Equal("0|2", Query("SELECT group_concat(SMSStatus, '|') FROM (SELECT * FROM EquipmentAlarmLog ORDER BY AlarmLogId)"))
     End Sub
 
     <Fact>

@@ -182,6 +182,76 @@ Public Class PollingTests
     End Sub
 
     <Fact>
+    Public Sub EquipmentAddedWhileTheServiceRunsIsPolled()
+        Using objRig As New DeviceRig("", ILOG)
+            Dim objPoller As clsDataLog = objRig.NewPoller()
+            File.WriteAllLines(strDBPath & "more.conf", {"slave=2 kind=ILOG name=ILOG-02 interval=3600", "slave=3 kind=ILOG name=ILOG-03 interval=3600"})
+            Program.Setup(Program.ReadSettings(strDBPath & "more.conf"), strDBPath)
+            For Each dicLine In Program.ReadSettings(strDBPath & "more.conf")
+                objRig.Link.Devices(CByte(dicLine("slave"))) = New SimulatedDevice(dicLine, Now, Sub(s) Debug.WriteLine(s))
+            Next
+            objPoller.PollPass()
+            Assert.Equal("1", objRig.Value(strTransDBName, "SELECT COUNT(*) FROM Equipment_Log_3"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProbeAndClockWriteTakeTheStandardRepliesWithoutWaitingOutTheTimeout()
+        Using objRig As New DeviceRig("", ILOG)
+            Dim objModBus As New clsModBus
+            Dim objWatch As Stopwatch = Stopwatch.StartNew
+            Assert.True(objModBus.OpenConnection(1, intComPort(0), intBaudRate(0), strParity(0), intDataBit(0), intStopBit(0)))
+            Assert.InRange(objWatch.ElapsedMilliseconds, 0, 900)
+            objWatch.Restart()
+            Assert.True(objModBus.WriteInputRegister(1, clsDataLog.intRTCRegister, 6, {0, 0, 12, 1, 2, 2024}))
+            Assert.InRange(objWatch.ElapsedMilliseconds, 0, 900)
+            objModBus.CloseConection()
+            Assert.Equal(New DateTime(2024, 2, 1), objRig.Link.Devices(1).Clock(Now).Date)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RegistersAreReadIntoArraysOfTheirCount()
+        Using objRig As New DeviceRig("", ILOG)
+            Dim objModBus As New clsModBus
+            objModBus.OpenConnection(1, intComPort(0), intBaudRate(0), strParity(0), intDataBit(0), intStopBit(0))
+            Dim shtValues(1) As Short
+            objModBus.ReadInputRegister(1, 6, 2, shtValues)
+            Assert.Equal({260S, 250S}, shtValues)
+            Dim shtRecord(19) As Short
+            objModBus.ReadInputRegister04(1, 0, 20, shtRecord)
+            Assert.Equal({66S, 0S, 0S, 260S, 250S}, shtRecord.Skip(3).Take(5))
+            objModBus.CloseConection()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CoilWriteSendsItsByteCountAndAFailedCoilReadIsReported()
+        Using objRig As New DeviceRig("", ILOG)
+            Dim bytCoilRequest() As Byte = Nothing
+            ' A device with coils: function 15 echoes start and quantity; function 1 does not answer.
+            objRig.Link.Fault = Function(bytRequest, bytReply)
+                                    If bytRequest(1) = 1 Then Return Nothing
+                                    If bytRequest(1) <> 15 Then Return bytReply
+                                    bytCoilRequest = bytRequest
+                                    Return ModbusLink.WithCrc(bytRequest.Take(6).ToList)
+                                End Function
+            Dim objModBus As New clsModBus
+            objModBus.OpenConnection(1, intComPort(0), intBaudRate(0), strParity(0), intDataBit(0), intStopBit(0))
+            Assert.True(objModBus.WriteCoils(1, 1, 3, {5S}))
+            Assert.Equal({1, 15, 0, 1, 0, 3, 1, 5}, bytCoilRequest.Take(8).Select(Function(b) CInt(b)))
+
+            Dim shtCount(0) As Short
+            objModBus.ReadInputRegister(1, SimulatedDevice.CountRegister, 1, shtCount)
+            Assert.False(blnCommunicationStatus)
+            objModBus.ReadCoil(1, 1, 3, {0S, 0S, 0S})
+            Assert.True(blnCommunicationStatus)
+            Assert.Equal("READ RESPONSE ERROR", strModBusMessage)
+            objModBus.CloseConection()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PendingRtcIsWrittenToTheDeviceClockOrMarkedFailed()
         Using objRig As New DeviceRig("", ILOG, "slave=2 kind=ILOG name=ILOG-02 interval=3600")
             objRig.Link.Devices(1).WriteMultiple(clsDataLog.intRTCRegister, {0, 0, 0, 1, 1, 2020}, Now)

@@ -93,8 +93,8 @@ Public Class clsDataLog
         IODataSet = MyIODataSet
         MyAlarmCodeDataSet = AlarmCodeDataSet
         MyDeviceTypeParameter = DeviceTypeParameter
-        ' One counter per equipment row, indexed by row position. The array is sized once here,
-        ' while PollEquipment reloads the list every pass.
+        ' One counter per equipment row, indexed by row position. The array is sized here and
+        ' again by each pass, which reloads the list.
         ReDim intEquipmentStatusCount(MyEquipmentDataSet.Tables(0).Rows.Count)
         ' The application setup table must have at least one row. Equipment_SMS_Email is loaded
         ' only when SMS or e-mail is enabled, and CreateAlarmLog reads it only under the same
@@ -133,6 +133,7 @@ Public Class clsDataLog
     Friend Sub PollPass()
             MyEquipmentDataSet = GetEquipmentDetails()
             Try
+                ReDim Preserve intEquipmentStatusCount(MyEquipmentDataSet.Tables(0).Rows.Count)
                 For intRow = 0 To MyEquipmentDataSet.Tables(0).Rows.Count - 1
                     Try
                         ' Closes any connection left open by an earlier exception before opening

@@ -89,8 +89,9 @@ Public Class clsEmail_SMS
     End Sub
 
     Private Sub SendSMS(ByVal lngAlarmLogId As Long, ByVal intEquipmentId As Integer, ByVal strAlarmEvent As String, ByVal strLogDateTime As String, ByVal strSMSStatus As String)
-        ' CopyToDataTable throws when no equipment row matches, and that ends the whole pass in
-        ' the handler of SMS_Email.
+        ' An alarm whose equipment is not in the set is left pending, so the pass goes on with
+        ' the next alarm (CopyToDataTable throws when no row matches).
+        If MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId).Length = 0 Then Exit Sub
         MyTempDataTable = MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId).CopyToDataTable()
         ' The modem port is opened once per alarm and closed after all numbers. If it cannot open,
         ' the status is left unchanged so the alarm is picked up again next pass.
@@ -131,6 +132,7 @@ Public Class clsEmail_SMS
     End Sub
 
     Public Sub SendEmail(ByVal lngAlarmLogId As Long, ByVal intEquipmentId As Integer, ByVal strAlarmEvent As String, ByVal strLogDateTime As String, ByVal strEmailStatus As String)
+        If MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId).Length = 0 Then Exit Sub
         MyTempDataTable = MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId).CopyToDataTable()
 
         ' The alarm's status moves once a pass, however many addresses fail.
@@ -289,9 +291,10 @@ Public Class clsEmail_SMS
             ' Sending the body gets a longer timeout than the setup commands because the modem
             ' replies only after the network accepts the message.
             response = ExecCommand(port, command, 5000, "Failed to send message")
-            ' Return success or failure, depending on phone response to message-send request.
+            ' Return success or failure, depending on phone response to message-send request: only
+            ' a reply ending in OK is success, not an error, a timeout or an incomplete reply.
 
-            If response.Contains("ERROR") Then
+            If Not response.EndsWith(vbCr & vbLf & "OK" & vbCr & vbLf) Then
                 returnResult = "Error"
             Else
                 returnResult = "OK"
@@ -338,7 +341,8 @@ Public Class clsEmail_SMS
             Do
                 ' A single read attempt may not read back the entire response, so
                 ' loop until ready.
-                If receiveNow.WaitOne(timeout, False) Then
+                ' Mono never raises DataReceived, so bytes already waiting are read as well.
+                If receiveNow.WaitOne(timeout, False) OrElse port.BytesToRead > 0 Then
                     ' Had data arrive from phone.  Read it and append to string buffer.
                     Dim [read] As String = port.ReadExisting()
                     serialBuffer += [read]

@@ -89,10 +89,10 @@ L0:
 
         Try
             Dim ReadMessage(7) As Byte
-            Dim ReadResponse(7) As Byte
+            Dim ReadResponse(6) As Byte
 
-            ' The probe is a function 3 read of one register at address 1, judged only by the
-            ' reply's CRC.
+            ' The probe is a function 3 read of one register at address 1; its 7-byte reply is
+            ' judged only by its CRC.
             BuildMessage(intSlaveAddress, 3, 1, 1, ReadMessage)
 
             Try
@@ -148,7 +148,7 @@ L0:
             End Try
 
             If CheckResponse(ReadResponse) = True Then
-                For i = 0 To CInt(ReadResponse.Length - 5) / 2
+                For i = 0 To CInt(ReadResponse.Length - 5) / 2 - 1
                     ' Register i is big-endian at bytes 3+2i and 4+2i; a high byte above 0x7F
                     ' gives a negative Short, since << does not check overflow.
                     regValues(i) = ReadResponse(2 * i + 3)
@@ -209,7 +209,7 @@ L0:
             End Try
 
             If CheckResponse(ReadResponse) = True Then
-                For i = 0 To CInt(ReadResponse.Length - 5) / 2
+                For i = 0 To CInt(ReadResponse.Length - 5) / 2 - 1
                     regValues(i) = ReadResponse(2 * i + 3)
                     regValues(i) <<= 8
                     regValues(i) += ReadResponse(2 * i + 4)
@@ -260,6 +260,7 @@ L0:
             End Try
 
             If CheckResponse(ReadResponse) = True Then
+                blnCommunicationStatus = False
                 If ReadResponse(2) = 1 Then
                     strBinary = DecimalToBinary(ReadResponse(3))
                     For i = 0 To intRegisterNo - 1
@@ -270,6 +271,9 @@ L0:
                 ElseIf ReadResponse(2) = 2 Then
 
                 End If
+            Else
+                blnCommunicationStatus = True
+                strModBusMessage = "READ RESPONSE ERROR"
             End If
         Else
             blnCommunicationStatus = True
@@ -316,8 +320,10 @@ L0:
             objComm.DiscardOutBuffer()
             objComm.DiscardInBuffer()
 
-            Dim WriteMessage(9) As Byte
-            Dim ReadResponse(8) As Byte
+            ' Function 15 frame is address, function, start (2), quantity (2), byte count, one byte
+            ' per eight coils, CRC (2); the reply echoes start and quantity in 8 bytes.
+            Dim WriteMessage(8 + (intRegisterNo + 7) \ 8) As Byte
+            Dim ReadResponse(7) As Byte
             Dim CRC(1) As Byte
 
             WriteMessage(0) = intSlaveAddress
@@ -331,10 +337,11 @@ L0:
             WriteMessage(4) = Weighted(1)
             WriteMessage(5) = Weighted(0)
 
-            ' Only regValues(0) is sent, as two bytes after the quantity.
+            ' The coils are the bits of regValues(0), the first coil in bit 0 of the low byte.
+            WriteMessage(6) = (intRegisterNo + 7) \ 8
             Weighted = BitConverter.GetBytes(regValues(0))
-            WriteMessage(6) = Weighted(1)
             WriteMessage(7) = Weighted(0)
+            If WriteMessage(6) > 1 Then WriteMessage(8) = Weighted(1)
 
             GetCRC(WriteMessage, CRC)
             WriteMessage(WriteMessage.Length - 2) = CRC(0)
@@ -372,9 +379,10 @@ L0:
             objComm.DiscardInBuffer()
 
             ' Function 16 frame is address, function, start (2), quantity (2), byte count, 2n data
-            ' bytes, CRC (2); the array length is 9 + 2n, e.g. 13 bytes for two registers.
+            ' bytes, CRC (2); the array length is 9 + 2n, e.g. 13 bytes for two registers. The reply
+            ' echoes start and quantity in 8 bytes.
             Dim WriteMessage(8 + 2 * intRegisterNo) As Byte
-            Dim ReadResponse(8) As Byte
+            Dim ReadResponse(7) As Byte
             ' Byte count is two per register; an implicit Byte conversion throws OverflowException
             ' when intRegisterNo is above 127.
             WriteMessage(6) = intRegisterNo * 2

@@ -863,12 +863,12 @@ Module modFunctions
     ''' <summary>
     ''' Joins the two values as hex, each left-padded to two digits, and reads the result as a
     ''' 16-bit two's-complement number. Example: 255 and 254 give "FFFE" = 65534, minus 65536 = -2.
-    ''' A result of exactly 32768 is not greater than the limit and stays positive. MakeString never
-    ''' shortens, so a part above 255 adds hex digits instead of being cut to two.
+    ''' Bytes 128 and 0 give 32768 - 65536 = -32768. MakeString never shortens, so a part above 255
+    ''' adds hex digits instead of being cut to two.
     ''' </summary>
     Public Function GetRegisterValue(ByVal intFirstValue As Integer, ByVal intSecondValue As Integer) As Int64
         GetRegisterValue = CLng(Convert.ToInt64((MakeString(Hex(intFirstValue), 2) & MakeString(Hex(intSecondValue), 2)), 16).ToString)
-        If GetRegisterValue > 32768 Then
+        If GetRegisterValue > 32767 Then
             GetRegisterValue = GetRegisterValue - 65536
         End If
     End Function

@@ -244,7 +244,7 @@ Public Class ModbusLink
         LastReceived = dtNow
         Pending.AddRange(bytData.Take(intCount))
         If Pending.Count < 8 Then Return Nothing
-        Dim intLength As Integer = If(Pending(1) = 16, 9 + Pending(6), 8)
+        Dim intLength As Integer = If(Pending(1) = 15 OrElse Pending(1) = 16, 9 + Pending(6), 8)
         If Pending.Count < intLength Then Return Nothing
         Dim bytFrame() As Byte = Pending.Take(intLength).ToArray
         Pending.Clear()
