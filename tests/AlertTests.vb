@@ -166,28 +166,14 @@ Public Class AlertTests
     End Sub
 
     <Fact>
-    Public Sub AlarmOfEquipmentNoLongerActiveIsLeftPendingAndTheNextIsSent()
-        Dim intPort As Integer = FreePort()
-        Prepare("UPDATE ApplicationSetup SET SMSOption = 'Y', SMSNo = '9990001111'; UPDATE SMS_Settings SET SMSURL = 'http://127.0.0.1:" & intPort & "/send?to={MobileNo}&text={Message}';" &
-                "INSERT INTO Equipments (EquipmentId, EquipmentName, DeviceTypeGroup, EquipmentStatus) VALUES (2, 'ILOG-2', 'ILOG', 1);",
-                Alarm(0, 4, 30).Replace("(1, 'ILOG-1'", "(2, 'ILOG-2'") & Alarm(0, 4))
-        Dim objGateway As Process = StartProcess("mono", strOut & "SmsGateway.exe " & intPort & " OK " & strDBPath & "gateway.txt", Listening(intPort))
-        Try
-            RunUntil(Function() Query("SELECT COUNT(*) FROM SMS_AuditTrail") = 1)
-        Finally
-            objGateway.Kill()
-        End Try
-        Assert.StartsWith("to=9990001111" & vbTab & "text=DEMO APP ILOG-1", File.ReadAllLines(strDBPath & "gateway.txt").Single)
-        Assert.Equal("0|2", Query("SELECT group_concat(SMSStatus, '|') FROM (SELECT * FROM EquipmentAlarmLog ORDER BY AlarmLogId)"))
-    End Sub
-
-    <Fact>
     Public Sub AlarmsNotDueAreLeftAlone()
-        ' With a delay of 5 minutes only the 10-minute-old alarm is due; the others are too recent,
-        ' acknowledged, already sent (2) or not to be sent (4).
+        ' With a delay of 5 minutes only the 10-minute-old alarm is due; the others are of an
+        ' equipment no longer active (left pending, and the pass goes on), too recent, acknowledged,
+        ' already sent (2) or not to be sent (4).
         Dim intPort As Integer = FreePort()
-        Prepare("UPDATE ApplicationSetup SET SMSOption = 'Y', SMSNo = '9990001111', EmailSMSTimeDelay = 5; UPDATE SMS_Settings SET SMSURL = 'http://127.0.0.1:" & intPort & "/send?to={MobileNo}&text={Message}';",
-                Alarm(0, 4, 10) & Alarm(0, 4, 1) & Alarm(0, 4, 10, "1") & Alarm(2, 4) & Alarm(4, 4))
+        Prepare("UPDATE ApplicationSetup SET SMSOption = 'Y', SMSNo = '9990001111', EmailSMSTimeDelay = 5; UPDATE SMS_Settings SET SMSURL = 'http://127.0.0.1:" & intPort & "/send?to={MobileNo}&text={Message}';" &
+                "INSERT INTO Equipments (EquipmentId, EquipmentName, DeviceTypeGroup, EquipmentStatus) VALUES (2, 'ILOG-2', 'ILOG', 1);",
+                Alarm(0, 4, 30).Replace("(1, 'ILOG-1'", "(2, 'ILOG-2'") & Alarm(0, 4, 10) & Alarm(0, 4, 1) & Alarm(0, 4, 10, "1") & Alarm(2, 4) & Alarm(4, 4))
         Dim objGateway As Process = StartProcess("mono", strOut & "SmsGateway.exe " & intPort & " OK " & strDBPath & "gateway.txt", Listening(intPort))
         Try
             RunUntil(Function() Query("SELECT COUNT(*) FROM SMS_AuditTrail") = 1)
@@ -195,6 +181,6 @@ Public Class AlertTests
             objGateway.Kill()
         End Try
         Assert.Single(File.ReadAllLines(strDBPath & "gateway.txt"))
-        Assert.Equal("2|0|0|2|4", Query("SELECT group_concat(SMSStatus, '|') FROM (SELECT * FROM EquipmentAlarmLog ORDER BY AlarmLogId)"))
+        Assert.Equal("0|2|0|0|2|4", Query("SELECT group_concat(SMSStatus, '|') FROM (SELECT * FROM EquipmentAlarmLog ORDER BY AlarmLogId)"))
     End Sub
 End Class
