@@ -4,7 +4,7 @@ Imports System.Data.SQLite
 ''' Fresh copies of the four databases, made from the shipped SQL in a folder of their own.
 ''' </summary>
 Public Module TestDatabases
-    Public ReadOnly SchemaFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "001_InsightAcquisitionSystem10", "src", "Data")
+    Public ReadOnly SchemaFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "InsightAcquisitionSystem10", "src", "Data")
 
     Public Function CreateDatabases() As String
         Dim strFolder As String = Path.Combine(Path.GetTempPath(), "ith_" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar

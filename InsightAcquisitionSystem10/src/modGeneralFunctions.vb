@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Text and list helpers shared by the forms and reports; the date functions are the service's
-''' (002_selneNorService modDateFunctions, linked).
+''' (selneNorService modDateFunctions, linked).
 ''' </summary>
 Module modGeneralFunctions
     Public intBackDesigne As Integer
