@@ -1,5 +1,3 @@
-Imports Insight_Acquisition_System_1_0.clsFormNames
-Imports Insight_Acquisition_System_1_0.clsAppLog
 Imports System.Data.SQLite
 
 Public Class clsQueryMaster
