@@ -281,10 +281,10 @@ Module modFunctions
             CheckLoginPassword = False
         End Try
     End Function
-    Public Function ProjectAccess_ListData(Optional ByVal strGroupID As Integer = 0) As String
+    Public Function ProjectAccess_ListData(Optional ByVal intUserGroupId As Integer = 0) As String
         ' Both halves of the UNION ALL must keep the same column count and order. Module rows come
         ' back with MenuLevel 0 and every right as the text 'True' or 'False'. A module with no
-        ' row in the subquery gets 1 from ifnull and so shows as 'True'. strGroupID is an Integer,
+        ' row in the subquery gets 1 from ifnull and so shows as 'True'. intUserGroupId is an Integer,
         ' so only a number is placed into the query text.
         ProjectAccess_ListData = "SELECT pm.ModuleCode as MenuCode,pm.ModuleCode,
                 pm.ModuleCode as ModuleGroup,0 as MenuLevel,pm.ModuleName as MenuName,pm.ModuleSno as SrNo,0 as UserGroupId,
@@ -300,7 +300,7 @@ Module modFunctions
                 FROM Users_Access AS PA INNER JOIN
                 Project_Menu AS PMENU ON PA.MenuCode = PMENU.MenuCode INNER JOIN
                 Project_Module AS PMODULE ON PMENU.ModuleCode = PMODULE.ModuleCode
-                Where PA.UserGroupId= " & strGroupID & " and PA.ViewRight=1 
+                Where PA.UserGroupId= " & intUserGroupId & " and PA.ViewRight=1 
                 group by PMENU.ModuleCode		
                 ) patientlookup on patientlookup.ModuleCode = pm.ModuleCode 
                 WHERE ModuleLock='N'
@@ -311,13 +311,13 @@ Module modFunctions
                 (CASE WHEN MenuLevel = 1 THEN  '          '   || Menuname When MenuLevel = 2 THEN  '          '   || Menuname 
                 When MenuLevel = 3 THEN  '          '   || Menuname End) as MenuName
                 ,MenuSno as SrNo,1 as UserGroupId,
-                ifnull((Select PA.AccessId from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & strGroupID & "),0) as ProjectAccessId,
-                CASE WHEN ifnull((Select PA.ViewRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & strGroupID & "),0) =1 THEN 'True' else 'False' end  
+                ifnull((Select PA.AccessId from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & intUserGroupId & "),0) as ProjectAccessId,
+                CASE WHEN ifnull((Select PA.ViewRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & intUserGroupId & "),0) =1 THEN 'True' else 'False' end  
                 as MenuShowRight,
-                CASE WHEN ifnull((Select PA.AddRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & strGroupID & "),0) =1 THEN 'True' else 'False' end   as MenuAddRight,
-                CASE WHEN ifnull((Select PA.EditRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & strGroupID & "),0)  =1 THEN 'True' else 'False' end  as MenuEditRight,
-                CASE WHEN ifnull((Select PA.DeleteRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & strGroupID & "),0)=1 THEN 'True' else 'False' end    as MenuDeleteRight,
-                CASE WHEN ifnull((Select PA.PrintRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & strGroupID & "),0) =1 THEN 'True' else 'False' end  as MenuShowPrint,
+                CASE WHEN ifnull((Select PA.AddRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & intUserGroupId & "),0) =1 THEN 'True' else 'False' end   as MenuAddRight,
+                CASE WHEN ifnull((Select PA.EditRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & intUserGroupId & "),0)  =1 THEN 'True' else 'False' end  as MenuEditRight,
+                CASE WHEN ifnull((Select PA.DeleteRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & intUserGroupId & "),0)=1 THEN 'True' else 'False' end    as MenuDeleteRight,
+                CASE WHEN ifnull((Select PA.PrintRight from Users_Access PA Where PA.MenuCode= PRM.MenuCode and UserGroupId=" & intUserGroupId & "),0) =1 THEN 'True' else 'False' end  as MenuShowPrint,
                 ImageName as ImagePath, MenuCommand, MenuType
                 FROM Project_Menu PRM WHERE MenuLock ='N'
                 ORDER BY ModuleCode,ModuleGroup,MenuLevel,SrNo"
