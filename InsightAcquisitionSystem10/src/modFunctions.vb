@@ -238,7 +238,7 @@ Module modFunctions
         End If
     End Sub
     Public Sub Delay(ByVal dblSecs As Double)
-        Const ONE_SECOND As Double = 1.1574074074074073E-05
+        Const ONE_SECOND As Double = 1 / 86400
         Dim oneSec As DateTime = Now
         Dim dtTarget As Date
         oneSec = oneSec.AddSeconds(ONE_SECOND)
