@@ -127,7 +127,7 @@ Module modDBFunctions
         Dim dsAppDs As DataSet = Nothing
 
         Try
-            SQLiteconn = New SQLiteConnection("Data Source =" & strDBPath & strActiveDb & ";Password =" & strDBPassword & "")
+            SQLiteconn = New SQLiteConnection("Data Source =" & strDBPath & strActiveDb & ";Password =" & strDBPassword)
             SQLiteconn.Open()
             Dim SQLCommand As SQLiteCommand = SQLiteconn.CreateCommand()
             SQLCommand.CommandText = strQuery
@@ -217,7 +217,7 @@ Module modDBFunctions
             dt = SQLDs.Tables(0)
             GetRestoreDataTableDetails = String.Empty
         Catch ex As Exception
-            GetRestoreDataTableDetails = ex.Message.ToString
+            GetRestoreDataTableDetails = ex.Message
         Finally
             If Not IsNothing(SQLDa) Then
                 SQLDa.Dispose()

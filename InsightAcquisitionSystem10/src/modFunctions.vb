@@ -70,7 +70,7 @@ Module modFunctions
         If strApplicationCode = strOSW_1_1 And intBackDesigne = 0 Then
             If System.IO.File.Exists(Application.StartupPath & "\Images\Images_" & modApplicationSetup.strApplicationCode & "\Panel.jpg") Then
                 ' The Database Backup form gets the back colour but not the background image.
-                If frmActiveFrom.Text.ToString <> "Database Backup" Then
+                If frmActiveFrom.Text <> "Database Backup" Then
                     strBgImage = Application.StartupPath & "\Images\Images_" & modApplicationSetup.strApplicationCode & "\Panel.jpg"
                     ' Image.FromFile keeps the file open while the image is in use.
                     frmActiveFrom.BackgroundImage = Image.FromFile(strBgImage)
@@ -268,7 +268,7 @@ Module modFunctions
 
                 ' The entered password is run through the same Encrypt call and compared as text,
                 ' so stored passwords must hold that exact output.
-                If dtsPasswordCheck.Tables(0).Rows(0)("UserPassword").ToString <> clsCryptography.Encrypt(strPasswrd).ToString() Then
+                If dtsPasswordCheck.Tables(0).Rows(0)("UserPassword").ToString <> clsCryptography.Encrypt(strPasswrd) Then
                     MsgBox("INVALID LOGIN PASSWORD", vbInformation)
                     modProjectRelatedFunction.UpdateUserAuditTrail("Wrong Password Attempt By User " & strUserName)
                     Exit Function

@@ -84,7 +84,7 @@ Module modGeneralFunctions
             cmbObj.Items.Add(New clsMyList("None", "None", ""))
             cmbObj.Items.Add(New clsMyList("Even", "Even", ""))
             cmbObj.Items.Add(New clsMyList("Odd", "Odd", ""))
-            cmbObj.SelectedIndex = "0"
+            cmbObj.SelectedIndex = 0
         Catch ex As Exception
         End Try
     End Sub
