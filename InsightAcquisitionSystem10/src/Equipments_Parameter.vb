@@ -29,7 +29,7 @@ Public NotInheritable Class Equipments_Parameter
         Me.Close()
     End Sub
     Private Sub cmbMachineName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        If Asc(e.KeyChar) = 13 Then
+        If Asc(e.KeyChar) = Keys.Enter Then
         End If
 
     End Sub
@@ -55,7 +55,8 @@ Public NotInheritable Class Equipments_Parameter
     Private Function ValidateMe() As Boolean
         Dim i = 0
         ValidateMe = False
-        ' Index 0 is not a real equipment, matching the checks at 496 and 546.
+        ' Index 0 is not a real equipment, matching the checks in cmbDeviceName_SelectedIndexChanged
+        ' and Timer1_Tick.
         If cmbEquipmentName.SelectedIndex <= 0 Then
             cmbEquipmentName.Focus()
             MsgBox("PLEASE SELECT EQUIPMENT NAME.".ToUpper, vbInformation)
@@ -107,7 +108,7 @@ Public NotInheritable Class Equipments_Parameter
                             InsertEquipmentAuditTrails(cmbEquipmentName.SelectedValue, cmbEquipmentName.SelectedItem.Item(1), "" & MyDataTable.Rows(i)("ParameterName").ToString & " Parameter Graph Color Change", MyDataTable.Rows(i)("ParameterColor").ToString, ucParameter(i).cmbParameterColor.Text, strComment)
                         End If
                         If Not MyDataTable.Rows(i)("ParameterAxis").ToString = IIf(ucParameter(i).cmbParameterAxis.Text = "Primary", "P", IIf(ucParameter(i).cmbParameterAxis.Text = "Secondary", "S", "NA")) Then
-                            Dim strPrevousValue As Object = IIf(MyDataTable.Rows(i)("ParameterAxis").ToString = "P", "Primary", IIf(MyDataTable.Rows(i)("ParameterAxis").ToString = "S", "Secondary", "NA"))
+                            Dim strPrevousValue As String = IIf(MyDataTable.Rows(i)("ParameterAxis").ToString = "P", "Primary", IIf(MyDataTable.Rows(i)("ParameterAxis").ToString = "S", "Secondary", "NA"))
                             Dim strCurrentValue As String = ucParameter(i).cmbParameterAxis.Text
                             InsertEquipmentAuditTrails(cmbEquipmentName.SelectedValue, cmbEquipmentName.SelectedItem.Item(1), "" & MyDataTable.Rows(i)("ParameterName").ToString & " Parameter Axis Change", strPrevousValue, strCurrentValue, strComment)
                         End If
