@@ -222,17 +222,16 @@ Public Class SMS_Comm_Config
             Dim responseStream As Stream = myHttpWebResponse.GetResponseStream()
             Dim responseStreamReader As StreamReader = New StreamReader(responseStream)
             Dim pagecontent As String = responseStreamReader.ReadToEnd()
-            Dim json As String = pagecontent.ToString
             myHttpWebResponse.Close()
             responseStream.Close()
             responseStreamReader.Close()
 
             ' Success means the response body contains the expected reply as a case-sensitive
             ' substring, e.g. "ErrorMessage":"Success".
-            If json.Contains(txtSmsResponse.Text) Then
+            If pagecontent.Contains(txtSmsResponse.Text) Then
                 MsgBox("SMS SENT SUCCESSFULLY", MsgBoxStyle.Information)
             Else
-                MsgBox("ERROR SENDING SMS" & vbNewLine & json, MsgBoxStyle.Information)
+                MsgBox("ERROR SENDING SMS" & vbNewLine & pagecontent, MsgBoxStyle.Information)
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information)
