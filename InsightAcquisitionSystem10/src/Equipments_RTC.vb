@@ -16,7 +16,7 @@ Public NotInheritable Class Equipments_RTC
     ''' <summary>
     ''' Poll attempt number; 1 means the first poll, which is allowed one retry.
     ''' </summary>
-    Dim intReattempt
+    Dim intReattempt As Integer
     Private Sub cmdSyncRTC_Click(sender As Object, e As EventArgs) Handles cmdSyncRTC.Click
         'Checking Equipment list
         If (chkEquipmentName.Items.Count = 0) Then
