@@ -354,7 +354,7 @@ Public NotInheritable Class Email_SMS_Config
             Me.grdAlarmCode.AllowUserToAddRows = False
             Call Me.grdAlarmCode.Columns.Clear()
 
-            Dim textboxcolm As New DataGridViewColumn
+            Dim textboxcolm As DataGridViewColumn
 
             textboxcolm = New DataGridViewTextBoxColumn
             textboxcolm.HeaderText = ""
