@@ -29,7 +29,7 @@ Public Class ApplicationSettings
             cmbObj.Items.Add(New clsMyList("Select", "0", ""))
             cmbObj.Items.Add(New clsMyList("YES", "YES", ""))
             cmbObj.Items.Add(New clsMyList("NO", "NO", ""))
-            cmbObj.SelectedIndex = "0"
+            cmbObj.SelectedIndex = 0
         Catch ex As Exception
         End Try
     End Sub
@@ -96,7 +96,6 @@ Public Class ApplicationSettings
                         pictLogo.Image = New Bitmap(Bitmap.FromStream(ms))
                         ms.Dispose()
                     End If
-                    txtAutoDatabaseBackupPath.Text = .Tables(0).Rows(0).Item("BackupLocalPath").ToString
                     txtAutoDatabaseBackupPath.Text = .Tables(0).Rows(0).Item("BackupLocalPath").ToString
                     cmbRptDisplayDateTime.Text = .Tables(0).Rows(0).Item("ReportDisplayDateTime").ToString
                     cmbUserLockCount.Text = .Tables(0).Rows(0).Item("PasswordLockCount").ToString
@@ -230,7 +229,7 @@ Public Class ApplicationSettings
         Dim strUpdateSQL As String
         ' The old row must be read before the UPDATE runs, because every audit check below
         ' compares it with the new control values; this assumes the row for hdnRecordKeyId exists.
-        Dim datatable As DataTable = GetDataTable("SELECT * from ApplicationSetup where ApplicationSetupId = '" & ReplaceStr1(hdnRecordKeyId.Text) & "' ", strConfigDBName)
+        Dim dtOldSetup As DataTable = GetDataTable("SELECT * from ApplicationSetup where ApplicationSetupId = '" & ReplaceStr1(hdnRecordKeyId.Text) & "' ", strConfigDBName)
         strUpdateSQL = "UPDATE ApplicationSetup SET CompanyName='" & ReplaceStr1(txtCompanyName.Text.Trim) & "'"
         strUpdateSQL += ",DepartmentName='" & ReplaceStr1(txtDepartmentName.Text.Trim) & "'"
         strUpdateSQL += ",HeaderNote='" & ReplaceStr1(txtHeaderNote.Text.Trim) & "'"
@@ -263,36 +262,36 @@ Public Class ApplicationSettings
         intPasswordLockCount = Val(cmbUserLockCount.Text)
         ' Each audit check compares the pre-update row with the control text. Just above, the
         ' logout value is the combo value times 60, e.g. 15 gives 900.
-        If datatable.Rows(0)("CompanyName").ToString <> txtCompanyName.Text.Trim Then UpdateUserAuditTrail("Company Name Changed From " & ReplaceStr1(datatable.Rows(0)("CompanyName").ToString) & " To " & ReplaceStr1(txtCompanyName.Text) & "")
-        If datatable.Rows(0)("DepartmentName").ToString <> txtDepartmentName.Text.Trim Then Call UpdateUserAuditTrail("Department Name Changed From " & ReplaceStr1(datatable.Rows(0)("DepartmentName").ToString) & " To " & ReplaceStr1(txtDepartmentName.Text) & "")
-        If datatable.Rows(0)("HeaderNote").ToString <> txtHeaderNote.Text.Trim Then Call UpdateUserAuditTrail("Header Note Changed")
-        If datatable.Rows(0)("FooterNote").ToString <> txtFooterNote.Text.Trim Then Call UpdateUserAuditTrail("Footer Note Changed")
-        If datatable.Rows(0)("VisibleLogo").ToString <> strLogoVisible Then Call UpdateUserAuditTrail("Logo Visibility Changed From " & IIf(datatable.Rows(0)("VisibleLogo").ToString = "0", "No", "Yes") & " To " & IIf(strLogoVisible = "0", "No", "Yes") & "")
+        If dtOldSetup.Rows(0)("CompanyName").ToString <> txtCompanyName.Text.Trim Then UpdateUserAuditTrail("Company Name Changed From " & ReplaceStr1(dtOldSetup.Rows(0)("CompanyName").ToString) & " To " & ReplaceStr1(txtCompanyName.Text) & "")
+        If dtOldSetup.Rows(0)("DepartmentName").ToString <> txtDepartmentName.Text.Trim Then Call UpdateUserAuditTrail("Department Name Changed From " & ReplaceStr1(dtOldSetup.Rows(0)("DepartmentName").ToString) & " To " & ReplaceStr1(txtDepartmentName.Text) & "")
+        If dtOldSetup.Rows(0)("HeaderNote").ToString <> txtHeaderNote.Text.Trim Then Call UpdateUserAuditTrail("Header Note Changed")
+        If dtOldSetup.Rows(0)("FooterNote").ToString <> txtFooterNote.Text.Trim Then Call UpdateUserAuditTrail("Footer Note Changed")
+        If dtOldSetup.Rows(0)("VisibleLogo").ToString <> strLogoVisible Then Call UpdateUserAuditTrail("Logo Visibility Changed From " & IIf(dtOldSetup.Rows(0)("VisibleLogo").ToString = "0", "No", "Yes") & " To " & IIf(strLogoVisible = "0", "No", "Yes") & "")
         ' RestartService is called for a changed path and again for a changed backup time, so it
         ' runs twice when both change.
-        If datatable.Rows(0)("BackupLocalPath").ToString <> txtAutoDatabaseBackupPath.Text.Trim Then
+        If dtOldSetup.Rows(0)("BackupLocalPath").ToString <> txtAutoDatabaseBackupPath.Text.Trim Then
             Call UpdateUserAuditTrail("Auto Database Backup Path Changed")
             Call RestartService()
         End If
 
-        If datatable.Rows(0)("PasswordLockCount").ToString <> cmbUserLockCount.Text Then Call UpdateUserAuditTrail("User Lock Count Changed From " & datatable.Rows(0)("PasswordLockCount") & " To " & cmbUserLockCount.Text & "")
-        If datatable.Rows(0)("SystemAutoLogoutTime").ToString <> cmbAutoLogoutTime.Text.Trim Then Call UpdateUserAuditTrail("Auto Logout Time Changed From " & datatable.Rows(0)("SystemAutoLogoutTime").ToString & " To " & cmbAutoLogoutTime.Text & "")
-        If TranslateTime(datatable.Rows(0)("BackupTime"), True).ToString <> TranslateTime(dtpBackupTime.Value, True).ToString Then
-            Call UpdateUserAuditTrail("Auto Backup Time Changed From " & TranslateTime(datatable.Rows(0)("BackupTime"), True).ToString & " To " & TranslateTime(dtpBackupTime.Value, True).ToString & "")
+        If dtOldSetup.Rows(0)("PasswordLockCount").ToString <> cmbUserLockCount.Text Then Call UpdateUserAuditTrail("User Lock Count Changed From " & dtOldSetup.Rows(0)("PasswordLockCount") & " To " & cmbUserLockCount.Text & "")
+        If dtOldSetup.Rows(0)("SystemAutoLogoutTime").ToString <> cmbAutoLogoutTime.Text.Trim Then Call UpdateUserAuditTrail("Auto Logout Time Changed From " & dtOldSetup.Rows(0)("SystemAutoLogoutTime").ToString & " To " & cmbAutoLogoutTime.Text & "")
+        If TranslateTime(dtOldSetup.Rows(0)("BackupTime"), True).ToString <> TranslateTime(dtpBackupTime.Value, True).ToString Then
+            Call UpdateUserAuditTrail("Auto Backup Time Changed From " & TranslateTime(dtOldSetup.Rows(0)("BackupTime"), True).ToString & " To " & TranslateTime(dtpBackupTime.Value, True).ToString & "")
             Call RestartService()
         End If
-        If datatable.Rows(0)("HeaderCellBgColor").ToString <> cmbHeaderCellBgColor.Text Then Call UpdateUserAuditTrail("Header Cell Bg Color Changed From " & datatable.Rows(0)("HeaderCellBgColor").ToString & " To " & cmbHeaderCellBgColor.Text & "")
-        If datatable.Rows(0)("LogDateTimeFormat").ToString <> lblLogDateTimeFormat.Text Then Call UpdateUserAuditTrail("Data Log Date Time Format Changed From " & datatable.Rows(0)("LogDateTimeFormat").ToString & " To " & lblLogDateTimeFormat.Text & "")
-        If datatable.Rows(0)("AuditDateTimeFormat").ToString <> lblAuditDateTimeFormat.Text Then Call UpdateUserAuditTrail("Audit & Time Stamp Format Changed From " & datatable.Rows(0)("AuditDateTimeFormat").ToString & " To " & lblAuditDateTimeFormat.Text & "")
-        If datatable.Rows(0)("CompanyFont").ToString <> txtCompanyFont.Text Then Call UpdateUserAuditTrail("Company Name Font Changed")
-        If datatable.Rows(0)("DeparmentFont").ToString <> txtDeparmentFont.Text Then Call UpdateUserAuditTrail("Deparment Name Font Changed")
-        If datatable.Rows(0)("HeaderFont").ToString <> txtHeaderFont.Text Then Call UpdateUserAuditTrail("Header Note Font Changed")
-        If datatable.Rows(0)("FooterFont").ToString <> txtFooterFont.Text Then Call UpdateUserAuditTrail("Footer Note Font Changed")
-        If datatable.Rows(0)("ReportNameFont").ToString <> txtReportNameFont.Text Then Call UpdateUserAuditTrail("Report Name Font Changed")
-        If datatable.Rows(0)("HeaderSectionFont").ToString <> txtHeaderSectionFont.Text Then Call UpdateUserAuditTrail("Report Header Section Font Changed")
-        If datatable.Rows(0)("HeaderCellFont").ToString <> txtHeaderCellFont.Text Then Call UpdateUserAuditTrail("Report Header Cell Font Changed")
-        If datatable.Rows(0)("ContentFont").ToString <> txtContentFont.Text Then Call UpdateUserAuditTrail("Report Content Font Changed")
-        If datatable.Rows(0)("EmailSMSTimeDelay").ToString <> txtEmailSMSTimeDelay.Text Then Call UpdateUserAuditTrail("Email SMS Time Delay Changed From " & ReplaceStr1(datatable.Rows(0)("EmailSMSTimeDelay").ToString) & " To " & ReplaceStr1(txtEmailSMSTimeDelay.Text) & "")
+        If dtOldSetup.Rows(0)("HeaderCellBgColor").ToString <> cmbHeaderCellBgColor.Text Then Call UpdateUserAuditTrail("Header Cell Bg Color Changed From " & dtOldSetup.Rows(0)("HeaderCellBgColor").ToString & " To " & cmbHeaderCellBgColor.Text & "")
+        If dtOldSetup.Rows(0)("LogDateTimeFormat").ToString <> lblLogDateTimeFormat.Text Then Call UpdateUserAuditTrail("Data Log Date Time Format Changed From " & dtOldSetup.Rows(0)("LogDateTimeFormat").ToString & " To " & lblLogDateTimeFormat.Text & "")
+        If dtOldSetup.Rows(0)("AuditDateTimeFormat").ToString <> lblAuditDateTimeFormat.Text Then Call UpdateUserAuditTrail("Audit & Time Stamp Format Changed From " & dtOldSetup.Rows(0)("AuditDateTimeFormat").ToString & " To " & lblAuditDateTimeFormat.Text & "")
+        If dtOldSetup.Rows(0)("CompanyFont").ToString <> txtCompanyFont.Text Then Call UpdateUserAuditTrail("Company Name Font Changed")
+        If dtOldSetup.Rows(0)("DeparmentFont").ToString <> txtDeparmentFont.Text Then Call UpdateUserAuditTrail("Deparment Name Font Changed")
+        If dtOldSetup.Rows(0)("HeaderFont").ToString <> txtHeaderFont.Text Then Call UpdateUserAuditTrail("Header Note Font Changed")
+        If dtOldSetup.Rows(0)("FooterFont").ToString <> txtFooterFont.Text Then Call UpdateUserAuditTrail("Footer Note Font Changed")
+        If dtOldSetup.Rows(0)("ReportNameFont").ToString <> txtReportNameFont.Text Then Call UpdateUserAuditTrail("Report Name Font Changed")
+        If dtOldSetup.Rows(0)("HeaderSectionFont").ToString <> txtHeaderSectionFont.Text Then Call UpdateUserAuditTrail("Report Header Section Font Changed")
+        If dtOldSetup.Rows(0)("HeaderCellFont").ToString <> txtHeaderCellFont.Text Then Call UpdateUserAuditTrail("Report Header Cell Font Changed")
+        If dtOldSetup.Rows(0)("ContentFont").ToString <> txtContentFont.Text Then Call UpdateUserAuditTrail("Report Content Font Changed")
+        If dtOldSetup.Rows(0)("EmailSMSTimeDelay").ToString <> txtEmailSMSTimeDelay.Text Then Call UpdateUserAuditTrail("Email SMS Time Delay Changed From " & ReplaceStr1(dtOldSetup.Rows(0)("EmailSMSTimeDelay").ToString) & " To " & ReplaceStr1(txtEmailSMSTimeDelay.Text) & "")
         MsgBox("APPLICATION SETUP UPDATED SUCCESSFULLY", MsgBoxStyle.Information)
         ' Reloading refreshes every control from the saved row and resets the display flags.
         Call DisplayOperation()
@@ -395,17 +394,17 @@ Public Class ApplicationSettings
                 ' The chosen file is opened before the existing logo is deleted, so a cancelled
                 ' dialog (empty FileName) or an unreadable file throws into the catch and the old
                 ' logo stays.
-                Dim szImage As Image = Bitmap.FromFile(.FileName)
+                Dim imgLogo As Image = Bitmap.FromFile(.FileName)
                 If System.IO.File.Exists(sFilePath) = True Then System.IO.File.Delete(sFilePath)
                 Dim gallaryimagethumb As Image
                 Dim ms As New System.IO.MemoryStream
                 ' Images no larger than 100 by 50 are copied unchanged; larger ones are scaled and
                 ' saved as JPEG to the same fixed path.
-                If szImage.Height <= 50 And szImage.Width <= 100 Then
+                If imgLogo.Height <= 50 And imgLogo.Width <= 100 Then
                     System.IO.File.Copy(OpenFileDialog1.FileName, sFilePath)
                     pictLogo.Image = System.Drawing.Bitmap.FromFile(OpenFileDialog1.FileName)
                 Else
-                    gallaryimagethumb = ResizeImage(szImage, New Size(100, 50), True)
+                    gallaryimagethumb = ResizeImage(imgLogo, New Size(100, 50), True)
                     Dim jgpEncoder As Imaging.ImageCodecInfo = GetEncoder(Imaging.ImageFormat.Jpeg)
                     Dim myEncoder As System.Drawing.Imaging.Encoder = Imaging.Encoder.Quality
                     Dim myEncoderParameters As Imaging.EncoderParameters = New Imaging.EncoderParameters(1)
@@ -415,7 +414,7 @@ Public Class ApplicationSettings
                     gallaryimagethumb.Save(sFilePath, jgpEncoder, myEncoderParameters)
                     pictLogo.Image = gallaryimagethumb
                 End If
-                szImage.Dispose()
+                imgLogo.Dispose()
                 Call UpdateUserAuditTrail("Logo Changed")
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information)
