@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Public Class BatchAnalysis
-    Dim fileDateTime As String
+    Dim strDateTime As String
 #Region "Variable Declaration"
     Dim Conn As SqlConnection
     Dim strQuery As String
@@ -24,10 +24,10 @@ Public Class BatchAnalysis
         ToolTip1.InitialDelay = 500
 
         ' The default range runs from yesterday 00:00:00 to today 23:59:59.
-        fileDateTime = Date.Now.ToString("yyyy-MM-dd") & " 00:00:00"
-        txtFromDate.Value = DateAdd(DateInterval.Day, -1, Convert.ToDateTime(fileDateTime))
-        fileDateTime = Date.Now.ToString("yyyy-MM-dd") & " 23:59:59"
-        txtToDate.Value = fileDateTime
+        strDateTime = Date.Now.ToString("yyyy-MM-dd") & " 00:00:00"
+        txtFromDate.Value = DateAdd(DateInterval.Day, -1, Convert.ToDateTime(strDateTime))
+        strDateTime = Date.Now.ToString("yyyy-MM-dd") & " 23:59:59"
+        txtToDate.Value = strDateTime
 
         'Populate EquipmentName combobox
         PopulateComboBox(cmbEquipmentName, 2)
@@ -36,7 +36,7 @@ Public Class BatchAnalysis
     End Sub
     Public Sub PopulateComboBox(ByVal cmbObj As ComboBox, ByVal strWhere As String)
         Try
-            Dim datTable As New DataTable
+            Dim datTable As DataTable
             ' With strWhere "2" the filter reads "(2=2 or EquipmentStatus=2)", which is always
             ' true, so every equipment row is listed; any other value keeps only rows whose
             ' EquipmentStatus equals it.
