@@ -72,11 +72,9 @@ Public Class CommPara
 
 
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
-        Dim mbResult As MsgBoxResult
         Try
             If ValidateMe() = False Then Exit Sub
-            mbResult = MsgBox("ARE YOU SURE YOU WANT TO SAVE RECORD", MsgBoxStyle.YesNo)
-            If mbResult = MsgBoxResult.No Then Exit Sub
+            If MsgBox("ARE YOU SURE YOU WANT TO SAVE RECORD", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
             LoginCheck.ShowDialog()
             If chkCheckLogin = False Then Exit Sub
             DisplayPleaseWaitControl(frmWait, True) : Delay(1)
