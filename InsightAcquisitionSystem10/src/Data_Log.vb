@@ -4,7 +4,7 @@ Imports System.Data
 
 
 Public Class Data_Log
-    Dim Equipmenttemp As Object = New DataTable
+    Dim Equipmenttemp As New DataTable
     Private Isequipment As Boolean = False
     Private IsDateNow As Boolean = False
     Dim strQuery As String
@@ -43,7 +43,7 @@ Public Class Data_Log
 
     Public Sub PopulateComboBox(ByVal cmbObj As ComboBox)
         Try
-            Dim dt As New DataTable
+            Dim dt As DataTable
             strQuery = "Select EquipmentId,EquipmentName from  EquipmentMaster where EquipmentStatus = 0 Order By EquipmentId"
             dt = GetDataTable(strQuery, strConfigDBName)
             cmbObj.Items.Clear()
@@ -84,7 +84,7 @@ Public Class Data_Log
                 ' "C" adds a checkbox column to grdSearch; any other type adds a read-only text
                 ' column to gridDataLog. The field name must match an alias from BindGrid, and the
                 ' text columns need all four parts.
-                Dim arrSearchColumns() = CType(MyDataTable.Rows(k)("SearchColumns").ToString, String).Split(CType(",", Char))
+                Dim arrSearchColumns() = MyDataTable.Rows(k)("SearchColumns").ToString.Split(CType(",", Char))
                 For i As Integer = 0 To UBound(arrSearchColumns)
                     Dim arrDatatype() = arrSearchColumns(i).Split(CType("@", Char))
                     dt.Columns.Add(New DataColumn(arrDatatype(0)))
@@ -162,7 +162,7 @@ Public Class Data_Log
     Private Sub cmdRADataLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRADataLog.Click
         Try
             Dim strBatchId As String = Nothing
-            Dim strCheckBtn As Boolean
+            Dim blnCheckBtn As Boolean
             Dim intNoCheck As Integer
             If Isequipment = True Then
                 MsgBox("SELECT EQUIPMENT NAME".ToUpper, MsgBoxStyle.Information, strApplicationName)
@@ -182,8 +182,8 @@ Public Class Data_Log
             If CheckLoginPassword(txtLoginName.Text.Trim, txtPassword.Text.Trim) Then
                 intNoCheck = 0
                 For Each row As DataGridViewRow In gridDataLog.Rows()
-                    strCheckBtn = Convert.ToBoolean(row.Cells("").Value)
-                    If strCheckBtn Then
+                    blnCheckBtn = Convert.ToBoolean(row.Cells("").Value)
+                    If blnCheckBtn Then
                         strBatchId = strBatchId & row.Cells("BatchId").Value & ","
                         intNoCheck = intNoCheck + 1
                     End If
