@@ -6,7 +6,6 @@ Imports iTextSharp.text.html
 Imports System.Security
 Imports System.Security.Cryptography
 Imports System.Net.Mail
-Imports Insight_Acquisition_System_1_0.clsAppLog
 
 ''' <summary>
 ''' Builds the review and approval table. Callers set strColHeader, strColWith and strColAlign with
