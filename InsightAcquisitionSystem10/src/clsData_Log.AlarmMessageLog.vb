@@ -23,7 +23,7 @@ Partial Public Class clsData_Log
             pdftable.WidthPercentage = 90
             pdftable.HorizontalAlignment = Element.ALIGN_CENTER
             pdftable.LockedWidth = True
-            pdftable.DefaultCell.Border = 0
+            pdftable.DefaultCell.Border = Rectangle.NO_BORDER
             ' The first row (the headers added below) is repeated at the top of every page the
             ' table spans.
             pdftable.HeaderRows = 1
@@ -44,10 +44,10 @@ Partial Public Class clsData_Log
             intRowSpan = 0 : intColSpan = 0
 
             strProgress = "PROCESSING COLUMN HEADERS"
-            pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-            pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-            pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-            pdftable.AddCell(SetCellText("Alarm Description", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+            pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+            pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+            pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+            pdftable.AddCell(SetCellText("Alarm Description", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
             strProgress = "PROCESSING DATA"
             lngProgress = 0
@@ -56,7 +56,7 @@ Partial Public Class clsData_Log
             For i = 0 To MyTempDataTable.Rows.Count - 1
                 Try
                     UpdateProgressBar(i, MyTempDataTable.Rows.Count, objBackgroundWorker)
-                    pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                    pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                     For j As Integer = 0 To MyTempDataTable.Columns.Count - 1
                         Try
@@ -83,7 +83,7 @@ Partial Public Class clsData_Log
                                 strData = MyTempDataTable.Rows(i)(j).ToString
                                 strAlign = "L"
                             End If
-                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                         Catch ex As Exception
                             ' strReportError keeps only the last failure, and the loop carries on
                             ' with the next column.
@@ -116,7 +116,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
         pdftable.HeaderRows = 1
         strProgress = "PROCESSING COLUMNS WIDTHS"
         Try
@@ -131,11 +131,11 @@ Partial Public Class clsData_Log
         intRowSpan = 0 : intColSpan = 0
 
         strProgress = "PROCESSING COLUMN HEADERS"
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Batch No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Alarm Description", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Batch No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Alarm Description", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
         strProgress = "PROCESSING DATA"
         lngProgress = 0
@@ -145,7 +145,7 @@ Partial Public Class clsData_Log
         For i = 0 To MyTempDataTable.Rows.Count - 1
             Try
                 UpdateProgressBar(i, MyTempDataTable.Rows.Count, objBackgroundWorker)
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                 For j As Integer = 0 To MyTempDataTable.Columns.Count - 1
                     Try
@@ -160,7 +160,7 @@ Partial Public Class clsData_Log
                             strData = MyTempDataTable.Rows(i)(j).ToString
                             strAlign = "L"
                         End If
-                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                     Catch ex As Exception
                         strReportError = "CREATING LOG TABLE FOR LOOP" & vbCrLf & vbCrLf & ex.Message
                     End Try
@@ -187,7 +187,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
         pdftable.HeaderRows = 1
         strProgress = "PROCESSING COLUMNS WIDTHS"
         Try
@@ -203,12 +203,12 @@ Partial Public Class clsData_Log
         intRowSpan = 0 : intColSpan = 0
 
         strProgress = "PROCESSING COLUMN HEADERS"
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Mobile No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("SMS Message", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Status", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Mobile No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("SMS Message", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Status", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
         strProgress = "PROCESSING DATA"
         lngProgress = 0
@@ -216,7 +216,7 @@ Partial Public Class clsData_Log
         For i = 0 To MyTempDataTable.Rows.Count - 1
             Try
                 UpdateProgressBar(i, MyTempDataTable.Rows.Count, objBackgroundWorker)
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                 For j As Integer = 0 To MyTempDataTable.Columns.Count - 1
                     Try
@@ -233,7 +233,7 @@ Partial Public Class clsData_Log
                             End If
                             strAlign = "L"
                         End If
-                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                     Catch ex As Exception
                         strReportError = "CREATING LOG TABLE FOR LOOP" & vbCrLf & vbCrLf & ex.Message
                     End Try
@@ -260,7 +260,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
         pdftable.HeaderRows = 1
         strProgress = "PROCESSING COLUMNS WIDTHS"
         Try
@@ -276,12 +276,12 @@ Partial Public Class clsData_Log
         intRowSpan = 0 : intColSpan = 0
 
         strProgress = "PROCESSING COLUMN HEADERS"
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Email Address", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Email Message", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Status", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Email Address", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Email Message", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Status", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
         strProgress = "PROCESSING DATA"
         lngProgress = 0
@@ -289,7 +289,7 @@ Partial Public Class clsData_Log
         For i = 0 To MyTempDataTable.Rows.Count - 1
             Try
                 UpdateProgressBar(i, MyTempDataTable.Rows.Count, objBackgroundWorker)
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                 For j As Integer = 0 To MyTempDataTable.Columns.Count - 1
                     Try
@@ -309,7 +309,7 @@ Partial Public Class clsData_Log
                             End If
                             strAlign = "L"
                         End If
-                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                     Catch ex As Exception
                         strReportError = "CREATING LOG TABLE FOR LOOP" & vbCrLf & vbCrLf & ex.Message
                     End Try

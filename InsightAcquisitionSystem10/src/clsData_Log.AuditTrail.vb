@@ -25,7 +25,7 @@ Partial Public Class clsData_Log
         ' With the width locked, the table is drawn at exactly TotalWidth, which is the page width
         ' minus 80 points.
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
         ' The first row is repeated on every page, so the header cells must be added before any
         ' data and must fill exactly one row.
         pdftable.HeaderRows = 1
@@ -54,10 +54,10 @@ Partial Public Class clsData_Log
         intRowSpan = 0
         intColSpan = 0
 
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Event", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Event", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
         strProgress = "PROCESSING DATA"
         lngProgress = 0
@@ -66,7 +66,7 @@ Partial Public Class clsData_Log
             Try
                 UpdateProgressBar(i, MyTempDataTable.Rows.Count, objBackgroundWorker)
                 ' The serial number is the 1-based row position, not a value taken from the data.
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                 ' Each data row is one serial cell plus one cell per DataTable column, so the
                 ' DataTable must have exactly three columns, in the order of the headings above.
                 ' Otherwise cells spill into the next table row.
@@ -83,7 +83,7 @@ Partial Public Class clsData_Log
                             strData = MyTempDataTable.Rows(i).Item(CellCount).ToString
                             strAlign = "L"
                         End If
-                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                     Catch ex As Exception
                         strReportError = "CREATING LOG TABLE FOR LOOP" & vbNewLine & vbNewLine & ex.Message
                     End Try
@@ -123,7 +123,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
         ' The first row repeats on every page, so the eight header cells must be added before the
         ' data.
         pdftable.HeaderRows = 1
@@ -155,21 +155,21 @@ Partial Public Class clsData_Log
         intRowSpan = 0
         intColSpan = 0
         strProgress = "PROCESSING COLUMN HEADERS"
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Parameter", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Old Value", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("New Value", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Comments", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Parameter", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Old Value", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("New Value", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Comments", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
         strProgress = "PROCESSING DATA"
         lngProgress = 0
         For i = 0 To MyTempDataTable.Rows.Count - 1
             Try
                 UpdateProgressBar(i, MyTempDataTable.Rows.Count, objBackgroundWorker)
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                 ' The DataTable must supply exactly seven columns, in heading order, to fill the
                 ' eight-column table together with the serial cell.
                 For CellCount = 0 To MyTempDataTable.Columns.Count - 1
@@ -183,7 +183,7 @@ Partial Public Class clsData_Log
                             strData = MyTempDataTable.Rows(i).Item(CellCount).ToString
                             strAlign = "L"
                         End If
-                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                     Catch ex As Exception
                         strReportError = "CREATING LOG TABLE FOR LOOP" & vbNewLine & vbNewLine & ex.Message
@@ -216,7 +216,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
         ' The first row repeats on every page, so the eight header cells must be added before the
         ' data.
         pdftable.HeaderRows = 1
@@ -248,21 +248,21 @@ Partial Public Class clsData_Log
         intRowSpan = 0
         intColSpan = 0
         strProgress = "PROCESSING COLUMN HEADERS"
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Batch No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Alarm Description", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Ack Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Comments", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Batch No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Alarm Description", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Ack Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Comments", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
         strProgress = "PROCESSING DATA"
         lngProgress = 0
         For i = 0 To MyTempDataTable.Rows.Count - 1
             Try
                 UpdateProgressBar(i, MyTempDataTable.Rows.Count, objBackgroundWorker)
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                 ' The DataTable must supply exactly seven columns, in heading order, since the
                 ' serial cell takes the first of the eight table columns.
                 For CellCount = 0 To MyTempDataTable.Columns.Count - 1
@@ -291,7 +291,7 @@ Partial Public Class clsData_Log
                             End If
                             strAlign = "L"
                         End If
-                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                     Catch ex As Exception
                         strReportError = "CREATING LOG TABLE FOR LOOP" & vbNewLine & vbNewLine & ex.Message
@@ -326,7 +326,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
         ' The first row repeats on every page, so the seven header cells must be added before the
         ' data.
         pdftable.HeaderRows = 1
@@ -356,20 +356,20 @@ Partial Public Class clsData_Log
         intRowSpan = 0
         intColSpan = 0
         strProgress = "PROCESSING COLUMN HEADERS"
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Alarm Description", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Ack Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Comments", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Equipment Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Alarm Description", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Ack Date Time", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Comments", "C", HeaderCellFont, New BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
         strProgress = "PROCESSING DATA"
         lngProgress = 0
         For i = 0 To MyTempDataTable.Rows.Count - 1
             Try
                 UpdateProgressBar(i, MyTempDataTable.Rows.Count, objBackgroundWorker)
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                 ' The DataTable must supply exactly six columns, in heading order, to fill the
                 ' seven-column table together with the serial cell.
                 For CellCount = 0 To MyTempDataTable.Columns.Count - 1
@@ -405,7 +405,7 @@ Partial Public Class clsData_Log
 
                             strAlign = "L"
                         End If
-                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                        pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                     Catch ex As Exception
                         strReportError = "CREATING LOG TABLE FOR LOOP" & vbNewLine & vbNewLine & ex.Message

@@ -165,7 +165,7 @@ Partial Public Class clsData_Log
             pdftable.WidthPercentage = 90
             pdftable.HorizontalAlignment = Element.ALIGN_CENTER
             pdftable.LockedWidth = True
-            pdftable.DefaultCell.Border = 0
+            pdftable.DefaultCell.Border = Rectangle.NO_BORDER
             ' The chart takes the table's width and nearly a full page height (page height minus
             ' both margins minus 10). This keeps the image on one page.
             objChart.Width = pdftable.TotalWidth
@@ -209,59 +209,59 @@ Partial Public Class clsData_Log
         ' character gives the row its height.
         pdftable.AddCell(New PdfPCell(New Phrase(Chr(32), HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = PdfPCell.TOP_BORDER, .Colspan = pdftable.NumberOfColumns})
 
-        pdftable.AddCell(New PdfPCell(SetCellText("", "L", HeaderCellFont, Nothing, 0, pdftable.NumberOfColumns, 0)) With {.Padding = 4})
+        pdftable.AddCell(New PdfPCell(SetCellText("", "L", HeaderCellFont, Nothing, 0, pdftable.NumberOfColumns, Rectangle.NO_BORDER)) With {.Padding = 4})
         'Header
         strReviewApprovedBy = MyBatchDataTable.Rows(intBatchIndex).Item("ReviewBy").ToString
         If strApplicationCode = strITH_1_0_1 Then
-            pdftable.AddCell(SetCellText("Checked By ", "L", HeaderCellFont, Nothing, 0, 0, 0))
+            pdftable.AddCell(SetCellText("Checked By ", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
         Else
-            pdftable.AddCell(SetCellText("Verified By ", "L", HeaderCellFont, Nothing, 0, 0, 0))
+            pdftable.AddCell(SetCellText("Verified By ", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
         End If
 
 
-        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, 0))
+        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
         If strReviewApprovedBy.Contains("|") Then
             ' A value of the form "X|Y" is shown as "X (Y)". Any parts after the second are
             ' dropped.
-            pdftable.AddCell(New PdfPCell(SetCellText(strReviewApprovedBy.Split("|")(0) & " (" & strReviewApprovedBy.Split("|")(1) & ")", "L", HeaderCellFont, Nothing, 0, 0, 2)) With {.PaddingBottom = 4})
+            pdftable.AddCell(New PdfPCell(SetCellText(strReviewApprovedBy.Split("|")(0) & " (" & strReviewApprovedBy.Split("|")(1) & ")", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.BOTTOM_BORDER)) With {.PaddingBottom = 4})
         Else
-            pdftable.AddCell(New PdfPCell(SetCellText(strReviewApprovedBy & "", "L", HeaderCellFont, Nothing, 0, 0, 2)) With {.PaddingBottom = 4})
+            pdftable.AddCell(New PdfPCell(SetCellText(strReviewApprovedBy & "", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.BOTTOM_BORDER)) With {.PaddingBottom = 4})
         End If
 
         strReviewApprovedBy = MyBatchDataTable.Rows(intBatchIndex).Item("ApproveBy").ToString
-        pdftable.AddCell(SetCellText("  Approved By", "L", HeaderCellFont, Nothing, 0, 0, 0))
-        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, 0))
+        pdftable.AddCell(SetCellText("  Approved By", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
+        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
         If strReviewApprovedBy.Contains("|") Then
-            pdftable.AddCell(New PdfPCell(SetCellText(strReviewApprovedBy.Split("|")(0) & " (" & strReviewApprovedBy.Split("|")(1) & ")", "L", HeaderCellFont, Nothing, 0, 0, 2)) With {.PaddingBottom = 4})
+            pdftable.AddCell(New PdfPCell(SetCellText(strReviewApprovedBy.Split("|")(0) & " (" & strReviewApprovedBy.Split("|")(1) & ")", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.BOTTOM_BORDER)) With {.PaddingBottom = 4})
         Else
-            pdftable.AddCell(New PdfPCell(SetCellText(strReviewApprovedBy & "", "L", HeaderCellFont, Nothing, 0, 0, 2)) With {.PaddingBottom = 4})
+            pdftable.AddCell(New PdfPCell(SetCellText(strReviewApprovedBy & "", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.BOTTOM_BORDER)) With {.PaddingBottom = 4})
         End If
         If strApplicationCode = strITH_1_0_1 Then
-            pdftable.AddCell(SetCellText("Checked On ", "L", HeaderCellFont, Nothing, 0, 0, 0))
+            pdftable.AddCell(SetCellText("Checked On ", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
         Else
-            pdftable.AddCell(SetCellText("Verified On ", "L", HeaderCellFont, Nothing, 0, 0, 0))
+            pdftable.AddCell(SetCellText("Verified On ", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
         End If
 
-        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, 0))
+        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
         ' Concatenating with "" turns DBNull into an empty string. A batch that has not been
         ' reviewed then prints a blank instead of reaching FormatDateTime.
         strTempString = MyBatchDataTable.Rows(intBatchIndex).Item("ReviewDateTime") & ""
         If strTempString <> String.Empty Then strTempString = FormatDateTime(strTempString, MyApplicationSetupDataTable.Rows(0).Item("LogDateTimeFormat").ToString, "DTT", 0)
-        pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "L", HeaderCellFont, Nothing, 0, 0, 2)) With {.PaddingBottom = 4})
-        pdftable.AddCell(SetCellText("  Approved On ", "l", HeaderCellFont, Nothing, 0, 0, 0))
-        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, 0))
+        pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "L", HeaderCellFont, Nothing, 0, 0, Rectangle.BOTTOM_BORDER)) With {.PaddingBottom = 4})
+        pdftable.AddCell(SetCellText("  Approved On ", "l", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
+        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
         strTempString = MyBatchDataTable.Rows(intBatchIndex).Item("ApproveDateTime") & ""
         If strTempString <> String.Empty Then strTempString = FormatDateTime(strTempString, MyApplicationSetupDataTable.Rows(0).Item("LogDateTimeFormat").ToString, "DTT", 0)
-        pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "L", HeaderCellFont, Nothing, 0, 0, 2)) With {.PaddingBottom = 4})
+        pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "L", HeaderCellFont, Nothing, 0, 0, Rectangle.BOTTOM_BORDER)) With {.PaddingBottom = 4})
 
-        pdftable.AddCell(SetCellText("Comments ", "L", HeaderCellFont, Nothing, 0, 0, 0))
-        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, 0))
-        pdftable.AddCell(New PdfPCell(SetCellText(MyBatchDataTable.Rows(intBatchIndex).Item("ReviewComments") & "", "L", HeaderCellFont, Nothing, 0, 0, 2)) With {.PaddingBottom = 4})
+        pdftable.AddCell(SetCellText("Comments ", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
+        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
+        pdftable.AddCell(New PdfPCell(SetCellText(MyBatchDataTable.Rows(intBatchIndex).Item("ReviewComments") & "", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.BOTTOM_BORDER)) With {.PaddingBottom = 4})
 
 
-        pdftable.AddCell(SetCellText("  Comments: ", "L", HeaderCellFont, Nothing, 0, 0, 0))
-        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, 0))
-        pdftable.AddCell(New PdfPCell(SetCellText(MyBatchDataTable.Rows(intBatchIndex).Item("ApproveComments") & "", "L", HeaderCellFont, Nothing, 0, 0, 2)) With {.PaddingBottom = 4})
+        pdftable.AddCell(SetCellText("  Comments: ", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
+        pdftable.AddCell(SetCellText(":", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.NO_BORDER))
+        pdftable.AddCell(New PdfPCell(SetCellText(MyBatchDataTable.Rows(intBatchIndex).Item("ApproveComments") & "", "L", HeaderCellFont, Nothing, 0, 0, Rectangle.BOTTOM_BORDER)) With {.PaddingBottom = 4})
 
 
         If Not pdftable Is Nothing Then pdfDoc.Add(pdftable)
@@ -292,7 +292,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
 
         strProgress = "PROCESSING COLUMNS WIDTHS"
         Try
@@ -325,15 +325,15 @@ Partial Public Class clsData_Log
         'Column Header
         strProgress = "PROCESSING COLUMN HEADERS"
 
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
-        pdftable.AddCell(SetCellText("From Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("To Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("From Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("To Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
-        pdftable.AddCell(SetCellText("Log Type", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Comments", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Log Type", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Login Name", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Comments", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
 
         strProgress = "PROCESSING DATA"
         lngProgress = 0
@@ -342,17 +342,17 @@ Partial Public Class clsData_Log
                 UpdateProgressBar(i, MyReviewApproveDataTable.Rows.Count, objBackgroundWorker)
 
                 'Serial Number
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 2, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 2, 0, Rectangle.BOX))
                 'from DateTime
 
                 strData = FormatDateTime(MyReviewApproveDataTable.Rows(i).Item("FromDateTime"), MyApplicationSetupDataTable.Rows(0).Item("LogDateTimeFormat"), "DTT", 0)
                 strAlign = "C"
-                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 2, 0, 15))
+                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 2, 0, Rectangle.BOX))
 
                 'To DateTime
                 strData = FormatDateTime(MyReviewApproveDataTable.Rows(i).Item("ToDateTime"), MyApplicationSetupDataTable.Rows(0).Item("LogDateTimeFormat"), "DTT", 0)
                 strAlign = "C"
-                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 2, 0, 15))
+                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 2, 0, Rectangle.BOX))
 
                 'Process Batch Information
                 For intColumnCount As Integer = 2 To MyReviewApproveDataTable.Columns.Count - 1
@@ -360,10 +360,10 @@ Partial Public Class clsData_Log
                         If MyReviewApproveDataTable.Columns(intColumnCount).ColumnName.Contains("LogDateTime") Then
                             If MyReviewApproveDataTable.Columns(intColumnCount).ColumnName.Contains("_A") Then
                                 strAlign = "C"
-                                pdftable.AddCell(SetCellText("Approve", strAlign, ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText("Approve", strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                             Else
                                 strAlign = "C"
-                                pdftable.AddCell(SetCellText("Review", strAlign, ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText("Review", strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                             End If
 
                             ' AndAlso keeps the string comparison from running on DBNull.
@@ -376,7 +376,7 @@ Partial Public Class clsData_Log
                             End If
 
                             strAlign = "C"
-                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                         Else
                             If Not IsDBNull(MyReviewApproveDataTable.Rows(i).Item(intColumnCount)) AndAlso MyReviewApproveDataTable.Rows(i).Item(intColumnCount) <> String.Empty Then
                                 strData = MyReviewApproveDataTable.Rows(i).Item(intColumnCount)
@@ -386,7 +386,7 @@ Partial Public Class clsData_Log
 
                             strAlign = "L"
 
-                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                         End If
 
                     Catch ex As Exception

@@ -21,7 +21,7 @@ Partial Public Class clsData_Log
             pdftable.HorizontalAlignment = Element.ALIGN_CENTER
             pdftable.LockedWidth = True
 
-            pdftable.DefaultCell.Border = 0
+            pdftable.DefaultCell.Border = Rectangle.NO_BORDER
 
             If Not MyTempMinMaxDataTable Is Nothing AndAlso MyTempMinMaxDataTable.Rows.Count > 0 Then
                 strProgress = "PROCESSING COLUMNS WIDTHS"
@@ -58,28 +58,28 @@ Partial Public Class clsData_Log
                 pPhrase.SetUnderline(0.5F, -1.5F)
                 pHeaderText.Add(pPhrase)
 
-                ' Border = 1 is the top border in iText, so this blank full-width cell draws a
+                ' With only a top border, this blank full-width cell draws a
                 ' rule above the summary.
-                pdftable.AddCell(New PdfPCell(New Phrase("", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 1, .Colspan = 4})
-                pdftable.AddCell(New PdfPCell(pHeaderText) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4})
-                pdftable.AddCell(New PdfPCell(New Phrase("", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4})
+                pdftable.AddCell(New PdfPCell(New Phrase("", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.TOP_BORDER, .Colspan = 4})
+                pdftable.AddCell(New PdfPCell(pHeaderText) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4})
+                pdftable.AddCell(New PdfPCell(New Phrase("", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4})
 
                 pHeaderText = New Phrase
                 pPhrase = New Chunk("CYCLE NUMBER                              : ", HeaderCellFont)
                 pHeaderText.Add(pPhrase)
                 pPhrase = New Chunk(strBatchNo, HeaderCellFont)
                 pHeaderText.Add(pPhrase)
-                pdftable.AddCell(New PdfPCell(pHeaderText) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4, .Padding = 5})
+                pdftable.AddCell(New PdfPCell(pHeaderText) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4, .Padding = 5})
                 ' Only the first row of MyTempDetails is read. An empty table throws here, and the
                 ' outer Catch then drops the whole summary table and sets strReportError.
-                pdftable.AddCell(New PdfPCell(New Phrase("STERILIZATION TEMPERATURE   : " & MyTempDetails.Rows(0)("TST1") & " ºC", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4, .Padding = 5})
-                pdftable.AddCell(New PdfPCell(New Phrase("STERILIZATION HOLD TIME           : " & MyTempDetails.Rows(0)("BRP3") & " Mins", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4, .Padding = 5})
-                pdftable.AddCell(New PdfPCell(New Phrase("", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4})
+                pdftable.AddCell(New PdfPCell(New Phrase("STERILIZATION TEMPERATURE   : " & MyTempDetails.Rows(0)("TST1") & " ºC", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4, .Padding = 5})
+                pdftable.AddCell(New PdfPCell(New Phrase("STERILIZATION HOLD TIME           : " & MyTempDetails.Rows(0)("BRP3") & " Mins", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4, .Padding = 5})
+                pdftable.AddCell(New PdfPCell(New Phrase("", HeaderCellFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4})
 
-                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
+                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
 
                 strProgress = "PROCESSING MIN MAX"
                 lngProgress = 0
@@ -107,15 +107,15 @@ Partial Public Class clsData_Log
                                 strTempString = "CH " & MyTempMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
                             End If
 
-                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             ' intBatchIndex picks the row of this cycle; Item(j), j + 1 and j + 2
                             ' are its Min, Max and Avg.
                             strTempString = MyTempMinMaxDataTable.Rows(intBatchIndex).Item(j).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyTempMinMaxDataTable.Rows(intBatchIndex).Item(j + 1).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyTempMinMaxDataTable.Rows(intBatchIndex).Item(j + 2).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             j = j + 3
                         Catch ex As Exception
                             strReportError = "CREATING TEMPERATURE MIN MAX AVG TABLE FOR LOOP" & vbCrLf & vbCrLf & ex.Message
@@ -160,7 +160,7 @@ Partial Public Class clsData_Log
             pdftable.HorizontalAlignment = Element.ALIGN_CENTER
             pdftable.LockedWidth = True
 
-            pdftable.DefaultCell.Border = 0
+            pdftable.DefaultCell.Border = Rectangle.NO_BORDER
             pdftable.SpacingBefore = 10
             ' The full-width blank row and the title row repeat at the top of every page.
             pdftable.HeaderRows = 2
@@ -173,13 +173,13 @@ Partial Public Class clsData_Log
 
             Try
                 colwid = New Single(TempParaData.Rows.Count + 1) {} '// number of columns
-                pdftable.AddCell(New PdfPCell(SetCellText("", "L", HeaderCellFont, Nothing, 0, pdftable.NumberOfColumns, 0)) With {.Padding = 4})
+                pdftable.AddCell(New PdfPCell(SetCellText("", "L", HeaderCellFont, Nothing, 0, pdftable.NumberOfColumns, Rectangle.NO_BORDER)) With {.Padding = 4})
                 strTempString = "Sr.No"
-                pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "C", HeaderCellFont, New BaseColor(Me.BgBackColor.R, Me.BgBackColor.G, Me.BgBackColor.B), intRowSpan, intColSpan, 15)) With {.Padding = 2})
+                pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "C", HeaderCellFont, New BaseColor(Me.BgBackColor.R, Me.BgBackColor.G, Me.BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX)) With {.Padding = 2})
                 colwid(0) = (pdfDoc.PageSize.Width - 80) * (0.07)
 
                 strTempString = "Log Date Time"
-                pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "C", HeaderCellFont, New BaseColor(Me.BgBackColor.R, Me.BgBackColor.G, Me.BgBackColor.B), intRowSpan, intColSpan, 15)) With {.Padding = 2})
+                pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "C", HeaderCellFont, New BaseColor(Me.BgBackColor.R, Me.BgBackColor.G, Me.BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX)) With {.Padding = 2})
                 colwid(1) = (pdfDoc.PageSize.Width - 80) * (0.19)
                 For j As Integer = 0 To TempParaData.Rows.Count - 1
                     ' The channel columns share 70% evenly, so 4 parameters get 17.5% each. The
@@ -192,7 +192,7 @@ Partial Public Class clsData_Log
                         strTempString = TempParaData.Rows(j)("ParameterName").ToString.ToUpper
                     End Try
 
-                    pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "C", HeaderCellFont, New BaseColor(Me.BgBackColor.R, Me.BgBackColor.G, Me.BgBackColor.B), intRowSpan, intColSpan, 15)) With {.Padding = 2})
+                    pdftable.AddCell(New PdfPCell(SetCellText(strTempString, "C", HeaderCellFont, New BaseColor(Me.BgBackColor.R, Me.BgBackColor.G, Me.BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX)) With {.Padding = 2})
                 Next
 
                 pdftable.SetWidths(colwid)
@@ -240,7 +240,7 @@ Partial Public Class clsData_Log
                     UpdateProgressBar(i, MyTempDataTable.Rows.Count, objBackgroundWorker)
 
                     ' Row numbers shown in the report start at 1.
-                    pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                    pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                     ' Non-numeric BRP1 values keep the last numeric cycle time. The value starts
                     ' empty, so an "F0 VALUE" before any number gets nothing appended.
                     If IsNumeric(MyTempDataTable.Rows(CInt(i))("BRP1")) Then
@@ -283,9 +283,9 @@ Partial Public Class clsData_Log
                             ' isErrMsg is set as a side effect of GetErrorMsg, so that call must
                             ' come before this choice of font.
                             If isErrMsg Then
-                                pdftable.AddCell(SetCellText(strData, strAlign, ErrMsgFont, Nothing, intRowSpan, intColSpan, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ErrMsgFont, Nothing, intRowSpan, intColSpan, Rectangle.BOX))
                             Else
-                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, intRowSpan, intColSpan, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, intRowSpan, intColSpan, Rectangle.BOX))
                             End If
                         Catch ex As Exception
                             strReportError = "CREATING LOG TABLE For Loop" & vbCrLf & vbCrLf & ex.Message

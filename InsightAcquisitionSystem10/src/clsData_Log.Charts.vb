@@ -92,8 +92,8 @@ Partial Public Class clsData_Log
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         ' With LockedWidth set, TotalWidth fixes the table width and WidthPercentage is not used.
         pdftable.LockedWidth = True
-        ' 15 is TOP + BOTTOM + LEFT + RIGHT (1 + 2 + 4 + 8), a border on all four sides.
-        pdftable.DefaultCell.Border = 15
+        ' BOX is TOP + BOTTOM + LEFT + RIGHT (1 + 2 + 4 + 8), a border on all four sides.
+        pdftable.DefaultCell.Border = iTextSharp.text.Rectangle.BOX
 
         ' The chart is drawn in pixels equal to the table width in points, so at 100% the image
         ' fills the cell. Its height is the usable page height less 10.
@@ -170,7 +170,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 15
+        pdftable.DefaultCell.Border = iTextSharp.text.Rectangle.BOX
 
         objChart.Width = CInt(pdftable.TotalWidth)
         objChart.Height = CInt(pdfDoc.PageSize.Height - pdfDoc.BottomMargin - pdfDoc.TopMargin - 10)

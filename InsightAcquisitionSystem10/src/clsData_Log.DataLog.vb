@@ -30,7 +30,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
 
         strProgress = "PROCESSING COLUMNS WIDTHS"
 
@@ -58,35 +58,35 @@ Partial Public Class clsData_Log
 
         ' Sr. No and Log Date Time span both header rows. The group titles sit in row one, and SV
         ' and channel labels in row two.
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
 
-        If MyTempMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyTempMinMaxDataTable.Columns.Count / 3) + 1, 15))
+        If MyTempMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyTempMinMaxDataTable.Columns.Count / 3) + 1, Rectangle.BOX))
         If MyHumMinMaxDataTable.Rows.Count > 0 Then
             ' Only HC, TP and codes containing PS get a group title here.
             If strEquipmentDevice_Code = "HC" Then
-                pdftable.AddCell(SetCellText("Humidty ( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, 15))
+                pdftable.AddCell(SetCellText("Humidty ( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, Rectangle.BOX))
             ElseIf strEquipmentDevice_Code = "TP" Then
-                pdftable.AddCell(SetCellText("Pressure ( mBar )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, 15))
+                pdftable.AddCell(SetCellText("Pressure ( mBar )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, Rectangle.BOX))
             ElseIf strEquipmentDevice_Code.Contains("PS") Then
-                pdftable.AddCell(SetCellText("Humidty ( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, 15))
+                pdftable.AddCell(SetCellText("Humidty ( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, Rectangle.BOX))
             End If
         End If
         ' Each spans two columns, over Set Lux/Lux and Set UV/UV in the second header row.
-        pdftable.AddCell(SetCellText("KLuxHrs", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intColSpan + 2, 15))
-        pdftable.AddCell(SetCellText("Watt Hrs/Sq Mtr", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intColSpan + 2, 15))
+        pdftable.AddCell(SetCellText("KLuxHrs", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intColSpan + 2, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Watt Hrs/Sq Mtr", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intColSpan + 2, Rectangle.BOX))
 
-        If MyTempMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
+        If MyTempMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
 
         j = 0
 
         For dblCol As Double = 1 To MyTempMinMaxDataTable.Columns.Count / 3
             strTempString = MyTempMinMaxDataTable.Columns(j).ColumnName.ToString.Replace("Min", String.Empty)
-            pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+            pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
             j = j + 3
         Next
 
-        If MyHumMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
+        If MyHumMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
 
         j = 0
 
@@ -95,13 +95,13 @@ Partial Public Class clsData_Log
             ' Humidity or pressure sensors are numbered from 11, so 10 is subtracted for the
             ' label. If stripping Min leaves 12, the header reads CH2.
             strTempString = Val(strTempString) - 10
-            pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+            pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
             j = j + 3
         Next
-        pdftable.AddCell(SetCellText("Set Lux", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
-        pdftable.AddCell(SetCellText("Lux", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
-        pdftable.AddCell(SetCellText("Set UV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
-        pdftable.AddCell(SetCellText("UV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
+        pdftable.AddCell(SetCellText("Set Lux", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Lux", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Set UV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("UV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
 
         strProgress = "PROCESSING DATA"
         lngProgress = 0
@@ -111,7 +111,7 @@ Partial Public Class clsData_Log
         For i = 0 To MyDataTable.Rows.Count - 1
             Try
                 UpdateProgressBar(i, MyDataTable.Rows.Count, objBackgroundWorker)
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                 TempCheck = False
                 HumCheck = False
                 ' When one min-max table is empty, its flag starts True so that group emits no SV
@@ -129,7 +129,7 @@ Partial Public Class clsData_Log
                         If MyDataTable.Columns(j).ColumnName = "LogDateTime" Then
                             strData = FormatDateTime(MyDataTable.Rows(i)("LogDateTime"), MyApplicationSetupDataTable.Rows(0)("LogDateTimeFormat"), "DTT", 0)
                             strAlign = "C"
-                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                         ElseIf MyDataTable.Columns(j).ColumnName.Contains("SensorValue") Then
                             strTempString = MyDataTable.Columns(j).ColumnName.Replace("SensorValue", String.Empty)
                             ' Sensors numbered 10 or below form the temperature group and those
@@ -142,11 +142,11 @@ Partial Public Class clsData_Log
                                 strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString).ToString
                                 ' strAlign still holds whatever the LogDateTime branch last set,
                                 ' so this depends on LogDateTime coming before the sensor columns.
-                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                                 TempCheck = True
                             ElseIf Val(strTempString) > 10 And Not HumCheck Then
                                 strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString).ToString
-                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                                 HumCheck = True
                             End If
                             ' Only columns named SensorValueN become reading cells.
@@ -168,7 +168,7 @@ Partial Public Class clsData_Log
                                     TempFont = ContentFont
                                 End If
                             End If
-                            pdftable.AddCell(SetCellText(strData, "C", TempFont, Nothing, 0, 0, 15))
+                            pdftable.AddCell(SetCellText(strData, "C", TempFont, Nothing, 0, 0, Rectangle.BOX))
                         End If
                     Catch ex As Exception
                         ' A failure skips only this column's cell, and the row carries on.
@@ -211,7 +211,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
 
         strProgress = "PROCESSING COLUMNS WIDTHS"
 
@@ -233,36 +233,36 @@ Partial Public Class clsData_Log
         intRowSpan = 0
         intColSpan = 0
 
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
 
-        If MyTempMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyTempMinMaxDataTable.Columns.Count / 3) + 1, 15))
+        If MyTempMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyTempMinMaxDataTable.Columns.Count / 3) + 1, Rectangle.BOX))
         If MyHumMinMaxDataTable.Rows.Count > 0 Then
             If strEquipmentDevice_Code = "HC" Then
-                pdftable.AddCell(SetCellText("Humidty ( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, 15))
+                pdftable.AddCell(SetCellText("Humidty ( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, Rectangle.BOX))
             ElseIf strEquipmentDevice_Code = "TP" Then
-                pdftable.AddCell(SetCellText("Pressure ( mBar )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, 15))
+                pdftable.AddCell(SetCellText("Pressure ( mBar )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, (MyHumMinMaxDataTable.Columns.Count / 3) + 1, Rectangle.BOX))
             End If
         End If
 
-        If MyTempMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
+        If MyTempMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
 
         j = 0
 
         For dblCol As Double = 1 To MyTempMinMaxDataTable.Columns.Count / 3
             strTempString = MyTempMinMaxDataTable.Columns(j).ColumnName.ToString.Replace("Min", String.Empty)
-            pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+            pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
             j = j + 3
         Next
 
-        If MyHumMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
+        If MyHumMinMaxDataTable.Rows.Count > 0 Then pdftable.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
 
         j = 0
 
         For dblCol As Double = 1 To MyHumMinMaxDataTable.Columns.Count / 3
             strTempString = MyHumMinMaxDataTable.Columns(j).ColumnName.ToString.Replace("Min", String.Empty)
             strTempString = Val(strTempString) - 10
-            pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+            pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
             j = j + 3
         Next
 
@@ -275,7 +275,7 @@ Partial Public Class clsData_Log
         For i = 0 To MyDataTable.Rows.Count - 1
             Try
                 UpdateProgressBar(i, MyDataTable.Rows.Count, objBackgroundWorker)
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                 ' The flags are not preset from the min-max tables here. Each group that appears
                 ' in a row always emits its SV cell.
                 TempCheck = False
@@ -285,16 +285,16 @@ Partial Public Class clsData_Log
                         If MyDataTable.Columns(j).ColumnName = "LogDateTime" Then
                             strData = FormatDateTime(MyDataTable.Rows(i)("LogDateTime"), MyApplicationSetupDataTable.Rows(0)("LogDateTimeFormat"), "DTT", 0)
                             strAlign = "C"
-                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                         ElseIf MyDataTable.Columns(j).ColumnName.Contains("SensorValue") Then
                             strTempString = MyDataTable.Columns(j).ColumnName.Replace("SensorValue", String.Empty)
                             If Val(strTempString) <= 10 And Not TempCheck Then
                                 strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString).ToString
-                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                                 TempCheck = True
                             ElseIf Val(strTempString) > 10 And Not HumCheck Then
                                 strData = MyDataTable.Rows(i)("SensorSetValue" & strTempString).ToString
-                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                                 HumCheck = True
                             End If
                             strData = MyDataTable.Rows(i)(j).ToString
@@ -303,7 +303,7 @@ Partial Public Class clsData_Log
                             Else
                                 TempFont = ContentFont
                             End If
-                            pdftable.AddCell(SetCellText(strData, "C", TempFont, Nothing, 0, 0, 15))
+                            pdftable.AddCell(SetCellText(strData, "C", TempFont, Nothing, 0, 0, Rectangle.BOX))
                         End If
                     Catch ex As Exception
                         strReportError = "CREATING LOG TABLE FOR LOOP" & vbCrLf & vbCrLf & ex.Message
@@ -344,7 +344,7 @@ Partial Public Class clsData_Log
         pdftable.WidthPercentage = 90
         pdftable.HorizontalAlignment = Element.ALIGN_CENTER
         pdftable.LockedWidth = True
-        pdftable.DefaultCell.Border = 0
+        pdftable.DefaultCell.Border = Rectangle.NO_BORDER
 
         strProgress = "PROCESSING COLUMNS WIDTHS"
 
@@ -367,8 +367,8 @@ Partial Public Class clsData_Log
         intColSpan = 0
 
         ' A single header row, so nothing spans rows here.
-        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intColSpan, 15))
-        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intColSpan, 15))
+        pdftable.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intColSpan, Rectangle.BOX))
 
         j = 0
 
@@ -390,7 +390,7 @@ Partial Public Class clsData_Log
                     strTempString = "CH" + strSensorArray(i)
                 End If
 
-                pdftable.AddCell(SetCellText(strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+                pdftable.AddCell(SetCellText(strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
             Next
         Next
 
@@ -402,7 +402,7 @@ Partial Public Class clsData_Log
         For i = 0 To MyDataTable.Rows.Count - 1
             Try
                 UpdateProgressBar(i, MyDataTable.Rows.Count, objBackgroundWorker)
-                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                 TempCheck = False
                 HumCheck = False
                 For j As Integer = 0 To MyDataTable.Columns.Count - 1
@@ -410,7 +410,7 @@ Partial Public Class clsData_Log
                         If MyDataTable.Columns(j).ColumnName = "LogDateTime" Then
                             strData = FormatDateTime(MyDataTable.Rows(i)("LogDateTime"), MyApplicationSetupDataTable.Rows(0)("LogDateTimeFormat"), "DTT", 0)
                             strAlign = "C"
-                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                            pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
                         ElseIf MyDataTable.Columns(j).ColumnName.Contains("SensorSetValue") Then
                             strTempString = MyDataTable.Columns(j).ColumnName.Replace("SensorSetValue", String.Empty)
                             ' isErrMsg is a class field that is read straight after GetErrorMsg.
@@ -419,17 +419,17 @@ Partial Public Class clsData_Log
                             If isErrMsg Then
                                 ' strAlign here comes from the LogDateTime branch, as in the other
                                 ' builders.
-                                pdftable.AddCell(SetCellText(strData, strAlign, ErrMsgFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ErrMsgFont, Nothing, 0, 0, Rectangle.BOX))
                             Else
-                                pdftable.AddCell(SetCellText(strData, "C", ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                             End If
                         ElseIf MyDataTable.Columns(j).ColumnName.Contains("SensorValue") Then
                             strTempString = MyDataTable.Columns(j).ColumnName.Replace("SensorValue", String.Empty)
                             strData = GetErrorMsg(MyDataTable.Rows(i)("SensorValue" & strTempString).ToString)
                             If isErrMsg Then
-                                pdftable.AddCell(SetCellText(strData, strAlign, ErrMsgFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ErrMsgFont, Nothing, 0, 0, Rectangle.BOX))
                             Else
-                                pdftable.AddCell(SetCellText(strData, "C", ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                             End If
                         End If
                     Catch ex As Exception

@@ -211,29 +211,29 @@ Partial Public Class clsData_Log
                     ' and Remark. The channel groups span intTempChannelNo + 1 columns (SV plus
                     ' channels) and intPressureChannelNo columns. Their total must equal
                     ' intColumns or the second row shifts.
-                    pdfTableHeaderNames.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, 15))
-                    pdfTableHeaderNames.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, 15))
+                    pdfTableHeaderNames.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
+                    pdfTableHeaderNames.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
 
-                    pdfTableHeaderNames.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intTempChannelNo + 1, 15))
+                    pdfTableHeaderNames.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intTempChannelNo + 1, Rectangle.BOX))
                     ' Any code other than HC or TP adds no group heading for the second channel
                     ' set.
                     If strEquipmentDevice_Code = "HC" Then
-                        pdfTableHeaderNames.AddCell(SetCellText("Humidty " & vbCrLf & "( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intPressureChannelNo, 15))
+                        pdfTableHeaderNames.AddCell(SetCellText("Humidty " & vbCrLf & "( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intPressureChannelNo, Rectangle.BOX))
                     ElseIf strEquipmentDevice_Code = "TP" Then
-                        pdfTableHeaderNames.AddCell(SetCellText("Pressure " & vbCrLf & "(" & strReportPressureUnit & ")", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intPressureChannelNo, 15))
+                        pdfTableHeaderNames.AddCell(SetCellText("Pressure " & vbCrLf & "(" & strReportPressureUnit & ")", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intPressureChannelNo, Rectangle.BOX))
                     End If
 
-                    pdfTableHeaderNames.AddCell(SetCellText("Running Step", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, 1, 15))
-                    pdfTableHeaderNames.AddCell(SetCellText("Remark", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, 1, 15))
+                    pdfTableHeaderNames.AddCell(SetCellText("Running Step", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, 1, Rectangle.BOX))
+                    pdfTableHeaderNames.AddCell(SetCellText("Remark", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, 1, Rectangle.BOX))
 
-                    pdfTableHeaderNames.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
+                    pdfTableHeaderNames.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
 
                     For intLoop As Integer = 1 To intTempChannelNo
-                        pdfTableHeaderNames.AddCell(SetCellText("CH" & intLoop, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+                        pdfTableHeaderNames.AddCell(SetCellText("CH" & intLoop, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
                     Next
 
                     For intLoop As Integer = 1 To intPressureChannelNo
-                        pdfTableHeaderNames.AddCell(SetCellText("CH" & intLoop, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+                        pdfTableHeaderNames.AddCell(SetCellText("CH" & intLoop, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
                     Next
 
 
@@ -254,7 +254,7 @@ Partial Public Class clsData_Log
                     UpdateProgressBar(i, mydt.Rows.Count, objBackgroundWorker)
 
                     'Srl-no
-                    pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                    pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                     ' Starts at 1, so the first mydt column is never printed.
                     For intData As Integer = 1 To mydt.Columns.Count - 1
@@ -264,11 +264,11 @@ Partial Public Class clsData_Log
                             If mydt.Columns.Item(intData).ColumnName = "LogDateTime" Then
                                 strData = FormatDateTime(mydt.Rows(i).Item("LogDateTime"), MyApplicationSetupDataTable.Rows(0).Item("LogDateTimeFormat"), "DTT", 0)
                                 strAlign = "C"
-                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                             Else
                                 strData = mydt.Rows(i).Item(intData)
-                                pdftable.AddCell(SetCellText(strData, "C", ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                             End If
                         Catch ex As Exception
                             strReportError = "CREATING LOG TABLE FOR LOOP" + vbCrLf + vbCrLf + ex.Message
@@ -276,7 +276,7 @@ Partial Public Class clsData_Log
                     Next intData
 
                     'blank
-                    pdftable.AddCell(SetCellText("", "C", ContentFont, Nothing, 0, 0, 15))
+                    pdftable.AddCell(SetCellText("", "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                 Catch ex As Exception
                     strReportError = "CREATING LOG TABLE" + vbCrLf + vbCrLf + ex.Message

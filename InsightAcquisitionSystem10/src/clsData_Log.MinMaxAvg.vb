@@ -63,10 +63,10 @@ Partial Public Class clsData_Log
                 End If
                 ' Four cells complete one row. Every channel must also add exactly four cells, or
                 ' later cells shift into the wrong columns.
-                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
+                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
 
                 strProgress = "PROCESSING MIN MAX"
                 lngProgress = 0
@@ -84,15 +84,15 @@ Partial Public Class clsData_Log
                             ' kept for each channel slot.
                             strTemperatureSensorNo(i) = MyTempMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
                             strTempString = "CH " & MyTempMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
-                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             ' Only row 0 is read; each min/max table carries one summary row, and
                             ' further rows are ignored.
                             strTempString = MyTempMinMaxDataTable.Rows(0)(j).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyTempMinMaxDataTable.Rows(0)(j + 1).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyTempMinMaxDataTable.Rows(0)(j + 2).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             ' j moves on only after all four cells of a channel are added. If a
                             ' channel fails part-way, the next channel reads the same triplet.
                             j = j + 3
@@ -129,10 +129,10 @@ Partial Public Class clsData_Log
                     Header.Colspan = 4
                     pdftable.AddCell(Header)
                 End If
-                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
+                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
 
                 strProgress = "PROCESSING MIN MAX"
                 lngProgress = 0
@@ -155,13 +155,13 @@ Partial Public Class clsData_Log
                             ' did not. "12Min" shows "CH 2", but "5Min" would show "CH -5". Val
                             ' reads only the leading digits.
                             strTempString = "CH " & (Val(MyHumMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)) - 10).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyHumMinMaxDataTable.Rows(0)(j).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyHumMinMaxDataTable.Rows(0)(j + 1).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyHumMinMaxDataTable.Rows(0)(j + 2).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             j = j + 3
                         Catch ex As Exception
                             strReportError = "CREATING HUMIDITY MIN MAX AVG TABLE FOR LOOP" & vbCrLf & vbCrLf & ex.Message
@@ -224,10 +224,10 @@ Partial Public Class clsData_Log
                 Header.Border = PdfPCell.TOP_BORDER
                 Header.Colspan = 4
                 pdftable.AddCell(Header)
-                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
+                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
 
                 strProgress = "PROCESSING MIN MAX"
                 lngProgress = 0
@@ -257,13 +257,13 @@ Partial Public Class clsData_Log
                             Else
                                 strTempString = "CH " & MyTempMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
                             End If
-                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyTempMinMaxDataTable.Rows(0)(j).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyTempMinMaxDataTable.Rows(0)(j + 1).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyTempMinMaxDataTable.Rows(0)(j + 2).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             j = j + 3
                         Catch ex As Exception
                             strReportError = "CREATING TEMPERATURE MIN MAX AVG TABLE FOR LOOP" & vbCrLf & vbCrLf & ex.Message
@@ -293,10 +293,10 @@ Partial Public Class clsData_Log
                     Header.Colspan = 4
                     pdftable.AddCell(Header)
                 End If
-                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
-                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, 0))
+                pdftable.AddCell(SetCellText("Channel", "C", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Min", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Max", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
+                pdftable.AddCell(SetCellText("Avg", "L", HeaderCellFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
 
                 strProgress = "PROCESSING MIN MAX"
                 lngProgress = 0
@@ -312,13 +312,13 @@ Partial Public Class clsData_Log
                                 strHumiditySensorNo(i) = strHumiditySensorNo(i) - 10
                             End If
                             strTempString = "CH " & (Val(MyHumMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)) - 10).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "C", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyHumMinMaxDataTable.Rows(0)(j).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyHumMinMaxDataTable.Rows(0)(j + 1).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             strTempString = MyHumMinMaxDataTable.Rows(0)(j + 2).ToString
-                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, 0))
+                            pdftable.AddCell(SetCellText(strTempString, "L", MinMaxFont, Nothing, intRowSpan, intColSpan, Rectangle.NO_BORDER))
                             j = j + 3
                         Catch ex As Exception
                             strReportError = "CREATING HUMIDITY MIN MAX AVG TABLE FOR LOOP" & vbCrLf & vbCrLf & ex.Message
