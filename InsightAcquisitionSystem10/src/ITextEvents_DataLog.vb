@@ -368,7 +368,7 @@ Public Class ITextEvents_DataLog
 
             objHeaderPdfCell.VerticalAlignment = Element.ALIGN_MIDDLE
             objHeaderPdfCell.HorizontalAlignment = Element.ALIGN_CENTER
-            objHeaderPdfCell.Border = 0
+            objHeaderPdfCell.Border = Rectangle.NO_BORDER
             objHeaderPdfCell.FixedHeight = 20.0F
 
             '*********************REPORT HEADER************************
@@ -462,38 +462,38 @@ Public Class ITextEvents_DataLog
 
                 ' Four cells fill one row. Filter dates take the first row, record dates the
                 ' second.
-                HeaderTable.AddCell(New PdfPCell(New Phrase("Filter From", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                HeaderTable.AddCell(New PdfPCell(New Phrase("Filter From", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
 
-                HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strFilterFromDate, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strFilterFromDate, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
-                HeaderTable.AddCell(New PdfPCell(New Phrase("Filter To", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                HeaderTable.AddCell(New PdfPCell(New Phrase("Filter To", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
-                HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strFilterToDate, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strFilterToDate, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
                 ' "IBDL" takes its record range from the batch start and end times; all other
                 ' types use the record dates.
                 If strReportType = "IBDL" Then
 
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("Records From", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("Records From", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strReportBatchStartTime, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strReportBatchStartTime, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("Records To", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("Records To", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strReportBatchEndTime, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strReportBatchEndTime, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
                 Else
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("Records From", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("Records From", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strRecordsFromDate, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strRecordsFromDate, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("Records To", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("Records To", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strRecordsToDate, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strRecordsToDate, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
                 End If
 
@@ -501,20 +501,20 @@ Public Class ITextEvents_DataLog
 
                 If strReportGroup = "MKT" Then
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("Equipment", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("Equipment", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
                     ' Colspan 3 completes the row started by the label. iTextSharp does not write
                     ' an incomplete last row.
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strEquipmentName, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 3})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strEquipmentName, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 3})
                     ' A full-width empty row used as spacing.
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(String.Empty, HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(String.Empty, HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4})
                 End If
 
                 'FOR DATA LOG USER REPORT SHOWING EQUIPMENT NAME AND RANGES 
                 If strReportGroup = "DL" Then
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("Equipment", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strEquipmentName, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 3})
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(String.Empty, HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4})
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(String.Empty, HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("Equipment", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strEquipmentName, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 3})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(String.Empty, HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(String.Empty, HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4})
 
                     strTemp = String.Empty
                     Dim ParaName As String = String.Empty
@@ -542,23 +542,23 @@ Public Class ITextEvents_DataLog
                             strTemp = strTemp & ParaName & " LL: -  " & strHumidityLL & "     " & ParaName & " UL: -  " & strHumidityUL
                         End If
                     End If
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(strTemp, HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4, .VerticalAlignment = Element.ALIGN_MIDDLE})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(strTemp, HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4, .VerticalAlignment = Element.ALIGN_MIDDLE})
 
                 ElseIf strReportType = "IBDL" Then
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("Equipment", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strEquipmentName, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("Equipment", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strEquipmentName, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("Cycle Number", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strReportBatchNo, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("Cycle Number", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strReportBatchNo, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER})
 
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("Batch Number", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .VerticalAlignment = Element.ALIGN_MIDDLE})
-                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strReportBatchPara, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .VerticalAlignment = Element.ALIGN_MIDDLE})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("Batch Number", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .VerticalAlignment = Element.ALIGN_MIDDLE})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase(": -  " & strReportBatchPara, HeaderSectionTextFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .VerticalAlignment = Element.ALIGN_MIDDLE})
 
                     ' Colspan 2 completes the Batch Number row (2 + 2 = 4 cells), so the row is
                     ' written.
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 2, .VerticalAlignment = Element.ALIGN_MIDDLE})
-                    HeaderTable.AddCell(New PdfPCell(New Phrase("", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = 0, .Colspan = 4, .VerticalAlignment = Element.ALIGN_MIDDLE})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 2, .VerticalAlignment = Element.ALIGN_MIDDLE})
+                    HeaderTable.AddCell(New PdfPCell(New Phrase("", HeaderSectionFont)) With {.HorizontalAlignment = Element.ALIGN_LEFT, .Border = Rectangle.NO_BORDER, .Colspan = 4, .VerticalAlignment = Element.ALIGN_MIDDLE})
                 End If
                 HeaderTable.WriteSelectedRows(0, -1, 40, document.PageSize.Height - 90, writer.DirectContent)
 

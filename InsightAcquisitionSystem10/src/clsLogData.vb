@@ -67,7 +67,7 @@ Public Class clsLogData
             pFullBatchViewTable.WidthPercentage = 90
             pFullBatchViewTable.HorizontalAlignment = Element.ALIGN_CENTER
             pFullBatchViewTable.LockedWidth = True
-            pFullBatchViewTable.DefaultCell.Border = 0
+            pFullBatchViewTable.DefaultCell.Border = Rectangle.NO_BORDER
 
             pFullBatchViewTable.HeaderRows = 2
             ' With only one flag set, the single heading and its span come from that flag. If
@@ -100,8 +100,8 @@ Public Class clsLogData
             ' Sr. No and Log Date Time span both header rows, so the second row's loop starts at
             ' index 2.
             pCell.Rowspan = 2
-            ' 15 draws all four borders.
-            pCell.Border = 15
+            ' BOX draws all four borders.
+            pCell.Border = Rectangle.BOX
             pFullBatchViewTable.AddCell(pCell)
 
             pCell = New PdfPCell()
@@ -113,7 +113,7 @@ Public Class clsLogData
             pCell.VerticalAlignment = Element.ALIGN_TOP
             pCell.BackgroundColor = New BaseColor(221, 221, 221)
             pCell.Rowspan = 2
-            pCell.Border = 15
+            pCell.Border = Rectangle.BOX
             pFullBatchViewTable.AddCell(pCell)
             If TmpFlg = 1 And HumFlg = 1 Then
                 pCell = New PdfPCell()
@@ -123,7 +123,7 @@ Public Class clsLogData
                 pCell.AddElement(pParagraph)
                 pCell.HorizontalAlignment = Element.ALIGN_CENTER
                 pCell.VerticalAlignment = Element.ALIGN_MIDDLE
-                pCell.Border = 15
+                pCell.Border = Rectangle.BOX
                 ' The group spans plus the two leading columns must equal strColHeader.Length, or
                 ' every later cell shifts.
                 pCell.Colspan = strTempColHeader.Length
@@ -137,7 +137,7 @@ Public Class clsLogData
                 pCell.AddElement(pParagraph)
                 pCell.HorizontalAlignment = Element.ALIGN_CENTER
                 pCell.VerticalAlignment = Element.ALIGN_MIDDLE
-                pCell.Border = 15
+                pCell.Border = Rectangle.BOX
                 pCell.Colspan = strHumColHeader.Length
                 pCell.BackgroundColor = New BaseColor(221, 221, 221)
                 pFullBatchViewTable.AddCell(pCell)
@@ -150,7 +150,7 @@ Public Class clsLogData
                 pCell.AddElement(pParagraph)
                 pCell.HorizontalAlignment = Element.ALIGN_CENTER
                 pCell.VerticalAlignment = Element.ALIGN_MIDDLE
-                pCell.Border = 15
+                pCell.Border = Rectangle.BOX
                 pCell.Colspan = intUpperHeaderColSpan
                 pCell.BackgroundColor = New BaseColor(221, 221, 221)
                 pFullBatchViewTable.AddCell(pCell)

@@ -46,7 +46,7 @@ Public Class clsReviewApprovePDF
             pFullBatchViewTable.WidthPercentage = 90
             pFullBatchViewTable.HorizontalAlignment = Element.ALIGN_CENTER
             pFullBatchViewTable.LockedWidth = True
-            pFullBatchViewTable.DefaultCell.Border = 0
+            pFullBatchViewTable.DefaultCell.Border = Rectangle.NO_BORDER
 
             ' Only the blank top row counts as a header, so only that row repeats on later pages.
             pFullBatchViewTable.HeaderRows = 1
@@ -92,7 +92,7 @@ Public Class clsReviewApprovePDF
             pCell.AddElement(pParagraph)
             pCell.HorizontalAlignment = Element.ALIGN_CENTER
             pCell.VerticalAlignment = Element.ALIGN_MIDDLE
-            pCell.Border = 15
+            pCell.Border = Rectangle.BOX
             pCell.Colspan = 2
             pCell.BackgroundColor = New BaseColor(221, 221, 221)
             pFullBatchViewTable.AddCell(pCell)
@@ -104,7 +104,7 @@ Public Class clsReviewApprovePDF
             pCell.AddElement(pParagraph)
             pCell.HorizontalAlignment = Element.ALIGN_CENTER
             pCell.VerticalAlignment = Element.ALIGN_MIDDLE
-            pCell.Border = 15
+            pCell.Border = Rectangle.BOX
             pCell.Colspan = 2
             pCell.BackgroundColor = New BaseColor(221, 221, 221)
             pFullBatchViewTable.AddCell(pCell)
@@ -116,7 +116,7 @@ Public Class clsReviewApprovePDF
             pCell.AddElement(pParagraph)
             pCell.HorizontalAlignment = Element.ALIGN_CENTER
             pCell.VerticalAlignment = Element.ALIGN_MIDDLE
-            pCell.Border = 15
+            pCell.Border = Rectangle.BOX
             pCell.Colspan = 2
             pCell.BackgroundColor = New BaseColor(221, 221, 221)
             pFullBatchViewTable.AddCell(pCell)
@@ -133,7 +133,7 @@ Public Class clsReviewApprovePDF
                 pCell.AddElement(pParagraph)
                 pCell.HorizontalAlignment = Element.ALIGN_CENTER
                 pCell.VerticalAlignment = Element.ALIGN_TOP
-                pCell.Border = 15
+                pCell.Border = Rectangle.BOX
                 pCell.BackgroundColor = New BaseColor(221, 221, 221)
                 pFullBatchViewTable.AddCell(pCell)
             Next
@@ -152,7 +152,7 @@ Public Class clsReviewApprovePDF
                 pCell.HorizontalAlignment = Element.ALIGN_CENTER
                 pCell.VerticalAlignment = Element.ALIGN_MIDDLE
                 pCell.Colspan = strColHeader.Length
-                pCell.Border = 1
+                pCell.Border = Rectangle.TOP_BORDER
                 pFullBatchViewTable.AddCell(pCell)
             End If
 
