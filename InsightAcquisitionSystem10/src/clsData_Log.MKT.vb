@@ -53,16 +53,16 @@ Partial Public Class clsData_Log
         intColSpan = 0
 
         ' This title cell spans every column of the table.
-        pdftable.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 0, MyDataTable.Columns.Count + 1, Rectangle.BOX))
-        pdftable.AddCell(SetCellText("Sr. No.", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, intColSpan, Rectangle.BOX))
-        pdftable.AddCell(SetCellText("Start Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, intColSpan, Rectangle.BOX))
-        pdftable.AddCell(SetCellText("End Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, MyDataTable.Columns.Count + 1, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Sr. No.", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Start Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("End Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
 
 
         For C = 2 To MyDataTable.Columns.Count - 1
             If MyDataTable.Columns(C).ColumnName.Contains("Min") Then
                 strTempString = MyDataTable.Columns(C).ColumnName.Replace("Min", String.Empty)
-                pdftable.AddCell(SetCellText("CH" & strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 0, 3, Rectangle.BOX))
+                pdftable.AddCell(SetCellText("CH" & strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 3, Rectangle.BOX))
             End If
         Next
 
@@ -73,7 +73,7 @@ Partial Public Class clsData_Log
             ' strTempString is set only on Min columns, so Max and Avg columns strip the channel
             ' id of the last Min column before them. Each channel's Min column must come first in
             ' its group of three.
-            pdftable.AddCell(SetCellText(MyDataTable.Columns(C).ColumnName.Replace(strTempString, String.Empty), "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), intRowSpan, intColSpan, Rectangle.BOX))
+            pdftable.AddCell(SetCellText(MyDataTable.Columns(C).ColumnName.Replace(strTempString, String.Empty), "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
         Next
 
         strProgress = "PROCESSING DATA"
@@ -175,7 +175,7 @@ Partial Public Class clsData_Log
                     AverageDataArray(v) = AverageFSum(v) / MyDataTable.Rows.Count
                     pdftable.AddCell(SetCellText(AverageDataArray(v).ToString("N2"), "R", HeaderCellFont, Nothing, 0, 3, Rectangle.BOX))
                 ElseIf i = 3 Then
-                    AverageDeviation = Convert.ToDouble(MKTArray(v)) - Convert.ToDouble(AverageDataArray(v))
+                    AverageDeviation = MKTArray(v) - AverageDataArray(v)
                     pdftable.AddCell(SetCellText(AverageDeviation.ToString("N2"), "R", HeaderCellFont, Nothing, 0, 3, Rectangle.BOX))
 
                 End If
@@ -233,9 +233,9 @@ Partial Public Class clsData_Log
         lngProgress = 0
         intRowSpan = 0
         intColSpan = 0
-        pdftable.AddCell(SetCellText("Sr. No.", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, intColSpan, Rectangle.BOX))
-        pdftable.AddCell(SetCellText("Start Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, intColSpan, Rectangle.BOX))
-        pdftable.AddCell(SetCellText("End Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 2, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Sr. No.", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("Start Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
+        pdftable.AddCell(SetCellText("End Date", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
 
         For C = 2 To MyDataTable.Columns.Count - 1
             If MyDataTable.Columns(C).ColumnName.Contains("Min") Then
@@ -249,7 +249,7 @@ Partial Public Class clsData_Log
                 Catch ex As Exception
                     strTempString = MyDataTable.Columns(C).ColumnName.Replace("Min", String.Empty)
                 End Try
-                pdftable.AddCell(SetCellText(strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), 0, 3, Rectangle.BOX))
+                pdftable.AddCell(SetCellText(strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 3, Rectangle.BOX))
             End If
         Next
 
@@ -257,7 +257,7 @@ Partial Public Class clsData_Log
             If MyDataTable.Columns(C).ColumnName.Contains("Min") Then
                 strTempString = MyDataTable.Columns(C).ColumnName.Replace("Min", String.Empty)
             End If
-            pdftable.AddCell(SetCellText(MyDataTable.Columns(C).ColumnName.Replace(strTempString, String.Empty), "C", HeaderCellFont, New iTextSharp.text.BaseColor(CType(BgBackColor.R, Integer), CType(BgBackColor.G, Integer), CType(BgBackColor.B, Integer)), intRowSpan, intColSpan, Rectangle.BOX))
+            pdftable.AddCell(SetCellText(MyDataTable.Columns(C).ColumnName.Replace(strTempString, String.Empty), "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
         Next
 
         strProgress = "PROCESSING DATA"
@@ -282,8 +282,7 @@ Partial Public Class clsData_Log
                             ElseIf IsNumeric(MyDataTable.Rows(i)(C).ToString()) = True Then
                                 ' Numbers print with one decimal in the current culture, so 23.456
                                 ' prints as "23.5".
-                                Dim aa As Double = CDbl(MyDataTable.Rows(i)(C).ToString())
-                                strData = aa.ToString("N1")
+                                strData = CDbl(MyDataTable.Rows(i)(C).ToString()).ToString("N1")
                             Else
                                 strData = MyDataTable.Rows(i)(C).ToString()
                             End If
@@ -351,7 +350,7 @@ Partial Public Class clsData_Log
                     AverageDataArray(v) = AverageFSum(v) / MyDataTable.Rows.Count
                     pdftable.AddCell(SetCellText(AverageDataArray(v).ToString("N2"), "R", HeaderCellFont, Nothing, 0, 3, Rectangle.BOX))
                 ElseIf i = 3 Then
-                    AverageDeviation = Convert.ToDouble(MKTArray(v)) - Convert.ToDouble(AverageDataArray(v))
+                    AverageDeviation = MKTArray(v) - AverageDataArray(v)
                     pdftable.AddCell(SetCellText(AverageDeviation.ToString("N2"), "R", HeaderCellFont, Nothing, 0, 3, Rectangle.BOX))
 
                 End If
