@@ -155,41 +155,41 @@ Public Class ITextEvents_DataLog
         strFont = MyApplicationSetupDataTable.Rows(0).Item("CompanyFont").ToString.Split(",")
 
         FontColor = Drawing.ColorTranslator.FromHtml(strFont(3))
-        intFontStyle = 0
-        If strFont(2) = "Bold" Then intFontStyle = 1
+        intFontStyle = Font.NORMAL
+        If strFont(2) = "Bold" Then intFontStyle = Font.BOLD
         CompanyNameFont = FontFactory.GetFont(strFont(0), CSng(Convert.ToDouble(strFont(1))), intFontStyle, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
 
         strFont = MyApplicationSetupDataTable.Rows(0).Item("DeparmentFont").ToString.Split(",")
         FontColor = Drawing.ColorTranslator.FromHtml(strFont(3))
-        intFontStyle = 0
-        If strFont(2) = "Bold" Then intFontStyle = 1
+        intFontStyle = Font.NORMAL
+        If strFont(2) = "Bold" Then intFontStyle = Font.BOLD
         DeparmentFont = FontFactory.GetFont(strFont(0), CSng(Convert.ToDouble(strFont(1))), intFontStyle, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
 
         strFont = MyApplicationSetupDataTable.Rows(0).Item("ReportNameFont").ToString.Split(",")
         FontColor = Drawing.ColorTranslator.FromHtml(strFont(3))
-        intFontStyle = 0
-        If strFont(2) = "Bold" Then intFontStyle = 1
+        intFontStyle = Font.NORMAL
+        If strFont(2) = "Bold" Then intFontStyle = Font.BOLD
         ReportNameFont = FontFactory.GetFont(strFont(0), CSng(Convert.ToDouble(strFont(1))), intFontStyle, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
 
         strFont = MyApplicationSetupDataTable.Rows(0).Item("HeaderFont").ToString.Split(",")
         FontColor = Drawing.ColorTranslator.FromHtml(strFont(3))
-        intFontStyle = 0
-        If strFont(2) = "Bold" Then intFontStyle = 1
+        intFontStyle = Font.NORMAL
+        If strFont(2) = "Bold" Then intFontStyle = Font.BOLD
         HeaderFont = FontFactory.GetFont(strFont(0), CSng(Convert.ToDouble(strFont(1))), intFontStyle, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
 
         strFont = MyApplicationSetupDataTable.Rows(0).Item("HeaderSectionFont").ToString.Split(",")
         FontColor = Drawing.ColorTranslator.FromHtml(strFont(3))
-        intFontStyle = 0
-        If strFont(2) = "Bold" Then intFontStyle = 1
+        intFontStyle = Font.NORMAL
+        If strFont(2) = "Bold" Then intFontStyle = Font.BOLD
         HeaderSectionFont = FontFactory.GetFont(strFont(0), CSng(Convert.ToDouble(strFont(1))), intFontStyle, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
         ' Same family, size and colour as the section labels but always regular, so values read
         ' differently from their bold labels.
-        HeaderSectionTextFont = FontFactory.GetFont(strFont(0), CSng(Convert.ToDouble(strFont(1))), 0, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
+        HeaderSectionTextFont = FontFactory.GetFont(strFont(0), CSng(Convert.ToDouble(strFont(1))), Font.NORMAL, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
 
         strFont = MyApplicationSetupDataTable.Rows(0).Item("FooterFont").ToString.Split(",")
         FontColor = Drawing.ColorTranslator.FromHtml(strFont(3))
-        intFontStyle = 0
-        If strFont(2) = "Bold" Then intFontStyle = 1
+        intFontStyle = Font.NORMAL
+        If strFont(2) = "Bold" Then intFontStyle = Font.BOLD
         FooterFont = FontFactory.GetFont(strFont(0), CSng(Convert.ToDouble(strFont(1))), intFontStyle, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
 
     End Sub

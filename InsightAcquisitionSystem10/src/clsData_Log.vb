@@ -109,20 +109,20 @@ Partial Public Class clsData_Log
         ' the configured name, size and style but is always red.
         strTemp = MyApplicationSetupDataTable.Rows(0).Item("ContentFont").ToString.Split(",")
         FontColor = System.Drawing.ColorTranslator.FromHtml("Red")
-        intFontStyle = 0
+        intFontStyle = iTextSharp.text.Font.NORMAL
         ' Only the exact text "Bold" gives style 1, which is iTextSharp's bold flag. Any other
         ' value gives normal text.
         If strTemp(2) = "Bold" Then
-            intFontStyle = 1
+            intFontStyle = iTextSharp.text.Font.BOLD
         End If
         ErrMsgFont = iTextSharp.text.FontFactory.GetFont(strTemp(0), Convert.ToDouble(strTemp(1)), intFontStyle, New iTextSharp.text.BaseColor(FontColor.R, FontColor.G, FontColor.B))
 
 
         strTemp = MyApplicationSetupDataTable.Rows(0).Item("ContentFont").ToString.Split(",")
         FontColor = System.Drawing.ColorTranslator.FromHtml(strTemp(3))
-        intFontStyle = 0
+        intFontStyle = iTextSharp.text.Font.NORMAL
         If strTemp(2) = "Bold" Then
-            intFontStyle = 1
+            intFontStyle = iTextSharp.text.Font.BOLD
         End If
         ' A configured size of 9 gives content text at 9 and the min/max font at 8. A size of 1 or
         ' less would make the min/max font zero or negative.
@@ -131,9 +131,9 @@ Partial Public Class clsData_Log
         MinMaxFont = iTextSharp.text.FontFactory.GetFont(strTemp(0), Convert.ToDouble(strTemp(1)) - 1, intFontStyle, New iTextSharp.text.BaseColor(FontColor.R, FontColor.G, FontColor.B))
 
         strTemp = MyApplicationSetupDataTable.Rows(0).Item("HeaderCellFont").ToString.Split(",")
-        intFontStyle = 0
+        intFontStyle = iTextSharp.text.Font.NORMAL
         If strTemp(2) = "Bold" Then
-            intFontStyle = 1
+            intFontStyle = iTextSharp.text.Font.BOLD
         End If
         FontColor = System.Drawing.ColorTranslator.FromHtml(strTemp(3))
         HeaderCellFont = iTextSharp.text.FontFactory.GetFont(strTemp(0), Convert.ToDouble(strTemp(1)), intFontStyle, New iTextSharp.text.BaseColor(FontColor.R, FontColor.G, FontColor.B))
