@@ -93,8 +93,8 @@ Partial Public Class clsData_Log
                     Try
                         ' The raw strings are kept for CDate below, and a second copy is
                         ' reformatted for display labels.
-                        xData = ColumnToNumberArray(MyGraphDataTable, 0)
-                        xDateData = ColumnToNumberArray(MyGraphDataTable, 0)
+                        xData = ColumnToStringArray(MyGraphDataTable, 0)
+                        xDateData = ColumnToStringArray(MyGraphDataTable, 0)
 
                         'Convert Date in Specific Format
                         For Index As Integer = 0 To xDateData.Length - 1
@@ -107,7 +107,7 @@ Partial Public Class clsData_Log
                         ' Series i is bound to column i + 1. This relies on column 0 being the
                         ' time, the columns removed above being gone, and the parameter rows being
                         ' in the same order as the remaining columns.
-                        yDataString = ColumnToNumberArray(MyGraphDataTable, i + 1)
+                        yDataString = ColumnToStringArray(MyGraphDataTable, i + 1)
                         yData = Array.ConvertAll(Of String, Double)(yDataString, AddressOf DoubleConverter)
                         objChart.Series(objChart.Series.Count - 1).Points.DataBindXY(xDateData, yData)
 

@@ -214,8 +214,8 @@ Partial Public Class clsData_Log
             objChart.Series(objChart.Series.Count - 1).Color = ColorTranslator.FromHtml(MyTempDataTable.Rows(intParam)("ParameterColor"))
 
             Try
-                xData = ColumnToNumberArray(MyDataTable, 0)
-                yDataString = ColumnToNumberArray(MyDataTable, MyDataTable.Columns.IndexOf(strSensorValue))
+                xData = ColumnToStringArray(MyDataTable, 0)
+                yDataString = ColumnToStringArray(MyDataTable, MyDataTable.Columns.IndexOf(strSensorValue))
                 yData = Array.ConvertAll(yDataString, New Converter(Of String, Double)(AddressOf DoubleConverter))
                 objChart.Series(objChart.Series.Count - 1).Points.DataBindXY(xData, yData)
                 If intIndex = 0 Then
@@ -257,8 +257,8 @@ Partial Public Class clsData_Log
         ' series then stays without points, and for index 0 the date range keeps its previous
         ' values.
         Try
-            xData = ColumnToNumberArray(MyDataTable, 0)
-            yDataString = ColumnToNumberArray(MyDataTable, MyDataTable.Columns.IndexOf(strSensorColName))
+            xData = ColumnToStringArray(MyDataTable, 0)
+            yDataString = ColumnToStringArray(MyDataTable, MyDataTable.Columns.IndexOf(strSensorColName))
             yData = Array.ConvertAll(yDataString, New Converter(Of String, Double)(AddressOf DoubleConverter))
             objChart.Series(intIndex).Points.DataBindXY(xData, yData)
             ' Only the first series sets the time span that chooses the x-axis label format.
@@ -294,7 +294,7 @@ Partial Public Class clsData_Log
     ''' Column 0 must hold the timestamps as strings. A column index of -1 or a non-string column
     ''' throws.
     ''' </summary>
-    Public Function ColumnToNumberArray(ByVal dataTable As DataTable, ByVal columnIndex As Integer) As String()
+    Public Function ColumnToStringArray(ByVal dataTable As DataTable, ByVal columnIndex As Integer) As String()
         Return (From row In dataTable.AsEnumerable Select row.Field(Of String)(columnIndex)).ToArray
     End Function
     Private Function GetGraphXAxsisDateFromat(ByVal dtFromDateTime As Date, ByVal dtToDateTime As Date) As String
