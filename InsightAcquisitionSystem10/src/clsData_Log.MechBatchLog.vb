@@ -30,7 +30,7 @@ Partial Public Class clsData_Log
         'PDF Table
         intColumns = MyDataTable.Columns.Count + 1
 
-        Dim intColumnWidth(intColumns - 1) As Single
+        Dim sngColumnWidth(intColumns - 1) As Single
 
         For MyBatchCount As Integer = 0 To MyBatchDataTable.Rows.Count - 1
 
@@ -64,20 +64,20 @@ Partial Public Class clsData_Log
 
                 ' SetWidths takes these as relative widths, so they need not add up to the total
                 ' width.
-                intColumnWidth(0) = (pdfDoc.PageSize.Width - 80) * 0.05   'For Row No
-                intColumnWidth(1) = (pdfDoc.PageSize.Width - 80) * 0.25   'For Log Date and Time
+                sngColumnWidth(0) = (pdfDoc.PageSize.Width - 80) * 0.05   'For Row No
+                sngColumnWidth(1) = (pdfDoc.PageSize.Width - 80) * 0.25   'For Log Date and Time
 
                 ' After the loop, c equals intColumns - 2, so the last two columns get the Running
                 ' Step and Remark widths. Example: with 8 columns, columns 2 to 5 each get 0.8/8
                 ' and columns 6 and 7 get 0.2. With 4 or fewer columns the loop does not run and c
                 ' stays 2.
                 For c = 2 To intColumns - 3
-                    intColumnWidth(c) = (pdfDoc.PageSize.Width - 80) * (0.8 / intColumns)
+                    sngColumnWidth(c) = (pdfDoc.PageSize.Width - 80) * (0.8 / intColumns)
                 Next
-                intColumnWidth(c) = (pdfDoc.PageSize.Width - 80) * 0.2      'For Running Step
-                intColumnWidth(c + 1) = (pdfDoc.PageSize.Width - 80) * 0.2    'For Remark
+                sngColumnWidth(c) = (pdfDoc.PageSize.Width - 80) * 0.2      'For Running Step
+                sngColumnWidth(c + 1) = (pdfDoc.PageSize.Width - 80) * 0.2    'For Remark
 
-                pdftable.SetWidths(intColumnWidth)
+                pdftable.SetWidths(sngColumnWidth)
             Catch ex As Exception
                 strReportError = "MIN MAX SETTING COLUMN WIDTHS" + vbCrLf + vbCrLf + ex.Message
                 ' A width failure here stops all remaining batches, not just this one.
@@ -118,7 +118,7 @@ Partial Public Class clsData_Log
 
                     strProgress = "PROCESSING COLUMNS WIDTHS"
                     Try
-                        pdfTableHeaderNames.SetWidths(intColumnWidth)
+                        pdfTableHeaderNames.SetWidths(sngColumnWidth)
                     Catch ex As Exception
                         strReportError = "MIN MAX SETTING COLUMN WIDTHS" + vbCrLf + vbCrLf + ex.Message
                         Exit Sub
