@@ -81,7 +81,7 @@ Partial Public Class clsData_Log
         j = 0
 
         For dblCol As Double = 1 To MyTempMinMaxDataTable.Columns.Count / 3
-            strTempString = MyTempMinMaxDataTable.Columns(j).ColumnName.ToString.Replace("Min", String.Empty)
+            strTempString = MyTempMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
             pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
             j = j + 3
         Next
@@ -91,7 +91,7 @@ Partial Public Class clsData_Log
         j = 0
 
         For dblCol As Double = 1 To MyHumMinMaxDataTable.Columns.Count / 3
-            strTempString = MyHumMinMaxDataTable.Columns(j).ColumnName.ToString.Replace("Min", String.Empty)
+            strTempString = MyHumMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
             ' Humidity or pressure sensors are numbered from 11, so 10 is subtracted for the
             ' label. If stripping Min leaves 12, the header reads CH2.
             strTempString = Val(strTempString) - 10
@@ -250,7 +250,7 @@ Partial Public Class clsData_Log
         j = 0
 
         For dblCol As Double = 1 To MyTempMinMaxDataTable.Columns.Count / 3
-            strTempString = MyTempMinMaxDataTable.Columns(j).ColumnName.ToString.Replace("Min", String.Empty)
+            strTempString = MyTempMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
             pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
             j = j + 3
         Next
@@ -260,7 +260,7 @@ Partial Public Class clsData_Log
         j = 0
 
         For dblCol As Double = 1 To MyHumMinMaxDataTable.Columns.Count / 3
-            strTempString = MyHumMinMaxDataTable.Columns(j).ColumnName.ToString.Replace("Min", String.Empty)
+            strTempString = MyHumMinMaxDataTable.Columns(j).ColumnName.Replace("Min", String.Empty)
             strTempString = Val(strTempString) - 10
             pdftable.AddCell(SetCellText("CH" + strTempString, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
             j = j + 3
