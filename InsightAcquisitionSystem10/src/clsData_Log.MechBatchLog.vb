@@ -30,7 +30,7 @@ Partial Public Class clsData_Log
         'PDF Table
         intColumns = MyDataTable.Columns.Count + 1
 
-        Dim intColumnWidth(intColumns - 1) As Single
+        Dim sngColumnWidth(intColumns - 1) As Single
 
         For MyBatchCount As Integer = 0 To MyBatchDataTable.Rows.Count - 1
 
@@ -64,20 +64,20 @@ Partial Public Class clsData_Log
 
                 ' SetWidths takes these as relative widths, so they need not add up to the total
                 ' width.
-                intColumnWidth(0) = (pdfDoc.PageSize.Width - 80) * 0.05   'For Row No
-                intColumnWidth(1) = (pdfDoc.PageSize.Width - 80) * 0.25   'For Log Date and Time
+                sngColumnWidth(0) = (pdfDoc.PageSize.Width - 80) * 0.05   'For Row No
+                sngColumnWidth(1) = (pdfDoc.PageSize.Width - 80) * 0.25   'For Log Date and Time
 
                 ' After the loop, c equals intColumns - 2, so the last two columns get the Running
                 ' Step and Remark widths. Example: with 8 columns, columns 2 to 5 each get 0.8/8
                 ' and columns 6 and 7 get 0.2. With 4 or fewer columns the loop does not run and c
                 ' stays 2.
                 For c = 2 To intColumns - 3
-                    intColumnWidth(c) = (pdfDoc.PageSize.Width - 80) * (0.8 / intColumns)
+                    sngColumnWidth(c) = (pdfDoc.PageSize.Width - 80) * (0.8 / intColumns)
                 Next
-                intColumnWidth(c) = (pdfDoc.PageSize.Width - 80) * 0.2      'For Running Step
-                intColumnWidth(c + 1) = (pdfDoc.PageSize.Width - 80) * 0.2    'For Remark
+                sngColumnWidth(c) = (pdfDoc.PageSize.Width - 80) * 0.2      'For Running Step
+                sngColumnWidth(c + 1) = (pdfDoc.PageSize.Width - 80) * 0.2    'For Remark
 
-                pdftable.SetWidths(intColumnWidth)
+                pdftable.SetWidths(sngColumnWidth)
             Catch ex As Exception
                 strReportError = "MIN MAX SETTING COLUMN WIDTHS" + vbCrLf + vbCrLf + ex.Message
                 ' A width failure here stops all remaining batches, not just this one.
@@ -118,7 +118,7 @@ Partial Public Class clsData_Log
 
                     strProgress = "PROCESSING COLUMNS WIDTHS"
                     Try
-                        pdfTableHeaderNames.SetWidths(intColumnWidth)
+                        pdfTableHeaderNames.SetWidths(sngColumnWidth)
                     Catch ex As Exception
                         strReportError = "MIN MAX SETTING COLUMN WIDTHS" + vbCrLf + vbCrLf + ex.Message
                         Exit Sub
@@ -211,29 +211,29 @@ Partial Public Class clsData_Log
                     ' and Remark. The channel groups span intTempChannelNo + 1 columns (SV plus
                     ' channels) and intPressureChannelNo columns. Their total must equal
                     ' intColumns or the second row shifts.
-                    pdfTableHeaderNames.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, 15))
-                    pdfTableHeaderNames.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, 15))
+                    pdfTableHeaderNames.AddCell(SetCellText("Sr. No", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
+                    pdfTableHeaderNames.AddCell(SetCellText("Log Date Time", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, intColSpan, Rectangle.BOX))
 
-                    pdfTableHeaderNames.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intTempChannelNo + 1, 15))
+                    pdfTableHeaderNames.AddCell(SetCellText("Temperature ( º C )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intTempChannelNo + 1, Rectangle.BOX))
                     ' Any code other than HC or TP adds no group heading for the second channel
                     ' set.
                     If strEquipmentDevice_Code = "HC" Then
-                        pdfTableHeaderNames.AddCell(SetCellText("Humidty " & vbCrLf & "( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intPressureChannelNo, 15))
+                        pdfTableHeaderNames.AddCell(SetCellText("Humidty " & vbCrLf & "( %RH )", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intPressureChannelNo, Rectangle.BOX))
                     ElseIf strEquipmentDevice_Code = "TP" Then
-                        pdfTableHeaderNames.AddCell(SetCellText("Pressure " & vbCrLf & "(" & strReportPressureUnit & ")", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intPressureChannelNo, 15))
+                        pdfTableHeaderNames.AddCell(SetCellText("Pressure " & vbCrLf & "(" & strReportPressureUnit & ")", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, intPressureChannelNo, Rectangle.BOX))
                     End If
 
-                    pdfTableHeaderNames.AddCell(SetCellText("Running Step", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, 1, 15))
-                    pdfTableHeaderNames.AddCell(SetCellText("Remark", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, 1, 15))
+                    pdfTableHeaderNames.AddCell(SetCellText("Running Step", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, 1, Rectangle.BOX))
+                    pdfTableHeaderNames.AddCell(SetCellText("Remark", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 2, 1, Rectangle.BOX))
 
-                    pdfTableHeaderNames.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, 15))
+                    pdfTableHeaderNames.AddCell(SetCellText("SV", "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), 0, 0, Rectangle.BOX))
 
                     For intLoop As Integer = 1 To intTempChannelNo
-                        pdfTableHeaderNames.AddCell(SetCellText("CH" & intLoop, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+                        pdfTableHeaderNames.AddCell(SetCellText("CH" & intLoop, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
                     Next
 
                     For intLoop As Integer = 1 To intPressureChannelNo
-                        pdfTableHeaderNames.AddCell(SetCellText("CH" & intLoop, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, 15))
+                        pdfTableHeaderNames.AddCell(SetCellText("CH" & intLoop, "C", HeaderCellFont, New iTextSharp.text.BaseColor(BgBackColor.R, BgBackColor.G, BgBackColor.B), intRowSpan, intColSpan, Rectangle.BOX))
                     Next
 
 
@@ -254,7 +254,7 @@ Partial Public Class clsData_Log
                     UpdateProgressBar(i, mydt.Rows.Count, objBackgroundWorker)
 
                     'Srl-no
-                    pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, 15))
+                    pdftable.AddCell(SetCellText(i + 1, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                     ' Starts at 1, so the first mydt column is never printed.
                     For intData As Integer = 1 To mydt.Columns.Count - 1
@@ -264,11 +264,11 @@ Partial Public Class clsData_Log
                             If mydt.Columns.Item(intData).ColumnName = "LogDateTime" Then
                                 strData = FormatDateTime(mydt.Rows(i).Item("LogDateTime"), MyApplicationSetupDataTable.Rows(0).Item("LogDateTimeFormat"), "DTT", 0)
                                 strAlign = "C"
-                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, strAlign, ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                             Else
                                 strData = mydt.Rows(i).Item(intData)
-                                pdftable.AddCell(SetCellText(strData, "C", ContentFont, Nothing, 0, 0, 15))
+                                pdftable.AddCell(SetCellText(strData, "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
                             End If
                         Catch ex As Exception
                             strReportError = "CREATING LOG TABLE FOR LOOP" + vbCrLf + vbCrLf + ex.Message
@@ -276,7 +276,7 @@ Partial Public Class clsData_Log
                     Next intData
 
                     'blank
-                    pdftable.AddCell(SetCellText("", "C", ContentFont, Nothing, 0, 0, 15))
+                    pdftable.AddCell(SetCellText("", "C", ContentFont, Nothing, 0, 0, Rectangle.BOX))
 
                 Catch ex As Exception
                     strReportError = "CREATING LOG TABLE" + vbCrLf + vbCrLf + ex.Message
