@@ -180,7 +180,7 @@ Public Class AppStartTests
             dlgCheck.txtPassword.Text = "Admin@123"
             dlgCheck.txtComment.Text = "port changed"
             dlgCheck.cmdOk.PerformClick()
-            Assert.True(chkCheckLogin)
+            Assert.True(blnCheckLogin)
             Assert.Equal("port changed", strComment)
 
             dlgCheck.Show()
@@ -188,7 +188,7 @@ Public Class AppStartTests
             dlgCheck.txtComment.Text = "port changed"
             dlgCheck.cmdOk.PerformClick()
             Pump(300)
-            Assert.False(chkCheckLogin)
+            Assert.False(blnCheckLogin)
             Assert.Equal("", strComment)
             Assert.Equal({"INVALID LOGIN PASSWORD"}, lstMessages)
         End Using

@@ -76,7 +76,7 @@ Public Class CommPara
             If ValidateMe() = False Then Exit Sub
             If MsgBox("ARE YOU SURE YOU WANT TO SAVE RECORD", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
             LoginCheck.ShowDialog()
-            If chkCheckLogin = False Then Exit Sub
+            If blnCheckLogin = False Then Exit Sub
             DisplayPleaseWaitControl(frmWait, True) : Delay(1)
             ' "COM3" is saved as 3. Parity is quoted as text and the other values go in as
             ' numbers. With no WHERE clause, every row is updated.

@@ -104,10 +104,10 @@ Public Class CommPara1
             If Not ValidateMe() Then Exit Sub
 
             ' Validation runs before the login prompt, so nobody is asked to log in for input that
-            ' would be rejected. chkCheckLogin is read only after the modal dialog closes.
+            ' would be rejected. blnCheckLogin is read only after the modal dialog closes.
             LoginCheck.ShowDialog()
 
-            If chkCheckLogin = False Then
+            If blnCheckLogin = False Then
                 Exit Sub
             End If
 

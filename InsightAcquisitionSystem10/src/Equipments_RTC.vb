@@ -37,7 +37,7 @@ Public NotInheritable Class Equipments_RTC
         End If
         'Login check
         My.Forms.LoginCheck.ShowDialog()
-        If chkCheckLogin = False Then
+        If blnCheckLogin = False Then
             Exit Sub
         End If
         'Delete all equipment write command

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The e-signature dialog: a save that needs it asks again for a login, password and comment.
-''' When CheckLoginPassword accepts them, chkCheckLogin is True and strComment holds the comment;
+''' When CheckLoginPassword accepts them, blnCheckLogin is True and strComment holds the comment;
 ''' after a failure or Cancel both are reset (False and "").
 ''' </summary>
 Public Class LoginCheck
@@ -34,7 +34,7 @@ Public Class LoginCheck
 
     Private Sub LoginCheck_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
         If Not Me.Visible Then Exit Sub
-        chkCheckLogin = False
+        blnCheckLogin = False
         strComment = String.Empty
         txtLoginName.Text = strLoginName
         txtPassword.Text = String.Empty
@@ -48,14 +48,14 @@ Public Class LoginCheck
             txtComment.Focus()
             Exit Sub
         End If
-        chkCheckLogin = CheckLoginPassword(txtLoginName.Text.Trim, txtPassword.Text)
-        strComment = If(chkCheckLogin, txtComment.Text.Trim, String.Empty)
-        Me.DialogResult = If(chkCheckLogin, DialogResult.OK, DialogResult.Cancel)
+        blnCheckLogin = CheckLoginPassword(txtLoginName.Text.Trim, txtPassword.Text)
+        strComment = If(blnCheckLogin, txtComment.Text.Trim, String.Empty)
+        Me.DialogResult = If(blnCheckLogin, DialogResult.OK, DialogResult.Cancel)
     End Sub
 
     Private Sub LoginCheck_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If Me.DialogResult <> DialogResult.OK Then
-            chkCheckLogin = False
+            blnCheckLogin = False
             strComment = String.Empty
         End If
     End Sub

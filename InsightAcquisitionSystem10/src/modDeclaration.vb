@@ -76,7 +76,7 @@ Module modDeclaration
     Public isReviewApprove As Boolean
 
     Public blnAutoLogOut As Boolean
-    Public chkCheckLogin As Boolean = False
+    Public blnCheckLogin As Boolean = False
     ''' <summary>
     ''' Must be assigned before the first database call, because every connection string in
     ''' modDBFunctions appends it. A wrong value makes each call fail with the error shown to the
