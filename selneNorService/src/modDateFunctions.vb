@@ -39,8 +39,7 @@ Module modDateFunctions
             End If
             Return strTemp
         Else
-            strTemp = "NUll"
-            Return strTemp
+            Return "NUll"
         End If
     End Function
 
@@ -81,8 +80,7 @@ Module modDateFunctions
             End If
             Return strTemp
         Else
-            strTemp = "NUll"
-            Return strTemp
+            Return "NUll"
         End If
     End Function
 
@@ -114,16 +112,16 @@ Module modDateFunctions
         strMin = String.Empty
         strSec = String.Empty
 
-        Dim dtDateTime As String = String.Empty
+        Dim strDateTime As String = String.Empty
 
         '*****Gets datetimeformat
-        If strDateFormat.ToString.Contains("/") Then
+        If strDateFormat.Contains("/") Then
             strChar = "/"
         End If
-        If strDateFormat.ToString.Contains("-") Then
+        If strDateFormat.Contains("-") Then
             strChar = "-"
         End If
-        If strDateFormat.ToString.Contains(".") Then
+        If strDateFormat.Contains(".") Then
             strChar = "."
         End If
 
@@ -135,10 +133,10 @@ Module modDateFunctions
                         strDate = "0"
                     End If
                     strDate = strDate & dtValue.Day.ToString
-                    If dtDateTime <> String.Empty Then
-                        dtDateTime = dtDateTime & strChar
+                    If strDateTime <> String.Empty Then
+                        strDateTime = strDateTime & strChar
                     End If
-                    dtDateTime = dtDateTime & strDate
+                    strDateTime = strDateTime & strDate
 
                 ElseIf (strSplit(index) = "MM" And index <= 2) Or strSplit(index) = "MMM" Then
                     If strSplit(index) = "MM" Then
@@ -151,10 +149,10 @@ Module modDateFunctions
                         strMonth = strMonth & dtValue.ToString("MMM")
                     End If
 
-                    If dtDateTime <> String.Empty Then
-                        dtDateTime = dtDateTime & strChar
+                    If strDateTime <> String.Empty Then
+                        strDateTime = strDateTime & strChar
                     End If
-                    dtDateTime = dtDateTime & strMonth
+                    strDateTime = strDateTime & strMonth
                 ElseIf strSplit(index) = "yy" Or strSplit(index) = "yyyy" Then
                     If strSplit(index) = "yy" Then
                         strYear = dtValue.ToString("yy")
@@ -163,10 +161,10 @@ Module modDateFunctions
                         strYear = dtValue.Year.ToString
                     End If
 
-                    If dtDateTime <> String.Empty Then
-                        dtDateTime = dtDateTime & strChar
+                    If strDateTime <> String.Empty Then
+                        strDateTime = strDateTime & strChar
                     End If
-                    dtDateTime = dtDateTime & strYear
+                    strDateTime = strDateTime & strYear
                 End If
             End If
             If (strType = "TT" Or strType = "DTT" Or strType = "DTS") Then
@@ -175,54 +173,52 @@ Module modDateFunctions
                         strHour = "0"
                     End If
                     strHour = strHour & dtValue.Hour.ToString
-                    If dtDateTime <> String.Empty Then
-                        dtDateTime = dtDateTime & " "
+                    If strDateTime <> String.Empty Then
+                        strDateTime = strDateTime & " "
                     End If
-                    dtDateTime = dtDateTime & strHour
+                    strDateTime = strDateTime & strHour
 
                 ElseIf strSplit(index) = "hh" Then
                     If dtValue.Hour.ToString.Length < 2 Then
                         strHour = "0"
                     End If
                     strHour = strHour & dtValue.Hour.ToString
-                    If dtDateTime <> String.Empty Then
-                        dtDateTime = dtDateTime & " "
+                    If strDateTime <> String.Empty Then
+                        strDateTime = strDateTime & " "
                     End If
-                    dtDateTime = dtDateTime & strHour
+                    strDateTime = strDateTime & strHour
                 ElseIf strSplit(index) = "mm" And index >= 3 Then
                     If dtValue.Minute.ToString.Length < 2 Then
                         strMin = "0"
                     End If
                     strMin = strMin & dtValue.Minute.ToString
-                    If dtDateTime <> String.Empty Then
-                        dtDateTime = dtDateTime & ":"
+                    If strDateTime <> String.Empty Then
+                        strDateTime = strDateTime & ":"
                     End If
-                    dtDateTime = dtDateTime & strMin
+                    strDateTime = strDateTime & strMin
                 ElseIf strSplit(index) = "ss" Then
                     If dtValue.Second.ToString.Length < 2 Then
                         strSec = "0"
                     End If
                     strSec = strSec & dtValue.Second.ToString
-                    If dtDateTime <> String.Empty Then
-                        dtDateTime = dtDateTime & ":"
+                    If strDateTime <> String.Empty Then
+                        strDateTime = strDateTime & ":"
                     End If
-                    dtDateTime = dtDateTime & strSec
+                    strDateTime = strDateTime & strSec
                 End If
             End If
         Next
 
-        Return dtDateTime
+        Return strDateTime
     End Function
 
     Public Function TranslateDate(ByVal strValue As Object) As String
-        Dim strTemp As String
         If Not IsDBNull(strValue) Then
             Dim dtValue As DateTime
             dtValue = CDate(strValue)
             Return dtValue.Year & "/" & dtValue.Month & "/" & dtValue.Day
         Else
-            strTemp = "NUll"
-            Return strTemp
+            Return "NUll"
         End If
     End Function
 
@@ -231,15 +227,13 @@ Module modDateFunctions
     ''' ApplicationSetup.BackupTime.
     ''' </summary>
     Public Function TranslateTime(ByVal strValue As Object, Optional ByVal blnFlag As Boolean = False) As String
-        Dim strTemp As String
         If Not IsDBNull(strValue) Then
             Dim dtValue As DateTime
             dtValue = CDate(strValue)
             If blnFlag Then Return dtValue.ToString("HH:mm:ss")
             Return Hour(dtValue) & ":" & Minute(dtValue) & ":" & Second(dtValue)
         Else
-            strTemp = "NUll"
-            Return strTemp
+            Return "NUll"
         End If
     End Function
 End Module
