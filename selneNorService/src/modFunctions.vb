@@ -125,14 +125,12 @@ Module modFunctions
     ''' casing, here and in every Translate function.
     ''' </summary>
     Public Function TranslateDateTime(ByVal strValue As Object) As String
-        Dim strTemp As String
         If Not IsDBNull(strValue) Then
             Dim dtValue As DateTime
             dtValue = CDate(strValue)
             Return dtValue.Year & "/" & dtValue.Month & "/" & dtValue.Day & " " & Hour(dtValue) & ":" & Minute(dtValue) & ":" & Second(dtValue)
         Else
-            strTemp = "NUll"
-            Return strTemp
+            Return "NUll"
         End If
     End Function
 
@@ -172,8 +170,7 @@ Module modFunctions
             End If
             Return strTemp
         Else
-            strTemp = "NUll"
-            Return strTemp
+            Return "NUll"
         End If
     End Function
 
@@ -198,8 +195,7 @@ Module modFunctions
             End If
             Return strTemp
         Else
-            strTemp = "NUll"
-            Return strTemp
+            Return "NUll"
         End If
     End Function
 
@@ -236,8 +232,7 @@ Module modFunctions
             strTemp = strTemp & ":00"
             Return strTemp
         Else
-            strTemp = "NUll"
-            Return strTemp
+            Return "NUll"
         End If
     End Function
 
@@ -263,8 +258,7 @@ Module modFunctions
             strTemp = strTemp & "-" & dtValue.Year.ToString
             Return strTemp
         Else
-            strTemp = "NUll"
-            Return strTemp
+            Return "NUll"
         End If
     End Function
 
