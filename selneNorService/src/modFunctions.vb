@@ -71,7 +71,7 @@ Module modFunctions
                 End With
             End If
             xDoc = System.Xml.Linq.XDocument.Load(Application.StartupPath & "\CommError\" & "\CommError_" & Date.Now.ToString("yyyyMMdd") & ".xml")
-            Dim n As Object = New System.Xml.Linq.XElement("ErrorLogFile")
+            Dim n As New System.Xml.Linq.XElement("ErrorLogFile")
             n.Add(New System.Xml.Linq.XElement("LogDateTime", TranslateDateTime(Now)))
             n.Add(New System.Xml.Linq.XElement("Section", strSection))
             n.Add(New System.Xml.Linq.XElement("Error", strMsg))
@@ -298,7 +298,7 @@ Module modFunctions
         Dim DBConnection As SQLiteConnection = Nothing
         Dim MyDataSet As DataSet = Nothing
         Try
-            DBConnection = New SQLiteConnection("Data Source =" & strDBPath & strActiveDb & ";Password =" & strDBPassword & "" & "")
+            DBConnection = New SQLiteConnection("Data Source =" & strDBPath & strActiveDb & ";Password =" & strDBPassword)
 
             DBConnection.Open()
             Dim MyCommand As SQLiteCommand
@@ -712,16 +712,16 @@ Module modFunctions
             FormatParameterValue = strValue
         ElseIf intResolution = 1 Then
             FormatParameterValue = Val(strValue) / 10
-            FormatParameterValue = CStr(CDec(FormatParameterValue).ToString("F1"))
+            FormatParameterValue = CDec(FormatParameterValue).ToString("F1")
         ElseIf intResolution = 2 Then
             FormatParameterValue = Val(strValue) / 100
-            FormatParameterValue = CStr(CDec(FormatParameterValue).ToString("F2"))
+            FormatParameterValue = CDec(FormatParameterValue).ToString("F2")
         ElseIf intResolution = 3 Then
             FormatParameterValue = Val(strValue) / 1000
-            FormatParameterValue = CStr(CDec(FormatParameterValue).ToString("F3"))
+            FormatParameterValue = CDec(FormatParameterValue).ToString("F3")
         ElseIf intResolution = 4 Then
             FormatParameterValue = Val(strValue) / 10000
-            FormatParameterValue = CStr(CDec(FormatParameterValue).ToString("F4"))
+            FormatParameterValue = CDec(FormatParameterValue).ToString("F4")
         End If
     End Function
 
@@ -861,7 +861,7 @@ Module modFunctions
     ''' adds hex digits instead of being cut to two.
     ''' </summary>
     Public Function GetRegisterValue(ByVal intFirstValue As Integer, ByVal intSecondValue As Integer) As Int64
-        GetRegisterValue = CLng(Convert.ToInt64((MakeString(Hex(intFirstValue), 2) & MakeString(Hex(intSecondValue), 2)), 16).ToString)
+        GetRegisterValue = Convert.ToInt64(MakeString(Hex(intFirstValue), 2) & MakeString(Hex(intSecondValue), 2), 16)
         If GetRegisterValue > 32767 Then
             GetRegisterValue = GetRegisterValue - 65536
         End If
@@ -1274,15 +1274,15 @@ Module modFunctions
     ''' to the end time is about 12 microseconds.
     ''' </summary>
     Public Sub Delay(ByVal dblSecs As Double)
-        Dim sngStart As Date
+        Dim dtStart As Date
         '*****STARTS THE DELAY TIMER
-        sngStart = Now()
-        sngStart.AddSeconds(1 / 86400)
+        dtStart = Now()
+        dtStart.AddSeconds(1 / 86400)
 
-        Dim sngEnd As Date = Now.AddSeconds(1 / 86400).AddSeconds(dblSecs)
+        Dim dtEnd As Date = Now.AddSeconds(1 / 86400).AddSeconds(dblSecs)
 
         '*****SUSPENDS THE THREAD UNTIL THE TIME HAS EXPIRED
-        Do While Now <= sngEnd : Application.DoEvents() : Loop
+        Do While Now <= dtEnd : Application.DoEvents() : Loop
 
     End Sub
 
