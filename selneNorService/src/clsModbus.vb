@@ -11,7 +11,7 @@ Imports System.IO.Ports
 Public Class clsModBus
 
     Dim objComm As SerialPort = New SerialPort
-    Private dblRegValue() As Short
+    Private shtRegValue() As Short
 
     Public Sub New()
     End Sub
@@ -148,7 +148,7 @@ L0:
             End Try
 
             If CheckResponse(ReadResponse) = True Then
-                For i = 0 To CInt(ReadResponse.Length - 5) / 2 - 1
+                For i = 0 To (ReadResponse.Length - 5) / 2 - 1
                     ' Register i is big-endian at bytes 3+2i and 4+2i; a high byte above 0x7F
                     ' gives a negative Short, since << does not check overflow.
                     regValues(i) = ReadResponse(2 * i + 3)
@@ -209,7 +209,7 @@ L0:
             End Try
 
             If CheckResponse(ReadResponse) = True Then
-                For i = 0 To CInt(ReadResponse.Length - 5) / 2 - 1
+                For i = 0 To (ReadResponse.Length - 5) / 2 - 1
                     regValues(i) = ReadResponse(2 * i + 3)
                     regValues(i) <<= 8
                     regValues(i) += ReadResponse(2 * i + 4)
