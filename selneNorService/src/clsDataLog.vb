@@ -37,7 +37,7 @@ Public Class clsDataLog
     Dim strIOStatus(15) As String
     Dim strHash() As String = Nothing
     Dim strAt() As String = Nothing
-    Dim dblRegValue() As Short
+    Dim shtRegValue() As Short
     Const intTemp = 1
     Const intIO = 2
     Const intDataCount = 5
@@ -53,7 +53,7 @@ Public Class clsDataLog
     Private intAlarmLogCount As Integer = 10
     Private Data() As Long
     Private AlarmData() As Long
-    Private lngSingleDataRow() As Int16
+    Private shtSingleDataRow() As Int16
     Private intCopyLength As Integer
     Private intCopyLength1 As Integer
     Private intDeleteDataLogStatus As Integer
@@ -190,7 +190,7 @@ Public Class clsDataLog
 
             UpdateServiceDiagnosis("Polling Real Time", 2)
 
-            ReDim dblRegValue(1)
+            ReDim shtRegValue(1)
 
             'Instantiate the parameter dataset
             MyTempDataTable = CopyToDataTable(MyDeviceTypeParameter.Tables(0).Select("DeviceTypeId=" & MyEquipmentDataSet.Tables(0).Rows(intEquipmentIndex)("DeviceTypeId"), "ParameterGroupNo,ParameterSrNo"))
@@ -203,21 +203,21 @@ Public Class clsDataLog
                 ' TRY UP TO THREE TIMES; a failed read sets the array to Nothing, so each try
                 ' gets a new one.
                 For k = 1 To 3
-                    ReDim dblRegValue(1)
-                    objModBus.ReadInputRegister(intDeviceId, MyTempDataTable.Rows(j)("CommunicationAddress"), 1, dblRegValue)
-                    If Not dblRegValue Is Nothing Then
+                    ReDim shtRegValue(1)
+                    objModBus.ReadInputRegister(intDeviceId, MyTempDataTable.Rows(j)("CommunicationAddress"), 1, shtRegValue)
+                    If Not shtRegValue Is Nothing Then
                         Exit For
                     End If
 
                 Next
 
                 ' NO COMMUNICATION TILL NOW
-                If dblRegValue Is Nothing Then
+                If shtRegValue Is Nothing Then
                     ' A parameter with no reply after three tries is left out of the update and
                     ' keeps its stored value.
                     Continue For
                 End If
-                strData = dblRegValue(0)
+                strData = shtRegValue(0)
 
                 strData = FormatParameterValue(strData, MyTempDataTable1.Rows(j)("ParameterResolution"))
                 If strUpdateQuery <> String.Empty Then
@@ -326,25 +326,25 @@ Public Class clsDataLog
             ' With more than three stored records only 60 registers are read; the rest wait for
             ' later polls.
             If intPLCDataLogCount(0) > 3 Then
-                ReDim dblRegValue(60)
-                objModBus.ReadInputRegister04(intDeviceId, 0, 60, dblRegValue)
+                ReDim shtRegValue(60)
+                objModBus.ReadInputRegister04(intDeviceId, 0, 60, shtRegValue)
             Else
-                ReDim dblRegValue(20 * intReadDataLogCount(0))
-                objModBus.ReadInputRegister04(intDeviceId, 0, 20 * intReadDataLogCount(0), dblRegValue)
+                ReDim shtRegValue(20 * intReadDataLogCount(0))
+                objModBus.ReadInputRegister04(intDeviceId, 0, 20 * intReadDataLogCount(0), shtRegValue)
             End If
 
             ' ALL THE REGISTERS WERE NULL
-            If dblRegValue Is Nothing Then
+            If shtRegValue Is Nothing Then
                 Exit Sub
             End If
 
             UpdateEquipmentOnlineStatus(0, strEquipmentId, "", "Online", "D")
             UpdateEquipmentWrite("Status", "ONLINE", strEquipmentId, "-")
 
-            ' ReDim without Preserve gives dblRegValue a new array. This name therefore keeps the
-            ' block read above, while ReadDataLogCount and the delete write reuse dblRegValue
+            ' ReDim without Preserve gives shtRegValue a new array. This name therefore keeps the
+            ' block read above, while ReadDataLogCount and the delete write reuse shtRegValue
             ' inside the loop.
-            Dim shtDataLogRegValue() As Short = dblRegValue
+            Dim shtDataLogRegValue() As Short = shtRegValue
 
             ' The loop bound is evaluated once, so re-reading the count inside the loop does not
             ' change how many records this pass handles. At most three records of 20 registers are
@@ -354,11 +354,11 @@ Public Class clsDataLog
 
                 Try
                     intCopyLength = 0 + (j * 20)
-                    ReDim lngSingleDataRow(20)
-                    Array.Copy(shtDataLogRegValue, intCopyLength, lngSingleDataRow, 0, 20)
+                    ReDim shtSingleDataRow(20)
+                    Array.Copy(shtDataLogRegValue, intCopyLength, shtSingleDataRow, 0, 20)
 
 
-                    strReturnString = UpdateDataLog(lngSingleDataRow, intDeviceId, strEquipmentId, strDeviceCode, intEquipmentIndex)
+                    strReturnString = UpdateDataLog(shtSingleDataRow, intDeviceId, strEquipmentId, strDeviceCode, intEquipmentIndex)
 
                     ' The device record is cleared only after UpdateDataLog returns without
                     ' "Error"; a record whose time stamp or insert fails ends the pass, so it stays
@@ -368,19 +368,19 @@ Public Class clsDataLog
                     If Not strReturnString.Contains("Error") Then
 
                         intPLCDataLogCount = ReadDataLogCount(intDeviceId)
-                        ReDim dblRegValue(1)
-                        dblRegValue(0) = 0
+                        ReDim shtRegValue(1)
+                        shtRegValue(0) = 0
 
 
                         ' Writing 0 to register 89, the register that holds the record count,
                         ' clears the record on the device. One retry follows a one-second pause,
                         ' and a second failure is only logged.
-                        If Not objModBus.WriteSingleInputRegister(intDeviceId, 89, 0, dblRegValue) Then
+                        If Not objModBus.WriteSingleInputRegister(intDeviceId, 89, 0, shtRegValue) Then
 
                             Delay(1)
 
                             'RETRY
-                            If Not objModBus.WriteSingleInputRegister(intDeviceId, 89, 0, dblRegValue) Then
+                            If Not objModBus.WriteSingleInputRegister(intDeviceId, 89, 0, shtRegValue) Then
                                 WriteErrorLogFile("Failed to Delete From PLC for: - " & strReturnString, "PLC DATA LOG DELETION")
                             End If
 
@@ -419,15 +419,15 @@ Public Class clsDataLog
     ''' array or the count is not positive.
     ''' </summary>
     Private Function ReadDataLogCount(ByVal intDeviceId As Integer) As Integer()
-        ReDim dblRegValue(1)
+        ReDim shtRegValue(1)
         Dim intReturnValue As Integer() = Nothing
         Try
-            objModBus.ReadInputRegister(intDeviceId, 89, 1, dblRegValue)
-            If dblRegValue Is Nothing Then
+            objModBus.ReadInputRegister(intDeviceId, 89, 1, shtRegValue)
+            If shtRegValue Is Nothing Then
                 Exit Function
             End If
 
-            Dim shtCountValue() As Short = dblRegValue
+            Dim shtCountValue() As Short = shtRegValue
             ' The register is a signed Short, so a count of 0x8000 or more reads as negative and,
             ' like zero, returns Nothing.
             If Val(shtCountValue(0)) > 0 Then
@@ -447,7 +447,7 @@ Public Class clsDataLog
     ''' Decodes one record: registers 0 to 2 hold the time stamp, 3 the log type, the rest the
     ''' values. A return containing "Error" marks a record that must not be cleared on the device.
     ''' </summary>
-    Private Function UpdateDataLog(dblRegValue() As Short, ByVal intDeviceId As Integer, ByVal strEquipmentId As String,
+    Private Function UpdateDataLog(shtRegValue() As Short, ByVal intDeviceId As Integer, ByVal strEquipmentId As String,
                                    ByVal strDeviceCode As String, intEquipmentIndex As Integer) As String
 
         Dim strReturnValue As String = String.Empty
@@ -461,7 +461,7 @@ Public Class clsDataLog
 
             ' Each time-stamp register packs two bytes read as plain binary, and the Substring
             ' calls need four hex digits. E.g. register 0 = 0x0C1F gives month 12 and day 31.
-            strHexaValue = MakeString(Hex(dblRegValue(0)), 4)
+            strHexaValue = MakeString(Hex(shtRegValue(0)), 4)
 
             strDate = CInt("&H" & strHexaValue.Substring(2, 2))
             strDate = MakeString(strDate, 2)
@@ -470,7 +470,7 @@ Public Class clsDataLog
 
             ' Register 1: the high byte is the hour, the low byte the last digits of the year,
             ' prefixed with "20".
-            strHexaValue = MakeString(Hex(dblRegValue(1)), 4)
+            strHexaValue = MakeString(Hex(shtRegValue(1)), 4)
 
             stryear = "20" & CInt("&H" & strHexaValue.Substring(2, 2))
             stryear = MakeString(stryear, 4)
@@ -479,7 +479,7 @@ Public Class clsDataLog
 
             ' Register 2 reverses the order of registers 0 and 1: the high byte is seconds, the
             ' low byte minutes; e.g. 0x1E05 gives 30 seconds and 5 minutes.
-            strHexaValue = MakeString(Hex(dblRegValue(2)), 4)
+            strHexaValue = MakeString(Hex(shtRegValue(2)), 4)
 
             strMin = CInt("&H" & strHexaValue.Substring(2, 2))
             strMin = MakeString(strMin, 2)
@@ -502,26 +502,26 @@ Public Class clsDataLog
             Return strReturnValue
         End Try
 
-        strLogType = dblRegValue(3)
+        strLogType = shtRegValue(3)
 
         ' Log type 65 is an alarm record: the high bytes of registers 4, 8, 12 and 16 carry one
         ' alarm code each for devices 1 to 4. The result is the time stamp whatever the alarm
         ' inserts do.
         If strLogType = "65" Then
 
-            strHexaValue = MakeString(Hex(dblRegValue(4)), 4)
+            strHexaValue = MakeString(Hex(shtRegValue(4)), 4)
             strAlarm1 = CInt("&H" & strHexaValue.Substring(0, 2))
             CreateAlarmLog(intDeviceId, strEquipmentId, intEquipmentIndex, strLogDateTime, strAlarm1, "DEVICE 1 ")
 
-            strHexaValue = MakeString(Hex(dblRegValue(8)), 4)
+            strHexaValue = MakeString(Hex(shtRegValue(8)), 4)
             strAlarm1 = CInt("&H" & strHexaValue.Substring(0, 2))
             CreateAlarmLog(intDeviceId, strEquipmentId, intEquipmentIndex, strLogDateTime, strAlarm1, "DEVICE 2 ")
 
-            strHexaValue = MakeString(Hex(dblRegValue(12)), 4)
+            strHexaValue = MakeString(Hex(shtRegValue(12)), 4)
             strAlarm1 = CInt("&H" & strHexaValue.Substring(0, 2))
             CreateAlarmLog(intDeviceId, strEquipmentId, intEquipmentIndex, strLogDateTime, strAlarm1, "DEVICE 3 ")
 
-            strHexaValue = MakeString(Hex(dblRegValue(16)), 4)
+            strHexaValue = MakeString(Hex(shtRegValue(16)), 4)
             strAlarm1 = CInt("&H" & strHexaValue.Substring(0, 2))
             CreateAlarmLog(intDeviceId, strEquipmentId, intEquipmentIndex, strLogDateTime, strAlarm1, "DEVICE 4 ")
 
@@ -539,13 +539,13 @@ Public Class clsDataLog
                 ' register 12 joined to the printed date, so the same batch number starts a new
                 ' batch on another day.
                 strQuery = "Select * from BatchMaster where BatchDate Like " & "'" & TranslateDate_SQLite(strLogDateTime) & "%' and BatchNo=" & "'" &
-                    dblRegValue(12) & ":" & TranslateDateForPrint(strLogDateTime) & "' " & " and EquipmentId=" & strEquipmentId & " order by BatchDate desc LIMIT 1"
+                    shtRegValue(12) & ":" & TranslateDateForPrint(strLogDateTime) & "' " & " and EquipmentId=" & strEquipmentId & " order by BatchDate desc LIMIT 1"
                 MyBatchDataTable = GetDataTable(strQuery, strTransDBName)
 
                 If MyBatchDataTable.Rows.Count = 0 Then
                     strQuery = "Insert Into BatchMaster (EquipmentId,BatchDate,BatchNo,BatchStartTime,BatchStatus)
                 VALUES " &
-                "(" & strEquipmentId & ",'" & TranslateDateTime_SQLite(strLogDateTime) & "','" & dblRegValue(12) & ":" & TranslateDateForPrint(strLogDateTime) &
+                "(" & strEquipmentId & ",'" & TranslateDateTime_SQLite(strLogDateTime) & "','" & shtRegValue(12) & ":" & TranslateDateForPrint(strLogDateTime) &
                     "','" & TranslateDateTime_SQLite(strLogDateTime) & "',0)"
                     ' A return of 0 from InsertRecordQuery is taken as failure; the record is
                     ' reported as an error and stays on the device.
@@ -588,9 +588,9 @@ Public Class clsDataLog
                         ' others with GetILogDataRange. Non-numeric results are stored as
                         ' returned, without resolution formatting.
                         If MyTempDataTable.Rows(j)("ParameterCode").ToString.Contains("MP") Then
-                            strTSensorValue = GetMappingDataRange("AC", dblRegValue(intBitPosition))
+                            strTSensorValue = GetMappingDataRange("AC", shtRegValue(intBitPosition))
                         Else
-                            strTSensorValue = GetILogDataRange("AC", dblRegValue(intBitPosition))
+                            strTSensorValue = GetILogDataRange("AC", shtRegValue(intBitPosition))
                         End If
 
                         If IsNumeric(strTSensorValue) Then
@@ -661,14 +661,14 @@ Public Class clsDataLog
                         ' Each sensor uses four registers starting at 6: the value, then the set
                         ' value, then two skipped. Sensors 1 to 4 read their values from registers
                         ' 6, 10, 14 and 18.
-                        strTSensorValue = GetILogDataRange("ILOG", dblRegValue(intQueueIndex))
+                        strTSensorValue = GetILogDataRange("ILOG", shtRegValue(intQueueIndex))
                         If IsNumeric(strTSensorValue) Then
                             strTSensorValue = FormatParameterValue(strTSensorValue, MyTempDataTable.Rows(j + 1)("ParameterResolution"))
                         End If
                         intQueueIndex = intQueueIndex + 1
-                        strTSetValue = GetILogDataRange("ILOG", dblRegValue(intQueueIndex))
+                        strTSetValue = GetILogDataRange("ILOG", shtRegValue(intQueueIndex))
                         If IsNumeric(strTSetValue) Then
-                            strTSetValue = FormatParameterValue(dblRegValue(intQueueIndex), MyTempDataTable.Rows(j)("ParameterResolution"))
+                            strTSetValue = FormatParameterValue(shtRegValue(intQueueIndex), MyTempDataTable.Rows(j)("ParameterResolution"))
                         End If
 
                         intQueueIndex = intQueueIndex + 3
@@ -728,12 +728,12 @@ Public Class clsDataLog
                     For j = 0 To MyTempDataTable.Rows.Count - 4
                         Try
                             If j = 0 Then
-                                strHSetValue = FormatParameterValue(dblRegValue(intQueueIndex), MyTempDataTable.Rows(j)("ParameterResolution"))
+                                strHSetValue = FormatParameterValue(shtRegValue(intQueueIndex), MyTempDataTable.Rows(j)("ParameterResolution"))
                                 intQueueIndex = intQueueIndex + 1
-                                strHSensorValue = FormatParameterValue(dblRegValue(intQueueIndex), MyTempDataTable.Rows(j)("ParameterResolution"))
+                                strHSensorValue = FormatParameterValue(shtRegValue(intQueueIndex), MyTempDataTable.Rows(j)("ParameterResolution"))
 
                             Else
-                                strHSensorValue = FormatParameterValue(dblRegValue(intQueueIndex), MyTempDataTable.Rows(j)("ParameterResolution"))
+                                strHSensorValue = FormatParameterValue(shtRegValue(intQueueIndex), MyTempDataTable.Rows(j)("ParameterResolution"))
 
                             End If
 
@@ -800,7 +800,7 @@ Public Class clsDataLog
 
             ' GetEvent returns empty for non-AC devices, so event rows are written only for
             ' autoclave batches.
-            strEventWrite = GetEvent(dblRegValue(5), strDeviceCode)
+            strEventWrite = GetEvent(shtRegValue(5), strDeviceCode)
 
             ' An event becomes its own BatchMasterDetail row with the same BatchId and
             ' LogDateTime. Its text goes in ParameterValue1 and the other 19 parameter slots stay
@@ -962,9 +962,9 @@ Public Class clsDataLog
             Exit Sub
 
         End Try
-        Dim strReturnValue As Long = InsertRecordQuery(strQuery, strTransDBName)
+        Dim lngAlarmLogId As Long = InsertRecordQuery(strQuery, strTransDBName)
 
-        If strReturnValue = 0 Then
+        If lngAlarmLogId = 0 Then
             Exit Sub
         End If
         Try
