@@ -642,7 +642,7 @@ Public Class clsDataLog
 
             Else
 
-                intEquipmentChannelCount = MyEquipmentDataSet.Tables(0).Rows(intEquipmentIndex)("DeviceCode").ToString.Replace(MyEquipmentDataSet.Tables(0).Rows(intEquipmentIndex)("DeviceTypeGroup"), String.Empty)
+                strEquipmentChannelCount = MyEquipmentDataSet.Tables(0).Rows(intEquipmentIndex)("DeviceCode").ToString.Replace(MyEquipmentDataSet.Tables(0).Rows(intEquipmentIndex)("DeviceTypeGroup"), String.Empty)
 
                 MyTempDataTable = CopyToDataTable(MyEquipmentDataSet.Tables(1).Select("ParameterCode Like 'T%' And EquipmentId=" & strEquipmentId, "EquipmentParameterId"))
 

@@ -30,7 +30,7 @@ Module modDeclaration
     Public strHSetValue As String = String.Empty
     Public strHSensorLL(255) As String
     Public strHSensorUL(255) As String
-    Public intEquipmentChannelCount As String
+    Public strEquipmentChannelCount As String
 
     Public strActivationKeyTxt As String = System.Windows.Forms.Application.StartupPath & "\ActivationKey.txt"
     Public strActivationKeyDll As String = System.Windows.Forms.Application.StartupPath & "\ActivationKey.dll"
