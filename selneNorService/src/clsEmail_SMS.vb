@@ -254,11 +254,10 @@ Public Class clsEmail_SMS
             Dim dataStream As System.IO.Stream = response.GetResponseStream()
             Dim reader As New System.IO.StreamReader(dataStream)
             Dim responseFromServer As String = reader.ReadToEnd()
-            Dim res = responseFromServer.ToString()
             response.Close()
             dataStream.Close()
             reader.Close()
-            Return res
+            Return responseFromServer
 
         Catch ex As Exception
             UpdateSystemDiagnosisXMLData(7, "ERROR SEIDNG SMS (sendMsgURL)" & vbCrLf & ReplaceStr(ex.Message))
