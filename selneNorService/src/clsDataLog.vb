@@ -258,7 +258,7 @@ Public Class clsDataLog
                 strValue = "ON"
             End If
             If strDropDown <> String.Empty Then
-                strAt = strDropDown.ToString.Split("@")
+                strAt = strDropDown.Split("@")
                 For i As Integer = 0 To UBound(strAt)
                     strHash = strAt(i).Split("#")
                     For j As Integer = 0 To UBound(strHash)
@@ -1122,7 +1122,7 @@ Public Class clsDataLog
 
         Dim strReturnValue As String = String.Empty
 
-        strAt = strWParameterDropDownValue.ToString.Split("@")
+        strAt = strWParameterDropDownValue.Split("@")
         For i As Integer = 0 To UBound(strAt)
             strHash = strAt(i).Split("#")
             For j As Integer = 0 To UBound(strHash)
