@@ -519,8 +519,6 @@ L0:
     ''' </summary>
     Public Sub GetCRC(ByVal message() As Byte, ByVal CRC() As Byte)
         Dim wk As Integer
-        Dim little As Byte = &HFF
-        Dim big As Byte = &HFF
 
         Dim index, last As Integer
         Dim crcchar As Char
@@ -548,8 +546,8 @@ L0:
 
         ' The low byte goes to CRC(0) and the high byte to CRC(1), because Modbus sends the CRC
         ' low byte first.
-        CRC(1) = InlineAssignHelper(little, CByte((crcword >> 8) And &HFF))
-        CRC(0) = InlineAssignHelper(big, CByte(crcword And &HFF))
+        CRC(1) = CByte((crcword >> 8) And &HFF)
+        CRC(0) = CByte(crcword And &HFF)
     End Sub
 
     ''' <summary>
@@ -589,14 +587,6 @@ L0:
             Return False
         End Try
 
-    End Function
-
-    ''' <summary>
-    ''' Assigns target and returns the same value so one statement can set two places.
-    ''' </summary>
-    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-        target = value
-        Return value
     End Function
 
 End Class
