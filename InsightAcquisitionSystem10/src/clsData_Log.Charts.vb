@@ -274,9 +274,9 @@ Partial Public Class clsData_Log
     ''' <summary>
     ''' Text that does not parse under the current culture plots as 0.
     ''' </summary>
-    Private Function DoubleConverter(ByVal [text] As String) As Double
+    Private Function DoubleConverter(ByVal strText As String) As Double
         Dim result = 0.0
-        Double.TryParse([text], result)
+        Double.TryParse(strText, result)
         Return result
     End Function
 

@@ -343,8 +343,8 @@ Public Class clsEmail_SMS
                 ' Mono never raises DataReceived, so bytes already waiting are read as well.
                 If receiveNow.WaitOne(timeout, False) OrElse port.BytesToRead > 0 Then
                     ' Had data arrive from phone.  Read it and append to string buffer.
-                    Dim [read] As String = port.ReadExisting()
-                    serialBuffer += [read]
+                    Dim strRead As String = port.ReadExisting()
+                    serialBuffer += strRead
                 Else
                     ' No data received, so may be finished.
                     If serialBuffer.Length > 0 Then

@@ -75,13 +75,13 @@ Public Class clsModBus
 
     Public Function CloseConection() As Boolean
         ' Any error while closing returns False; True only when an open port was closed.
-        On Error GoTo L0
+        On Error GoTo CloseFailed
         If (objComm.IsOpen) Then
             objComm.Close()
             Return True
         End If
         Return False
-L0:
+CloseFailed:
         Return False
     End Function
 
@@ -109,7 +109,6 @@ L0:
         Catch exp As Exception
 
         End Try
-L0:
     End Function
 
 
