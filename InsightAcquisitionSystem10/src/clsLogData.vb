@@ -27,9 +27,9 @@ Public Class clsLogData
     Public intUpperHeaderColSpan As Integer
     Dim pCell As PdfPCell
     Dim pParagraph As Paragraph
-    Dim sylfaenpath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
-    Dim sylfaen As BaseFont = If(IO.File.Exists(sylfaenpath), BaseFont.CreateFont(sylfaenpath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
-    Dim Headerdeatils As Font = New Font(sylfaen, 10, Font.BOLD, BaseColor.BLACK)
+    Dim strFontPath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
+    Dim objBaseFont As BaseFont = If(IO.File.Exists(strFontPath), BaseFont.CreateFont(strFontPath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
+    Dim Headerdeatils As Font = New Font(objBaseFont, 10, Font.BOLD, BaseColor.BLACK)
     Dim TitleFont As Font
     Dim HeadertFont As Font
     Dim ValueFont As Font
@@ -51,14 +51,14 @@ Public Class clsLogData
         Try
             Dim intUnitCounter As Integer = 0
             Dim pFullBatchViewTable As New PdfPTable(strColHeader.Length)
-            Dim sylfaenpath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
-            Dim sylfaen As BaseFont = If(IO.File.Exists(sylfaenpath), BaseFont.CreateFont(sylfaenpath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
-            TitleFont = New Font(sylfaen, 12, Font.BOLD, BaseColor.BLACK)
-            FromDateTimeFont = New Font(sylfaen, 12, Font.BOLD, BaseColor.BLACK)
-            HeadertFont = New Font(sylfaen, 10, Font.BOLD, BaseColor.BLACK)
-            ValueFont = New Font(sylfaen, 10, Font.NORMAL, BaseColor.BLACK)
-            ValueFontBold = New Font(sylfaen, 10, Font.BOLD, BaseColor.BLACK)
-            SymbolFont = New Font(sylfaen, 10, Font.BOLD, BaseColor.BLACK)
+            Dim strFontPath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
+            Dim objBaseFont As BaseFont = If(IO.File.Exists(strFontPath), BaseFont.CreateFont(strFontPath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
+            TitleFont = New Font(objBaseFont, 12, Font.BOLD, BaseColor.BLACK)
+            FromDateTimeFont = New Font(objBaseFont, 12, Font.BOLD, BaseColor.BLACK)
+            HeadertFont = New Font(objBaseFont, 10, Font.BOLD, BaseColor.BLACK)
+            ValueFont = New Font(objBaseFont, 10, Font.NORMAL, BaseColor.BLACK)
+            ValueFontBold = New Font(objBaseFont, 10, Font.BOLD, BaseColor.BLACK)
+            SymbolFont = New Font(objBaseFont, 10, Font.BOLD, BaseColor.BLACK)
 
 
             ' With LockedWidth set, TotalWidth decides the width and WidthPercentage has no

@@ -24,9 +24,9 @@ Public Class clsReviewApprovePDF
     Private HeadertFont As Font
     Private ValueFont As Font
     Private FromDateTimeFont As Font
-    Dim sylfaenpath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
-    Dim sylfaen As BaseFont = If(IO.File.Exists(sylfaenpath), BaseFont.CreateFont(sylfaenpath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
-    Dim Headerdeatils As Font = New Font(sylfaen, 10, Font.BOLD, BaseColor.BLACK)
+    Dim strFontPath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
+    Dim objBaseFont As BaseFont = If(IO.File.Exists(strFontPath), BaseFont.CreateFont(strFontPath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
+    Dim Headerdeatils As Font = New Font(objBaseFont, 10, Font.BOLD, BaseColor.BLACK)
     Dim pCell As PdfPCell
     Dim pParagraph As Paragraph
     ''' <summary>
@@ -35,12 +35,12 @@ Public Class clsReviewApprovePDF
     Public Function LogData(ByVal pdfDoc As Document, ByVal strReportType As String, ByVal MyDataTable As DataTable) As PdfPTable
         Try
             Dim pFullBatchViewTable As New PdfPTable(strColHeader.Length)
-            Dim sylfaenpath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
-            Dim sylfaen As BaseFont = If(IO.File.Exists(sylfaenpath), BaseFont.CreateFont(sylfaenpath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
-            TitleFont = New Font(sylfaen, 12, Font.BOLD, BaseColor.BLACK)
-            FromDateTimeFont = New Font(sylfaen, 12, Font.BOLD, BaseColor.BLACK)
-            HeadertFont = New Font(sylfaen, 10, Font.BOLD, BaseColor.BLACK)
-            ValueFont = New Font(sylfaen, 10, Font.NORMAL, BaseColor.BLACK)
+            Dim strFontPath As String = Environment.GetEnvironmentVariable("SystemRoot") & "\fonts\Arial.ttf"
+            Dim objBaseFont As BaseFont = If(IO.File.Exists(strFontPath), BaseFont.CreateFont(strFontPath, BaseFont.IDENTITY_H, BaseFont.EMBEDDED), BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED))
+            TitleFont = New Font(objBaseFont, 12, Font.BOLD, BaseColor.BLACK)
+            FromDateTimeFont = New Font(objBaseFont, 12, Font.BOLD, BaseColor.BLACK)
+            HeadertFont = New Font(objBaseFont, 10, Font.BOLD, BaseColor.BLACK)
+            ValueFont = New Font(objBaseFont, 10, Font.NORMAL, BaseColor.BLACK)
 
             pFullBatchViewTable.TotalWidth = pdfDoc.PageSize.Width - 80
             pFullBatchViewTable.WidthPercentage = 90
