@@ -91,8 +91,9 @@ Public Class clsEmail_SMS
     Private Sub SendSMS(ByVal lngAlarmLogId As Long, ByVal intEquipmentId As Integer, ByVal strAlarmEvent As String, ByVal strLogDateTime As String, ByVal strSMSStatus As String)
         ' An alarm whose equipment is not in the set is left pending, so the pass goes on with
         ' the next alarm (CopyToDataTable throws when no row matches).
-        If MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId).Length = 0 Then Exit Sub
-        MyTempDataTable = MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId).CopyToDataTable()
+        Dim objEquipmentRows() As DataRow = MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId)
+        If objEquipmentRows.Length = 0 Then Exit Sub
+        MyTempDataTable = objEquipmentRows.CopyToDataTable()
         ' The modem port is opened once per alarm and closed after all numbers. If it cannot open,
         ' the status is left unchanged so the alarm is picked up again next pass.
         If MySMSSettingsDataTable.Rows(0).Item("SMSType") = "G" Then If Not OpenPort() Then Exit Sub
@@ -132,8 +133,9 @@ Public Class clsEmail_SMS
     End Sub
 
     Public Sub SendEmail(ByVal lngAlarmLogId As Long, ByVal intEquipmentId As Integer, ByVal strAlarmEvent As String, ByVal strLogDateTime As String, ByVal strEmailStatus As String)
-        If MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId).Length = 0 Then Exit Sub
-        MyTempDataTable = MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId).CopyToDataTable()
+        Dim objEquipmentRows() As DataRow = MyEquipmentDataSet.Tables(0).Select("EquipmentId=" & intEquipmentId)
+        If objEquipmentRows.Length = 0 Then Exit Sub
+        MyTempDataTable = objEquipmentRows.CopyToDataTable()
 
         ' The alarm's status moves once a pass, however many addresses fail.
         Dim blnStatusMoved As Boolean = False
